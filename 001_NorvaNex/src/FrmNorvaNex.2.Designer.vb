@@ -1,0 +1,55 @@
+Partial Class FrmNorvaNex
+	Inherits System.Windows.Forms.Form
+
+	Friend WithEvents Label1 As Label
+	Friend WithEvents lblobjno As Label
+	Friend WithEvents ObjList As ListBox
+	Friend WithEvents Label7 As Label
+	Friend WithEvents OptMode As RadioButton
+	Friend WithEvents OptPrim As RadioButton
+	Friend WithEvents lblselno As Label
+	Friend WithEvents SelList As ListBox
+	Friend WithEvents Txtlook As ComboBox
+	Friend WithEvents Label6 As Label
+	Friend WithEvents MenuStrip1 As MenuStrip
+	Friend WithEvents ファイルToolStripMenuItem As ToolStripMenuItem
+	Friend WithEvents mnuOpen As ToolStripMenuItem
+	Friend WithEvents mnuSave As ToolStripMenuItem
+	Friend WithEvents mnuSaveAs As ToolStripMenuItem
+	Friend WithEvents mnuCreateFile As ToolStripMenuItem
+	Friend WithEvents mnuPrint As ToolStripMenuItem
+	Friend WithEvents mnuEnd As ToolStripMenuItem
+	Friend WithEvents mnuEdit As ToolStripMenuItem
+	Friend WithEvents mnuDivideLine As ToolStripMenuItem
+	Friend WithEvents mnuPiece As ToolStripMenuItem
+	Friend WithEvents mnuProcess As ToolStripMenuItem
+	Friend WithEvents mnuZoom As ToolStripMenuItem
+	Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+	Friend WithEvents mnuUndo As ToolStripMenuItem
+	Friend WithEvents mnuDelete As ToolStripMenuItem
+	Friend WithEvents mnuCut As ToolStripMenuItem
+	Friend WithEvents mnuCopy As ToolStripMenuItem
+	Friend WithEvents mnuPaste As ToolStripMenuItem
+	Friend WithEvents mnuSelectDelete As ToolStripMenuItem
+	Friend WithEvents mnuFence As ToolStripMenuItem
+	Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+	Friend WithEvents mnuSelin As ToolStripMenuItem
+	Friend WithEvents mnuSelectAllObject As ToolStripMenuItem
+	Friend WithEvents mnuDeselect As ToolStripMenuItem
+	Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+	Friend WithEvents mnuShowObject As ToolStripMenuItem
+	Friend WithEvents mnuReferSetup As ToolStripMenuItem
+	Friend WithEvents mnuShowSelect As ToolStripMenuItem
+	Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+	Friend WithEvents mnuSelectPrim As ToolStripMenuItem
+	Friend WithEvents mnuSelectObject As ToolStripMenuItem
+	Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+	Friend WithEvents mnuLineData As ToolStripMenuItem
+	Friend WithEvents mnuWarning As ToolStripMenuItem
+	Friend WithEvents mnuDivideFs As ToolStripMenuItem
+	Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+	Friend WithEvents mnuCutFs As ToolStripMenuItem
+	Friend WithEvents mnuReverseWeb As ToolStripMenuItem
+	Friend WithEvents mnuGiveWebColor As ToolStripMenuItem
+	Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+End Class

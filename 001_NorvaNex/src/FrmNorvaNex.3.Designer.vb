@@ -1,0 +1,53 @@
+Partial Public NotInheritable Class FrmNorvaNex
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuAutoDivide As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnujikuPiece As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNekoPiece As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuDelPiece As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuJikuDirect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWelding As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAibanAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAiban As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAibanSelect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPutAibanSelect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuProcessList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCutAndHolelist As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPackingList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuNCout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAibanClear As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAddmeasure As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSorting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuScadule As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFullPicture As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCurrentZoom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLastView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRedraw As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMoveMousePoint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuWindowCascade As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWindowTile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWindowIcons As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWindowMInimize As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDrawCenterHole As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents LayNum As System.Windows.Forms.TextBox
+    Friend WithEvents objnum As System.Windows.Forms.TextBox
+    Friend WithEvents prmnum As System.Windows.Forms.TextBox
+    Friend WithEvents LayNa As System.Windows.Forms.TextBox
+    Friend WithEvents objna As System.Windows.Forms.TextBox
+    Friend WithEvents lstAtt As System.Windows.Forms.ComboBox
+    Friend WithEvents CmbAttP As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtAttVal As System.Windows.Forms.TextBox
+    Friend WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents mnuWinScan As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFindCircle As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,1843 @@
+using System;
+using System.IO;
+using System.Windows.Forms;
+using System.Runtime.InteropServices;
+using System.Xml.Serialization;
+using System.Text;
+using System.Linq;
+
+namespace Dravarel.MGDS
+{
+  //---------------------------------------------------------------------------
+  /// <summary>
+  /// Method wrappers for the MGDSLink API.
+  /// </summary>
+  public partial class Cad
+  {
+    #region Method wrappers
+
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set current clump priority coordinates to match keyin window
+    /// </summary>
+    /// <param name="fromPos">new position</param>
+    /// <param name="toPos">old position</param>
+    public static void CurPriTrim( Cad.Vector fromPos, Cad.Vector toPos )
+    {
+      // Errors are cleared before each native call, so the error raised afterwards reflects this
+      // call only and not a stale one.
+      MCad.CadClearErrors();
+      // Vectors are passed by value into this method, so ref hands the native side a local copy;
+      // changes it makes never reach the caller.
+      if ( MCad.CadCurPriTrim( ref fromPos, ref toPos ) == 0 )
+      {
+        ApiErrorException( "Cad.CurPriTrim" );
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Updates current clump priority coordinates to set window view.
+    /// </summary>
+    /// <param name="wrap">distance from set window view point to coords to snap to.</param>
+    public static void CurPriWrap(double wrap)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurPriWrap(wrap) == 0)
+      {
+        ApiErrorException("Cad.CurPriWrap");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Define the label associated with the current projection.
+    /// </summary>
+    /// <param name="prjLabel">New label for the current projection</param>
+    public static void CurPrjLabel(string prjLabel)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurPrjLabelW(prjLabel) == 0)
+      {
+        ApiErrorException("Cad.CurPrjLabel");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Sets current projection level of sight from a given named view setting.
+    /// </summary>
+    /// <param name="viewName">Built-in view type [isometric|top|bottom|sw|se|ne|nw]</param>
+    public static void CurProjectionFromSetWndView(string viewName)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionFromSetWndViewW(viewName) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionFromSetWndView");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set projection section to cube.
+    /// </summary>
+    /// <param name="centre">centre of section cube</param>
+    /// <param name="halfX">half of X section length</param>
+    /// <param name="halfY">half of Y section length</param>
+    /// <param name="halfZ">half of Z section length</param>
+    public static void CurProjectionSectionCube(Cad.Vector centre, Cad.Vector halfX, Cad.Vector halfY, Cad.Vector halfZ)
+    {
+      MCad.CadClearErrors();
+      // All four vectors are local copies, so the native call cannot change the caller's centre or
+      // half-lengths.
+      if (MCad.CadCurProjectionSectionCube(ref centre, ref halfX, ref halfY, ref halfZ) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionSectionCube");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Turn off projection section tool.
+    /// </summary>
+    public static void CurProjectionSectionNone()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionSectionNone() == 0)
+      {
+        ApiErrorException( "Cad.CurProjectionSectionNone" );
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Turn on projection section tool for cutting against a single plane.
+    /// </summary>
+    /// <param name="iPlane">Plane to use for section cut [0=front 1=back 2=left 3=right 4=bottom 5=top]</param>
+    /// <param name="pointInPlane">3D point in plane</param>
+    /// <param name="normal">specifies normal of plane</param>
+    public static void CurProjectionSectionPlane(int iPlane, Cad.Vector pointInPlane, Cad.Vector normal)
+    {
+      MCad.CadClearErrors();
+      // iPlane is passed through unchecked; values outside 0 to 5 are left to the native side to
+      // reject.
+      if (MCad.CadCurProjectionSectionPlane(iPlane, ref pointInPlane, ref normal) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionSectionPlane");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set up the material and line-style of CUTFACE clumps that will be generated by the projection section tool. 
+    /// This API function does not take effect until the next time a projection section is created. 
+    /// The projection section tool must be used AFTER the API function is called. 
+    /// Using additional projection 3D operators (like rotate or zoom) will undo and delete the
+    /// CUTFACE clumps created during the previous session of the projection section tool.
+    /// </summary>
+    /// <param name="closeCutFaces">Determines if the gaps that appear in the views after a cut should be closed.</param>
+    /// <param name="cutFaceMatstyle">The material-style to apply to cut faces in the section views. Values should be 
+    ///    a valid material-style string or "NOMATERIAL". If the string is empty then the draw type material-style 
+    ///    set using the <see cref="CurMaterialStyle">CurMaterialStyle</see> API function is used for the cut faces.
+    ///    If the string is NULL then the material-style will be unchanged from its current value.
+    ///    The material-style set for the cut faces will only be applied if the rendering mode of the current view is HIDDENSURFACE.
+    /// </param>
+    /// <param name="cutFaceLinestyle">The line-style to apply to cut faces in the section views. Values should be between
+    ///    000001 and 999999 or "NOLINESTYLE". If the string is empty then the draw type line-style set using the
+    ///    <see cref="CurLineStyle">CurLineStyle</see> API function is used for the cut faces. If the string is NULL then the
+    ///    line-style will be unchanged from its current value. The line-style set for the cut faces will only be 
+    ///    applied if the rendering mode of the current view is SILHOUETTE.
+    /// </param>
+    public static void CurProjectionSectionStyle(bool closeCutFaces, string cutFaceMatstyle, string cutFaceLinestyle)
+    {
+      MCad.CadClearErrors();
+      // Null and empty strings mean different things to the native side, as the summary explains,
+      // so they are passed through as given and not normalised.
+      if (MCad.CadCurProjectionSectionStyleW(closeCutFaces, cutFaceMatstyle, cutFaceLinestyle) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionSectionStyle");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Sets a view options flag for black and white members.
+    /// </summary>
+    /// <param name="enable">Turn black and white on/off</param>
+    public static void CurProjectionBlackAndWhite(bool enable)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionBlackAndWhite(enable) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionBlackAndWhite");
+      }
+    }
+
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set standard orientation for nominated dimension.
+    /// </summary>
+    /// <param name="dimension">Axis to set understanding standard view [0=X, 1=Y, 2=Z]</param>
+    public static void CurProjectionDefault(int dimension)
+    {
+      MCad.CadClearErrors();
+      // dimension is passed through without a range check; values outside 0 to 2 are for the
+      // native side to reject.
+      if (MCad.CadCurProjectionDefault(dimension) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionDefault");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set projection level of detail.
+    /// </summary>
+    /// <param name="cpdetail">Detail level [GOURAUDIMATURE|FLATIMATURE|PARTIALMATURE|IMMATURE|CENTROID|PARTIALMATURECENTROID]</param>
+    public static void CurProjectionDetail(Detail cpdetail)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionDetail(cpdetail) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionDetail");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Determines if stations are to be pitched along the layout. Current projection 
+    /// must be a non perspective, orthographic projection. This API function is 
+    /// only effective if a non perspective, orthographic projection is being used.
+    /// </summary>
+    /// <param name="expand">expansion of projection, true or false</param>
+    public static void CurProjectionExpandView(bool expand)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionExpandView(expand) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionExpandView");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Update the orthographic projection view extent.
+    /// </summary>
+    /// <param name="lo">Lower orthographic limits</param>
+    /// <param name="hi">Upper orthographic limits</param>
+    /// <param name="angle">perspective projection angle.</param>
+    public static void CurProjectionExtent(Cad.Vector lo, Cad.Vector hi, double angle)
+    {
+      MCad.CadClearErrors();
+      // lo and hi are local copies, so the caller's vectors keep their values whatever the native
+      // side writes.
+      if (MCad.CadCurProjectionExtent(ref lo, ref hi, angle) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionExtent");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Sets current projection level of sight from a given camera settings.
+    /// </summary>
+    public static void CurProjectionFromCurPhoto()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionFromCurPhoto() == 0)
+      {
+        ApiErrorException("Cad.CurProjectionFromCurPhoto");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set current projection to be current view orientation of the set window.
+    /// </summary>
+    public static void CurProjectionFromSetWnd()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionFromSetWnd() == 0)
+      {
+        ApiErrorException("Cad.CurProjectionFromSetWnd");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Sets which visual reference manipulation graffiti
+    /// (view handles, rubber band bars etc) to display when hide lines ON.
+    /// </summary>
+    /// <param name="flags">Bitwise OR combination of ShowGraffiti flags.</param>
+    public static void CurProjectionGraffiti(ShowGraffiti flags)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionGraffiti(flags) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionGraffiti");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set current projection Level Of Sight.
+    /// </summary>
+    /// <param name="eye">Viewer look from position in work coords</param>
+    /// <param name="look">Viewer look towards position in work coords</param>
+    public static void CurProjectionLOS(Cad.Vector eye, Cad.Vector look)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionLOS(ref eye, ref look) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionLOS");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set current projection perspective angle, see CurProjectionType method
+    /// </summary>
+    /// <param name="angle">Current perspective viewing angle (degrees)</param>
+    public static void CurProjectionPerspAngle(double angle)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionPerspAngle(angle) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionPerspAngle");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set current projection rendering style.
+    /// </summary>
+    /// <param name="style">Hide mode [WIREFRAME|SILHOUETTE|HIDDENSURFACE|TRANSPARENCYSURFACE|TONEHIDDENSURFACE|BLENDHIDDENSURFACE|TONEVIEW|RENDERVIEW|PHOTOVIEW]</param>
+    public static void CurProjectionRenderStyle(HideMode style)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionRenderStyle(style) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionRenderStyle");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set orthographic current rotation and roll angles wrt worldxy. 
+    /// </summary>
+    /// <param name="rotation">Angle above horizontal in degrees (90 degrees to 270 degrees are reversed)</param>
+    /// <param name="roll">Angle to rotate view around viewing axis in degrees</param>
+    public static void CurProjectionRotation(double rotation, double roll)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionRotation(rotation, roll) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionRotation");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set standard projection direction.
+    /// </summary>
+    /// <param name="dirn">Projection direction name [PROJDIRISOMETRIC|PROJDIRFRONT|PROJDIRREAR|PROJDIRLEFT|PROJDIRRIGHT|PROJDIRBOTTOM|PROJDIRTOP]</param>
+    public static void CurProjectionStandardDirection(ProjDirn dirn)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionStandardDirection(dirn) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionStandardDirection");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set projection type.
+    /// </summary>
+    /// <param name="projType">Projection type [ORTHOGRAPHIC|AXONOMETRIC|PERSPECTIVE]</param>
+    public static void CurProjectionType(Proj projType)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionType(projType) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionType");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Set current orthographic v axes to parallel submitted XY axes when creating 
+    /// one of the standard projections.
+    /// </summary>
+    public static void CurProjectionViewAxesXY()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionViewAxesXY() == 0)
+      {
+        ApiErrorException("Cad.CurProjectionViewAxesXY");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Update the current projection view box.
+    /// </summary>
+    /// <param name="lo">Lower 3D view limits</param>
+    /// <param name="hi">Upper 3D view limits</param>
+    /// <param name="limit">Containment constraint [ENTIRE|MINIMISE|VIEW|MAXIMISE|DRAWING]</param>
+    public static void CurProjectionViewBox(Cad.Vector lo, Cad.Vector hi, ViewFix limit)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionViewBox(ref lo, ref hi, limit) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionViewBox");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Update the current projection orthographic 3D view boundary.
+    /// </summary>
+    /// <param name="xlo">Minimum x extent of the view</param>
+    /// <param name="ylo">Minimum y extent of the view</param>
+    /// <param name="xhi">Maximum x extent of the view</param>
+    /// <param name="yhi">Maximum y extent of the view</param>
+    public static void CurProjectionZoomExtent(double xlo, double ylo, double xhi, double yhi)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCurProjectionZoomExtent(xlo, ylo, xhi, yhi) == 0)
+      {
+        ApiErrorException("Cad.CurProjectionZoomExtent");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Cuts the selection set to the clipboard.
+    /// </summary>
+    public static void CutSelection()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCutSelection() == 0)
+      {
+        ApiErrorException("Cad.CutSelection");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// This action cuts the selection set to the clipboard but no OLE/DDE link
+    /// </summary>
+    public static void CutSelectionNoOLE()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadCutSelectionNoOLE() == 0)
+      {
+        ApiErrorException("Cad.CutSelectionNoOLE");
+      }
+    }
+    
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Deletes specified layer.
+    /// </summary>
+    /// <remarks>Operation is undoable.</remarks>
+    /// <param name="llink">Link id of the layer</param>
+    /// <param name="saveFlag">Type of save required for layer [INTOLAYER|TOSAVEFILE|NOSAVE]</param>
+    public static void DeleteLayer(int llink, Save saveFlag)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDeleteLayer(llink, saveFlag) == 0)
+      {
+        ApiErrorException("Cad.DeleteLayer");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Defines a new external database link. This link must then be used in order to access or manipulate an external database table.
+    /// </summary>
+    /// <param name="nameOfLink">Specifies name to be given to the database connection</param>
+    /// <param name="connection">[ODBC] driver={ODBC driver name};database={DSN name};uid={username};pwd={password};</param>
+    public static void DatabaseLink(string nameOfLink, string connection)
+    {
+      MCad.CadClearErrors();
+      // The connection string goes through unchanged, including any user name and password in it.
+      if (MCad.CadDatabaseLinkW(nameOfLink, connection) == 0)
+      {
+        ApiErrorException("Cad.DatabaseLink");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Deletes the specified alias definition from the document.
+    /// </summary>
+    /// <param name="aliasType">Type of alias [MATERIAL|LINESTYLE|SYMBOL]</param>
+    /// <param name="nameOfAlias">name of alias to remove</param>
+    public static void DeleteAliasDefinition(AliasName aliasType, string nameOfAlias)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDeleteAliasDefinitionW(aliasType, nameOfAlias) == 0)
+      {
+        ApiErrorException("Cad.DeleteAliasDefinition");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Deletes an existing external database link.
+    /// </summary>
+    /// <remarks>All external database tables connected to this database link are also deleted.</remarks>
+    /// <param name="nameOfLink">Specifies name to be given to the database connection</param>
+    public static void DeleteDatabaseLink(string nameOfLink)
+    {
+      MCad.CadClearErrors();
+      // Deleting the link also deletes every table connected to it, so this cannot be undone table
+      // by table.
+      if (MCad.CadDeleteDatabaseLinkW(nameOfLink) == 0)
+      {
+        ApiErrorException("Cad.DeleteDatabaseLink");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Deletes the specified object.
+    /// </summary>
+    /// <param name="llink">Link id of selected object layer</param>
+    /// <param name="olink">Link id of selected object</param>
+    public static void DeleteObject(int llink, int olink)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDeleteObject(llink, olink) == 0)
+      {
+        ApiErrorException("Cad.DeleteObject");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Deletes a model's specified phase and its reference, PHASES.NOTEX attribute and attribute entity.
+    /// </summary>
+    /// <param name="phaseNum">Positive integer identifying phase number to delete from model.</param>
+    /// <param name="saveFlag">Behaviour of model save after deleting phase [INTOLAYER|TOSAVEFILE|NOSAVE]</param>
+    public static void DeletePhase(int phaseNum, Save saveFlag)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDeletePhase(phaseNum, saveFlag) == 0)
+      {
+        ApiErrorException("Cad.DeletePhase");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Deletes specified a primitive within the specified object in the specified layer.
+    /// </summary>
+    /// <remarks>Operation is undoable.</remarks>
+    /// <param name="llink">Link id of selected object layer</param>
+    /// <param name="olink">Link id of selected object</param>
+    /// <param name="plink">Link id of selected primitive of object</param>
+    public static void DeletePrimitive(int llink, int olink, int plink)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDeletePrimitive(llink, olink, plink) == 0)
+      {
+        ApiErrorException("Cad.DeletePrimitive");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Deletes the items in the current selection set (All layers).
+    /// </summary>
+    public static void DeleteSelection()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDeleteSelection() == 0)
+      {
+        ApiErrorException( "Cad.DeleteSelection" );
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Deletes the specified named material, line or symbol style.
+    /// </summary>
+    /// <remarks>Operation is undoable.</remarks>
+    /// <param name="styleType">Style type [MATERIAL|LINESTYLE|SYMBOL]</param>
+    /// <param name="sName">Style name to remove</param>
+    public static void DeleteStyle(Style styleType, string sName)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDeleteStyleW(styleType, sName) == 0)
+      {
+        ApiErrorException( "Cad.DeleteStyle" );
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Delete a MicroStation name stored with this document.
+    /// </summary>
+    /// <param name="windowName">MicroStation name to delete from the model(such as a camera view)</param>
+    public static void DeleteWndName(string windowName)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDeleteWndNameW(windowName) == 0)
+      {
+        ApiErrorException("Cad.DeleteWndName");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Deselect all currently selected visible objects in all layers.
+    /// </summary>
+    public static void DeselectAll()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDeselectAll() == 0)
+      {
+        ApiErrorException( "Cad.DeselectAll" );
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Disowns the specified layer.
+    /// </summary>
+    /// <remarks>Operation is undoable.</remarks>
+    /// <param name="llink">Link id of the layer</param>
+    /// <param name="saveFlag">Type of save required for the set layers [INTOLAYER|TOSAVEFILE|NOSAVE]</param>
+    public static void DisownLayer(int llink, Save saveFlag)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDisownLayer(llink, saveFlag) == 0)
+      {
+        ApiErrorException( "Cad.DisownLayer" );
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Disown the set layers.
+    /// </summary>
+    /// <remarks>Operation is undoable.</remarks>
+    /// <param name="saveFlag">Type of save required for the set layers [INTOLAYER|TOSAVEFILE|NOSAVE]</param>
+    public static void DisownSetWndLayers(Save saveFlag)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDisownSetWndLayers(saveFlag) == 0)
+      {
+        ApiErrorException( "Cad.DisownSetWndLayers" );
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Return UID of the active 3D Layed Out model.
+    /// </summary>
+    /// <param name="docName">model name</param>
+    public static void DocActivate(out string docName)
+    {
+      // Starts at WIN_MAX_PATH and doubles as needed, so names longer than a classic Windows path
+      // are still read in full.
+      StringBuilder docName_sb = new StringBuilder(WIN_MAX_PATH);
+      bool ok;
+      do
+      {
+        ok = true;
+        // Errors are cleared on every pass so that a retry starts from a clean error state.
+        MCad.CadClearErrors();
+        if (MCad.CadDocActivateWF(docName_sb, docName_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.DocActivate");
+        }
+        // The native side fills at most Capacity characters including the terminator, so a result
+        // one short of the capacity may have been cut off; doubling and retrying, for example 260
+        // to 520, removes that doubt. A name that exactly fills the buffer also triggers one
+        // extra, harmless call.
+        if (docName_sb.Length >= docName_sb.Capacity - 1)
+        {
+          docName_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      // Read only after the loop, so the returned name comes from the last, large-enough call.
+      docName = docName_sb.ToString();
+    }
+
+    public static void DocActivatePrj()
+    {
+        MCad.CadClearErrors();
+        if (MCad.CadDocActivatePrj() == 0)
+        {
+            ApiErrorException("Cad.DocActivatePrj");
+        }
+    }
+
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Close the current open model.
+    /// </summary>
+    /// <param name="drgSave">Response to save dialogue when closing model.</param>
+    public static System.Windows.Forms.DialogResult DocClose(Save drgSave)
+    {
+      MCad.CadClearErrors();
+      // The native code is kept because it also carries which answer the save prompt received, not
+      // just whether the call succeeded.
+      int rc = MCad.CadDocClose(drgSave);
+      if (rc == 0)
+      {
+        ApiErrorException("Cad.DocClose");
+      }
+      // Reached only when rc is non-zero; FN.DialogResult turns the native code into a Windows
+      // Forms dialog result.
+      return Cad.FN.DialogResult(rc, "Cad.DocClose");
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Finds the 3D Layed Out model with the specified name or identification link.
+    /// </summary>
+    /// <param name="byName">If true, lookup by model name</param>
+    /// <param name="docNameOrID">model name or ID according to 'byName'</param>
+    public static void DocFind(bool byName, string docNameOrID)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDocFindW(byName, docNameOrID) == 0)
+      {
+        ApiErrorException("Cad.DocFind");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Returns the UIDs of the first 3D Layed Out model in the current model family being managed.
+    /// </summary>
+    /// <param name="docID">Unique ID</param>
+    /// <returns>true or false</returns>
+    public static bool DocFirst(out string docID)
+    {
+      // Starts at WIN_MAX_PATH characters; the ID buffer doubles until the result fits.
+      StringBuilder docID_sb = new StringBuilder(WIN_MAX_PATH);
+      int error;
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        error = MCad.CadDocFirstWF(docID_sb, docID_sb.Capacity);
+        // A zero result caused only by having no document open is not an error: the loop goes on
+        // and the method returns false, so callers can use DocFirst to test for an empty family.
+        if (error == 0 && MCad.CadErrorOccurred(AppErrorType.MGDS, AppError.RequiresDocument) == 0)
+        {
+          // Throws only if the native side recorded an error; a zero result with no error just
+          // means there is no first model, and the method returns false.
+          ApiErrorExceptionIfAny("Cad.DocFirst");
+        }
+        // The retry calls DocFirst again, which restarts the walk from the first model, so
+        // resizing does not skip any entries.
+        if (docID_sb.Length >= docID_sb.Capacity - 1)
+        {
+          docID_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      docID = docID_sb.ToString();
+      // The result reflects the last call made, the one whose output fit the buffer.
+      return (error != 0);
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Return unique ID of current open model.
+    /// </summary>
+    /// <param name="docID">model unique ID</param>
+    public static void DocGetCurID(out string docID)
+    {
+      // 128 characters to start; longer IDs are handled by doubling, for example 128 to 256.
+      StringBuilder docID_sb = new StringBuilder(128);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        if (MCad.CadDocGetCurIDWF(docID_sb, docID_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.DocGetCurID");
+        }
+        // A result of 127 characters in a 128 buffer may be truncated, so it is read again with
+        // double the room.
+        if (docID_sb.Length >= docID_sb.Capacity - 1)
+        {
+          docID_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      docID = docID_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Return name of current open model.
+    /// </summary>
+    /// <param name="docName">Model name</param>
+    public static void DocGetCurName(out string docName)
+    {
+      StringBuilder name_sb = new StringBuilder(WIN_MAX_PATH);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        if (MCad.CadDocGetCurNameWF(name_sb, name_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.DocGetCurName");
+        }
+        if (name_sb.Length >= name_sb.Capacity - 1)
+        {
+          name_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      docName = name_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Return unique ID of current open model.
+    /// </summary>
+    /// <param name="docID">Unique ID</param>
+    public static void DocGetID(out string docID)
+    {
+      // Same doubling pattern as DocGetCurID, starting from 128 characters.
+      StringBuilder docID_sb = new StringBuilder(128);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        if (MCad.CadDocGetIDWF(docID_sb, docID_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.DocGetID");
+        }
+        if (docID_sb.Length >= docID_sb.Capacity - 1)
+        {
+          docID_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      docID = docID_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Return name of current open model.
+    /// </summary>
+    /// <param name="docName">model name</param>
+    public static void DocGetName(out string docName)
+    {
+      StringBuilder name_sb = new StringBuilder(WIN_MAX_PATH);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        if (MCad.CadDocGetNameWF(name_sb, name_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.DocGetName");
+        }
+        if (name_sb.Length >= name_sb.Capacity - 1)
+        {
+          name_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      docName = name_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Get type of visualisation used when viewing the current document.
+    /// </summary>
+    /// <returns>View type</returns>
+    public static DocViewType DocGetViewType()
+    {
+      MCad.CadClearErrors();
+      int rc = MCad.CadDocGetViewType();
+      // Zero always means failure, so the cast below never produces a zero DocViewType.
+      if (rc == 0)
+      {
+        ApiErrorException("Cad.DocGetViewType");
+      }
+      // The raw native code is cast without a range check; values outside the enum come through
+      // unchanged.
+      return (DocViewType)rc;
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Returns the UIDs of the next 3D Layed Out model in the current model family being managed.
+    /// </summary>
+    /// <param name="docID">Unique ID</param>
+    /// <returns>true or false</returns>
+    public static bool DocNext(out string docID)
+    {
+      StringBuilder docID_sb = new StringBuilder(WIN_MAX_PATH);
+      int error;
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        error = MCad.CadDocNextWF(docID_sb, docID_sb.Capacity);
+        if (error == 0)
+        {
+          // A zero result with no recorded error marks the end of the walk, and false is returned;
+          // only a recorded error throws.
+          ApiErrorExceptionIfAny("Cad.DocNext");
+        }
+        // The retry calls DocNext again; whether this returns the same model or moves on depends
+        // on the native iterator.
+        if (docID_sb.Length >= docID_sb.Capacity - 1)
+        {
+          docID_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      docID = docID_sb.ToString();
+      return (error != 0);
+    }
+
+    public static void DocResynch()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDocResynch() == 0)
+      {
+        ApiErrorException("Cad.DocResynch");
+      }
+    }
+    
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Save the model.
+    /// </summary>
+    /// <returns>Result of the save</returns>
+    public static System.Windows.Forms.DialogResult DocSave()
+    {
+      MCad.CadClearErrors();
+      int rc = MCad.CadDocSave();
+      if (rc == 0)
+      {
+        ApiErrorException("Cad.DocSave");
+      }
+      // Reached only on a non-zero code, which FN.DialogResult maps to the save outcome.
+      return Cad.FN.DialogResult( rc, "Cad.DocSave" );
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Returns the ID of the first 2D view for the active document.
+    /// </summary>
+    /// <param name="viewID">2D View unique ID</param>
+    /// <returns>first view ID or not</returns>
+    public static bool DocViewFirst(out int viewID)
+    {
+      MCad.CadClearErrors();
+      // viewID is assigned by the native call even when it fails, so the out parameter is always
+      // set.
+      int error = MCad.CadDocViewFirst( out viewID );
+      if (error == 0)
+      {
+        // A zero result with no recorded error means there are no views; viewID is whatever the
+        // native side wrote in that case.
+        ApiErrorExceptionIfAny("Cad.DocViewFirst");
+      }
+      return (error != 0);
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Returns the ID of the next 2D view for the document (or 0 if it is the last one).
+    /// </summary>
+    /// <param name="viewID">2D View unique ID</param>
+    /// <returns>first view ID or not</returns>
+    public static bool DocViewNext(out int viewID)
+    {
+      MCad.CadClearErrors();
+      int error = MCad.CadDocViewNext( out viewID );
+      if (error == 0)
+      {
+        // Zero without a recorded error ends the view walk, and the method then returns false.
+        ApiErrorExceptionIfAny("Cad.DocViewNext");
+      }
+      return (error != 0);
+    }
+
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Moves the current selection set such that the position of the first 
+    /// point selected by user is coincident with the first point the user 
+    /// selects on the drag.
+    /// </summary>
+    /// <param name="toPos">to position on screen after move</param>
+    /// <param name="snap">issuing snap name string</param>
+    /// <param name="prompt">prompt for dragging</param>
+    /// <param name="snapType">snap to limit return point to for issuing snap</param>
+    /// <param name="fromPt">from position to move items from</param>
+    /// <param name="useSelection">use the existing selection set</param>
+    /// <param name="useFence">restrict drag to fenced area or not</param>
+    /// <param name="dragOptions">options for handling groups during this drag</param>
+    /// <returns>Snap type used</returns>
+    public static Snapped DragSelection( out Cad.Vector toPos, ref string snap, string prompt, Snap snapType, Cad.Vector fromPt, bool useSelection, DragFence useFence, string dragOptions )
+    {
+      // The builder starts out holding the caller's snap text, which goes in as input, with at
+      // least TINY_BUFSIZE of room; if snap is longer than that the capacity grows to fit it.
+      StringBuilder snap_sb = new StringBuilder( snap, TINY_BUFSIZE );
+      int snapped;
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        // Every pass of this loop calls the native drag again, so when the snap buffer turns out
+        // too small the user is taken through the drag a second time and the earlier result is
+        // discarded.
+        snapped = MCad.CadDragSelectionWF( out toPos, snap_sb, snap_sb.Capacity, prompt, snapType, ref fromPt, useSelection, useFence, dragOptions );
+        if ( snapped == 0 ) ApiErrorException( "Cad.DragSelection" );
+        // Same truncation test as the other string reads: a snap name within one character of the
+        // capacity is read again with double the buffer.
+        if ( snap_sb.Length >= snap_sb.Capacity -1)
+        {
+          snap_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while ( !ok );
+      snap = snap_sb.ToString();
+      return (Snapped)snapped;
+    }
+
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Zoom camera to try to show whole 3D model with margin zoom factor.
+    /// </summary>
+    public static void DrawExtent()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDrawExtent() == 0)
+      {
+        ApiErrorException("Cad.DrawExtent");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Return to the last drawn view.
+    /// </summary>
+    public static void DrawLastView()
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadDrawLastView() == 0)
+      {
+        ApiErrorException("Cad.DrawLastView");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Echoes string to workmanager keyin
+    /// </summary>
+    /// <param name="echoStr">The string to be sent</param>
+    public static void Echo(string echoStr)
+    {
+      MCad.CadClearErrors();
+      // The text is passed as a wide string through the W entry point.
+      if (MCad.CadEchoW(echoStr) == 0)
+      {
+        ApiErrorException("Cad.Echo");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Compose ellipse(arc) from three points that define its geometry.
+    /// </summary>
+    /// <param name="centre">centre of ellipse</param>
+    /// <param name="majorAxis">major Axis</param>
+    /// <param name="minorAxis">minor Axis</param>
+    public static void Ellipse( Cad.Vector centre, Cad.Vector majorAxis, Cad.Vector minorAxis )
+    {
+      MCad.CadClearErrors();
+      if ( MCad.CadEllipse( ref centre, ref majorAxis, ref minorAxis ) == 0 )
+      {
+        ApiErrorException( "Cad.Ellipse" );
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Enable a specified menu command.
+    /// </summary>
+    /// <param name="menuName">Menu command name to enable</param>
+    /// <param name="enable">Enable toggle</param>
+    public static void EnableMenuCommand(string menuName, bool enable)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadEnableMenuCommandW(menuName, enable) == 0)
+      {
+        ApiErrorException("Cad.EnableMenuCommand");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Exit the modeling application.
+    /// </summary>
+    /// <param name="drgSave">Response to save model when exiting application</param>
+    /// <param name="prefSave">Response to save user personal settings</param>
+    public static void Exit(Save drgSave, Save prefSave)
+    {
+      MCad.CadClearErrors();
+      // On success the host application exits, so no further calls from this wrapper can be made.
+      if (MCad.CadExit(drgSave, prefSave) == 0)
+      {
+        ApiErrorException("Cad.Exit");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Expands the current model into a multi-view layout.
+    /// </summary>
+    public static void ExpandView()
+    {
+      MCad.CadClearErrors();
+      // ExpandViewIsActive reports whether this layout now exists.
+      if (MCad.CadExpandView() == 0)
+      {
+        ApiErrorException("Cad.ExpandView");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Tells if a 2D layout is expanded from this 3D model
+    /// </summary>
+    public static bool ExpandViewIsActive()
+    {
+      MCad.CadClearErrors();
+      int rc = MCad.CadExpandViewIsActive();
+      // -1 is the failure value here because 0 is a valid answer meaning no layout is expanded.
+      if (rc == -1)
+      {
+        ApiErrorException("Cad.ExpandViewIsActive");
+      }
+      // Any non-negative, non-zero result counts as active.
+      return (rc != 0);
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Export current model view in specified 3D graphics exchange format.
+    /// </summary>
+    /// <param name="fileName">file name to export to</param>
+    /// <param name="formatOptions">Formatting options [LWO|STL|IGES|VRML]</param>
+    public static void ExportView(string fileName, string formatOptions)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadExportViewW(fileName, formatOptions) == 0)
+      {
+        ApiErrorException("Cad.ExportView");
+      }
+    }
+
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Export model to file.
+    /// </summary>
+    /// <param name="fileName">A valid filename</param>
+    /// <param name="formatOptions">formatting options</param>
+    /// <returns>export information</returns>
+    public static string Export(string fileName, string formatOptions)
+    {
+      MCad.CadClearErrors();
+      // Filled by a single call with no retry, so the returned information is limited to
+      // LONG_BUFSIZE characters.
+      StringBuilder result_sb = new StringBuilder(LONG_BUFSIZE);
+      if (CadExportWF(fileName, formatOptions, result_sb, result_sb.Capacity) == 0)
+      {
+        ApiErrorException("Cad.Export");
+      }
+      return result_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Copies all objects in all levels to the nominated position.
+    /// </summary>
+    /// <param name="filename">File containing the object to copy from</param>
+    /// <param name="llink">Link id of object layer</param>
+    /// <param name="olink">Link id of the object within the file</param>
+    public static void ExtCopyObject(string filename, int llink, int olink)
+    {
+      MCad.CadClearErrors();
+      // filename is passed as given; the native side resolves it and reports a missing file as an
+      // error.
+      if (MCad.CadExtCopyObjectW(filename, llink, olink) == 0)
+      {
+        ApiErrorException("Cad.ExtCopyObject");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Insert an external instance of an object with a given layer and
+    /// object name at the target point.
+    /// </summary>
+    /// <param name="filename">File containing the instance object to copy from</param>
+    /// <param name="lname">Name of the layer within the file</param>
+    /// <param name="llink">Link id of the layer within the file</param>
+    /// <param name="oname">Name of the object within the file</param>
+    /// <param name="olink">Link id of the object within the file</param>
+    public static void ExtInstanceObject(string filename, string lname, int llink, string oname, int olink)
+    {
+      MCad.CadClearErrors();
+      // Both the name and the link id are passed on; how the native side weighs one against the
+      // other is up to it.
+      if (MCad.CadExtInstanceObjectW(filename, lname, llink, oname, olink) == 0)
+      {
+        ApiErrorException("Cad.ExtInstanceObject");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Extrudes the current selection set: copying it along the vector toPos - fromPos 
+    /// </summary>
+    /// <param name="fromPos">point to extrude from</param>
+    /// <param name="toPos">point to extrude to</param>
+    public static void ExtrudeSel(Cad.Vector fromPos, Cad.Vector toPos)
+    {
+      MCad.CadClearErrors();
+      // The extrusion vector is toPos minus fromPos, so swapping the two arguments extrudes in the
+      // opposite direction.
+      if (MCad.CadExtrudeSel(ref fromPos, ref toPos) == 0)
+      {
+        ApiErrorException("Cad.ExtrudeSel");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Extrudes the current selection set: copying it along the 
+    /// vector <code>extruVec</code>; scaling by the horizontal distance from the 
+    /// <code>extruVec</code> to <code>scalePos</code>, scaling by <code>scaleVal</code>
+    /// </summary>
+    /// <param name="extruVec">transition extrusion vector</param>
+    /// <param name="scalePos">the reference point for calculation of scale factor</param>
+    /// <param name="scaleVal">the scaling factor</param>
+    /// <param name="copy">extrude a copy of the selected object</param>
+    public static void ExtrudeSelBy(Cad.Vector extruVec, Cad.Vector scalePos, double scaleVal, bool copy)
+    {
+      MCad.CadClearErrors();
+      // With copy false the selection itself is extruded rather than a copy of it.
+      if (MCad.CadExtrudeSelBy(ref extruVec, ref scalePos, scaleVal, copy) == 0)
+      {
+        ApiErrorException("Cad.ExtrudeSelBy");
+      }
+    }
+
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Extrudes the current selection set: copying it along the vector specified by the 
+    /// passed in user position. This function relies on the compose direction set by the
+    /// user having been set for selection set being extruded by this API
+    /// </summary>
+    /// <param name="alongVec">transition extrusion vector</param>
+    /// <param name="planePos">position on plane to extrude to</param>
+    /// <param name="planeNormal">normal of plane to extrude to</param>
+    /// <param name="copy">extrude a copy of the selected object</param>
+    public static void ExtrudeSelToPlane(Cad.Vector alongVec, Cad.Vector planePos, Cad.Vector planeNormal, bool copy)
+    {
+      MCad.CadClearErrors();
+      // Relies on the compose direction already set for the selection, so it has to be set before
+      // this is called.
+      if (MCad.CadExtrudeSelToPlane(ref alongVec, ref planePos, ref planeNormal, copy) == 0)
+      {
+        ApiErrorException("Cad.ExtrudeSelToPlane");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Insert an external instance of an object with a given layer and
+    /// object name at the target point.
+    /// </summary>
+    /// <param name="filename">File containing the instance object to copy from</param>
+    /// <param name="lname">Name of the layer within the file</param>
+    /// <param name="llink">Link id of the layer within the file</param>
+    /// <param name="oname">Name of the object within the file</param>
+    /// <param name="olink">Link id of the object within the file</param>
+    public static void ExtSplatInstance(string filename, string lname, int llink, string oname, int olink)
+    {
+      MCad.CadClearErrors();
+      // Same arguments as ExtInstanceObject, but this calls the splat entry point instead.
+      if (MCad.CadExtSplatInstanceW(filename, lname, llink, oname, olink) == 0)
+      {
+        ApiErrorException("Cad.ExtSplatInstance");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Copies all objects in the specified layer to the nominated position.
+    /// </summary>
+    /// <param name="filename">File containing the layer to copy from</param>
+    /// <param name="llink">Link id of layer</param>
+    /// <param name="olink">Link id of the layer to be splatted from the layer</param>
+    public static void ExtSplatObject(string filename, int llink, int olink)
+    {
+      MCad.CadClearErrors();
+      if (MCad.CadExtSplatObjectW(filename, llink, olink) == 0)
+      {
+        ApiErrorException("Cad.ExtSplatObject");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Transforms an external instance of an object with the given layer and
+    /// object name to the given transform.
+    /// </summary>
+    /// <param name="filename">File containing the instance object to transform from</param>
+    /// <param name="lname">Name of the layer within the file</param>
+    /// <param name="llink">Link id of the layer within the file</param>
+    /// <param name="oname">Name of the object within the file</param>
+    /// <param name="olink">Link id of the object within the file</param>
+    /// <param name="axes">axes of placement</param>
+    public static void ExtTransformInstance(string filename, string lname, int llink, string oname, int olink, ref Cad.Axes axes)
+    {
+      MCad.CadClearErrors();
+      // axes is passed by ref from the caller, so any change the native side makes reaches the
+      // caller's value.
+      if (MCad.CadExtTransformInstanceW(filename, lname, llink, oname, olink, ref axes) == 0)
+      {
+        ApiErrorException("Cad.ExtTransformInstance");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Transforms an external object in all layers to the given transform.
+    /// </summary>
+    /// <param name="filename">File containing the object to transform from</param>
+    /// <param name="llink">Link id of object</param>
+    /// <param name="olink">Link id object within the file</param>
+    /// <param name="axes">axes of placement</param>
+    public static void ExtTransformObject(string filename, int llink, int olink, ref Cad.Axes axes)
+    {
+      MCad.CadClearErrors();
+      // axes is passed by ref from the caller, so changes made by the native side are visible to
+      // the caller.
+      if (MCad.CadExtTransformObjectW(filename, llink, olink, ref axes) == 0)
+      {
+        ApiErrorException("Cad.ExtTransformObject");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Find the next internal closed loop for the current scanned face.
+    /// </summary>
+    /// <returns>true if another loop can be scanned, else false</returns>
+    public static bool FaceNextLoop()
+    {
+      MCad.CadClearErrors();
+      int rc = MCad.CadFaceNextLoop();
+      if (rc == 0)
+      {
+        // Zero with no recorded error means there are no more loops on this face; this is the
+        // normal way a loop walk ends.
+        ApiErrorExceptionIfAny("Cad.FaceNextLoop");
+      }
+      return (rc != 0);
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Scan the contour loop on the current clump searching for non tangential/zero
+    /// direction changes between successive primitives. 
+    /// </summary>
+    /// <returns>true if scan completes to loop conclusion, else false</returns>
+    public static bool FaceScanLoop()
+    {
+      MCad.CadClearErrors();
+      int rc = MCad.CadFaceScanLoop();
+      if (rc == 0)
+      {
+        // Zero without a recorded error means the scan did not reach the end of the loop; it is
+        // reported as false, not as an exception.
+        ApiErrorExceptionIfAny("Cad.FaceScanLoop");
+      }
+      return (rc != 0);
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Break the selection set into manipulatable fragments.
+    /// </summary>
+    public static void FragmentSel()
+    {
+      MCad.CadClearErrors();
+      // Works on the current selection set, so a selection is needed first.
+      if (MCad.CadFragmentSel() == 0)
+      {
+        ApiErrorException("Cad.FragmentSel");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Lets the user retrieve (with snapping if required but with no interruption) 
+    /// a screen set coordinate at the level currently set on the keyin window.
+    /// </summary>
+    /// <param name="argPos">Returned point position</param>
+    /// <param name="snap">Allowable snaps</param>
+    /// <param name="prompt">Prompt text for snap</param>
+    /// <param name="snapType">Type of snap to use</param>
+    /// <returns>Snap type used</returns>
+    public static Snapped GetArg( out Cad.Vector argPos, ref string snap, string prompt, Snap snapType )
+    {
+      // Starts from the caller's snap text with at least TINY_BUFSIZE of room; the same builder is
+      // passed again on a retry, after it has been enlarged.
+      StringBuilder snap_sb = new StringBuilder( snap, TINY_BUFSIZE );
+      int snapped;
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        // A retry after a full snap buffer repeats the whole pick, so the user is prompted once
+        // more and only the last pick's position and snap are returned.
+        snapped = MCad.CadGetArgWF( out argPos, snap_sb, snap_sb.Capacity, prompt, snapType );
+        if ( snapped == 0 ) ApiErrorException( "Cad.GetArg" );
+        if ( snap_sb.Length >= snap_sb.Capacity - 1 )
+        {
+          snap_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while ( !ok );
+      snap = snap_sb.ToString();
+      return (Snapped)snapped;
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Retrieves details of an existing alias definition.
+    /// </summary>
+    /// <param name="aliasType">Type of alias [MATERIAL|LINESTYLE|SYMBOL]</param>
+    /// <param name="nameOfAlias">Name alias to get details of</param>
+    /// <param name="path">path belonging to alias</param>
+    /// <param name="expandable">If true, the alias may be dynamically re-mapped and expanded</param>
+    public static void GetAliasDefinition(AliasName aliasType, string nameOfAlias, out string path, out bool expandable)
+    {
+      // Alias paths start with room for 1024 characters and double if the result fills it.
+      StringBuilder path_sb = new StringBuilder(1024);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        // expandable is reassigned on each pass, so the caller gets the value from the final call.
+        if (MCad.CadGetAliasDefinitionWF(aliasType, nameOfAlias, path_sb, path_sb.Capacity, out expandable) == 0)
+        {
+          ApiErrorException("Cad.GetAliasDefinition");
+        }
+        if (path_sb.Length >= path_sb.Capacity - 1)
+        {
+          path_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      path = path_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Lets the user retrieve a screen set coordinate.
+    /// </summary>
+    /// <param name="argPos">the returned point</param>
+    /// <param name="snap">allowable snaps</param>
+    /// <param name="allowSnaps">the allowed snaps string</param>
+    /// <param name="prompt">status prompt</param>
+    /// <param name="snapType">snap type</param>
+    /// <param name="options">item position coordinate frame; selectable identifiers</param>
+    /// <param name="sourceAxes">delta in item space</param>
+    /// <param name="destAxes">delta after transformation onto new host</param>
+    /// <param name="nItems">number of items</param>
+    /// <param name="itemArray">items to position</param>
+    public static unsafe Snapped GetArgDrag( out Cad.Vector argPos, out string snap, string allowSnaps, string prompt, Snap snapType,
+      string options, Cad.Axes sourceAxes, ref Cad.Axes destAxes, int nItems, Cad.PriTriple[] itemArray)
+    {
+      // Unlike DragSelection and GetArg, snap is output only here, so the builder starts empty.
+      StringBuilder snap_sb = new StringBuilder( TINY_BUFSIZE );
+      // Checked before pinning so the native side never reads past the end of the array; a longer
+      // array is fine, and only the first nItems entries are passed on.
+      if( itemArray.Length < nItems) ApiArraySizeError( "Cad.GetArgDrag", "itemArray" );
+      int rc;
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        // The array is pinned only while the native call runs, so the native side must not hold on
+        // to the pointer after it returns.
+        fixed ( Cad.PriTriple* itemArray_pStart = itemArray )
+        {
+          // Each retry repeats the whole interactive positioning, so a snap name that overflows
+          // the buffer makes the user position the items again.
+          rc = MCad.CadGetArgDragWF( out argPos, snap_sb, snap_sb.Capacity, allowSnaps, prompt, snapType, options, ref sourceAxes, ref destAxes, nItems, itemArray_pStart );
+        }
+        // Any zero result throws; there is no "nothing picked" case that is returned quietly.
+        if ( rc == 0 ) ApiErrorException( "Cad.GetArgDrag" );
+        if ( snap_sb.Length >= snap_sb.Capacity - 1 )
+        {
+          snap_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while ( !ok );
+      snap = snap_sb.ToString();
+      // The non-zero native code is returned as the Snapped value that was used.
+      return (Snapped)rc;
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Get the string value of a specified attribute from the current open model.
+    /// </summary>
+    /// <param name="mnemonic">String representing mnemonic of attribute to return</param>
+    /// <param name="attr">string value</param>
+    public static void GetAttVal(string mnemonic, out string attr)
+    {
+      // Room for 1024 characters to start; longer values cause doubling and a repeat call.
+      StringBuilder attr_sb = new StringBuilder(1024);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        // Unlike the overload that returns a string, this one throws even when the attribute is
+        // simply missing.
+        if (MCad.CadGetAttValWF(mnemonic, attr_sb, attr_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.GetAttVal");
+        }
+        if (attr_sb.Length >= attr_sb.Capacity - 1)
+        {
+          attr_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      attr = attr_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Get the string value of a specified attribute from the current open model.
+    /// </summary>
+    /// <param name="mnemonic">String representing mnemonic of attribute to return</param>
+    /// <returns>value or null</returns>
+    public static string GetAttVal(string mnemonic)
+    {
+      StringBuilder attr_sb = new StringBuilder(1024);
+      while (true)
+      {
+        MCad.CadClearErrors();
+        if (MCad.CadGetAttValWF(mnemonic, attr_sb, attr_sb.Capacity) == 0)
+        {
+          // A missing attribute is reported to the caller as null rather than as an exception; any
+          // other native failure still throws.
+          if (MCad.CadErrorOccurred(AppErrorType.MGDS, AppError.GetAttDataFail) != 0)
+          {
+            // Null here differs from an empty string, which means the attribute exists but its
+            // value is empty.
+            return null;
+          }
+          else
+          {
+            ApiErrorException("Cad.GetAttVal");
+          }
+        }
+        // A result filling all but one slot may have been cut off, so the capacity is doubled and
+        // the read repeated, for example 1024 becoming 2048.
+        if (attr_sb.Length >= attr_sb.Capacity - 1)
+        {
+          attr_sb.Capacity *= 2;
+        }
+        else
+        {
+          break;
+        }
+      }
+      return attr_sb.ToString();
+    }
+
+    #region Check Menu
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Get check menu state.
+    /// </summary>
+    /// <param name="check">whether checked or not</param>
+    /// <param name="menuName">Menu command name to query</param>
+    public static void GetCheckMenuCommand(out bool check, string menuName)
+    {
+      MCad.CadClearErrors();
+      // check is set by the native call; on failure the exception means the caller never reads it.
+      if (MCad.CadGetCheckMenuCommandW(out check, menuName) == 0)
+      {
+        ApiErrorException("Cad.GetCheckMenuCommand");
+      }
+    }
+    #endregion Check Menu
+
+    #region Clump
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Returns the faceNum and loopNum of the current clump primitive. A closed loop will
+    /// have the face number that its loop is on and a non cycled 
+    /// profile curve will be part of two faces, (one on each side of the curve)
+    /// </summary>
+    /// <param name="faceNum">Returned contour face number</param>
+    /// <param name="loopNum">Returned loop number (outer = 0; first void = 1 etc.)</param>
+    public static void GetClumpCurFace(out int faceNum, out int loopNum)
+    {
+      MCad.CadClearErrors();
+      // loopNum counts from 0 for the outer loop, then 1 for the first void, and so on.
+      if (MCad.CadGetClumpCurFace(out faceNum, out loopNum) == 0)
+      {
+        ApiErrorException("Cad.GetClumpCurFace");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets face material of current clump at a clump face.
+    /// </summary>
+    /// <param name="material">material specification</param>
+    public static void GetClumpFaceMaterial(out string material)
+    {
+      // 256 characters to start; longer material specifications are read again with double the
+      // buffer.
+      StringBuilder material_sb = new StringBuilder(256);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        if (MCad.CadGetClumpFaceMaterialWF(material_sb, material_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.GetClumpFaceMaterial");
+        }
+        if (material_sb.Length >= material_sb.Capacity - 1)
+        {
+          material_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      material = material_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets clump contour material of current clump
+    /// </summary>
+    /// <param name="material">material specification</param>
+    public static void GetClumpMaterial(out string material)
+    {
+      // Same 256-character starting buffer and doubling as GetClumpFaceMaterial.
+      StringBuilder material_sb = new StringBuilder(256);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        if (MCad.CadGetClumpMaterialWF(material_sb, material_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.GetClumpMaterial");
+        }
+        if (material_sb.Length >= material_sb.Capacity - 1)
+        {
+          material_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      material = material_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets number of points defining the profile of the current clump.
+    /// </summary>
+    /// <returns>Number of points on profile</returns>
+    public static int GetClumpNP()
+    {
+      MCad.CadClearErrors();
+      int rc = MCad.CadGetClumpNP();
+      // -1 signals failure because a profile with zero points is a valid answer.
+      if (rc == -1)
+      {
+        ApiErrorException("Cad.GetClumpNP");
+      }
+      return rc;
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Returns the number of faces defining the current clump.
+    /// </summary>
+    /// <returns>number of faces</returns>
+    public static int GetClumpNumFaces()
+    {
+      MCad.CadClearErrors();
+      int rc = MCad.CadGetClumpNumFaces();
+      // -1 signals failure because zero faces is a valid count.
+      if (rc == -1)
+      {
+        ApiErrorException("Cad.GetClumpNumFaces");
+      }
+      return rc;
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets a point defining current clump
+    /// </summary>
+    /// <param name="i">point number whose coords are to be returned</param>
+    /// <param name="pos">returned point coords</param>
+    public static void GetClumpPt(int i, out Cad.Vector pos)
+    {
+      MCad.CadClearErrors();
+      // The point index range is checked by the native side, which fails on an index it does not
+      // accept.
+      if (MCad.CadGetClumpPt(i, out pos) == 0)
+      {
+        ApiErrorException("Cad.GetClumpPt");
+      }
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets all points defining current clump.
+    /// </summary>
+    /// <param name="nPoints">number of points</param>
+    /// <param name="pointArray">point array</param>
+    public static unsafe void GetClumpPts(int nPoints, Cad.Vector[] pointArray)
+    {
+      // Runs before the error state is cleared, so an undersized array is reported without
+      // touching the native side; the array must hold at least nPoints entries.
+      if (pointArray.Length < nPoints) ApiArraySizeError("Cad.GetClumpPts", "pointArray");
+      MCad.CadClearErrors();
+      int rc;
+      // The array stays pinned only for the duration of the call, so the native side writes the
+      // points straight into the caller's array.
+      fixed (Cad.Vector* pointArray_pStart = pointArray)
+      {
+        rc = MCad.CadGetClumpPts(nPoints, pointArray_pStart);
+      }
+      if (rc == 0)
+      {
+        ApiErrorException("Cad.GetClumpPts");
+      }
+    }
+    #endregion Clump
+
+    #region Current
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets all information about the currently active instanced object.
+    /// </summary>
+    /// <param name="filename">File contanining the selected instance</param>
+    /// <param name="lname">Layer name of the instance selected</param>
+    /// <param name="llink">Layer link id of the instance selected</param>
+    /// <param name="oname">Object name of the instance selected</param>
+    /// <param name="olink">Layer object of the instance selected</param>
+    public static void GetCurInstance(out string filename, out string lname, out int llink, out string oname, out int olink)
+    {
+      // Three separate buffers, each sized for its own field: a path for the file name, 256
+      // characters for each of the names.
+      StringBuilder filename_sb = new StringBuilder(WIN_MAX_PATH);
+      StringBuilder lname_sb = new StringBuilder(256);
+      StringBuilder oname_sb = new StringBuilder(256);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        // llink and olink are reassigned on every pass, so the caller gets them from the same call
+        // as the three strings.
+        if (MCad.CadGetCurInstanceWF(filename_sb, filename_sb.Capacity, lname_sb, lname_sb.Capacity, out llink, oname_sb, oname_sb.Capacity, out olink) == 0)
+        {
+          ApiErrorException("Cad.GetCurInstance");
+        }
+        // Each buffer is checked on its own, and any one that is too small causes all three to be
+        // read again, so the values always come from a single call.
+        if (filename_sb.Length >= filename_sb.Capacity - 1)
+        {
+          filename_sb.Capacity *= 2;
+          ok = false;
+        }
+        if (lname_sb.Length >= lname_sb.Capacity - 1)
+        {
+          lname_sb.Capacity *= 2;
+          ok = false;
+        }
+        if (oname_sb.Length >= oname_sb.Capacity - 1)
+        {
+          oname_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      filename = filename_sb.ToString();
+      lname = lname_sb.ToString();
+      oname = oname_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets current layer level assembly type.
+    /// </summary>
+    /// <param name="asyType">current assembly layer type</param>
+    public static void GetCurLayType(out string asyType)
+    {
+      // 128 characters to start; doubled if the returned type fills the buffer.
+      StringBuilder asyType_sb = new StringBuilder(128);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        if (MCad.CadGetCurLayTypeWF(asyType_sb, asyType_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.GetCurLayType");
+        }
+        if (asyType_sb.Length >= asyType_sb.Capacity - 1)
+        {
+          asyType_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      asyType = asyType_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets the label (descriptive name) of the current layer.
+    /// </summary>
+    /// <param name="layLabel">Layer label</param>
+    public static void GetCurLayLabel(out string layLabel)
+    {
+      // 128 characters to start; doubled if the label fills the buffer.
+      StringBuilder viewLabel_sb = new StringBuilder(128);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        if (MCad.CadGetCurLayLabelWF(viewLabel_sb, viewLabel_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.GetCurLayLabel");
+        }
+        if (viewLabel_sb.Length >= viewLabel_sb.Capacity - 1)
+        {
+          viewLabel_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      layLabel = viewLabel_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets the current working layer link.
+    /// </summary>
+    /// <returns>Layer link</returns>
+    public static int GetCurLayLink()
+    {
+      MCad.CadClearErrors();
+      int rc = MCad.CadGetCurLayLink();
+      // -1 throws only when an error was recorded; otherwise -1 is passed back to the caller as
+      // the layer link.
+      if (rc == -1)
+      {
+        ApiErrorExceptionIfAny("Cad.GetCurLayLink");
+      }
+      return rc;
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Gets the current working layer name.
+    /// </summary>
+    /// <param name="layName">Layer name</param>
+    public static void GetCurLayName(out string layName)
+    {
+      // 256 characters to start; doubled if the layer name fills the buffer.
+      StringBuilder layName_sb = new StringBuilder(256);
+      bool ok;
+      do
+      {
+        ok = true;
+        MCad.CadClearErrors();
+        if (MCad.CadGetCurLayNameWF(layName_sb, layName_sb.Capacity) == 0)
+        {
+          ApiErrorException("Cad.GetCurLayName");
+        }
+        if (layName_sb.Length >= layName_sb.Capacity - 1)
+        {
+          layName_sb.Capacity *= 2;
+          ok = false;
+        }
+      } while (!ok);
+      layName = layName_sb.ToString();
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
+    /// Returns the current object's 3D extent.
+    /// </summary>
+    /// <param name="pt1">Object lower 3D extent</param>
+    /// <param name="pt2">Object upper 3D extent</param>
+    public static void GetCurObj3DExtent(out Cad.Vector pt1, out Cad.Vector pt2)
+    {
+      MCad.CadClearErrors();
+      // Both extent points are written by the native call; if it fails, the exception is raised
+      // before the caller can use them.
+      if (MCad.CadGetCurObj3DExtent(out pt1, out pt2) == 0)
+      {
+        ApiErrorException("Cad.GetCurObj3DExtent");
+      }
+    }
+    #endregion Current
+    #endregion Method wrappers
+  }
+}

@@ -1,0 +1,14 @@
+using System.Xml.Serialization;
+using Dravarel.MGDS.ImportExport;
+
+namespace Dravarel.MGDS.Export.PNG
+{
+	[XmlType(TypeName = "PNG.Options")]
+	public class Options : PublishBase.Options
+	{
+        public static Options Create(string xml)
+        {
+            return CreateImp<Options>(xml, PublishBase.Options.ExtraTypesStatic);
+        }
+	}
+}
