@@ -18,5 +18,9 @@ namespace Dravarel.MGDS
         /// Axes handedness unchanged.
         /// </summary>
         NoNormalization = 0,
+        /// <summary>
+        /// The program's name for Right.
+        /// </summary>
+        kRHand = Right,
     }
 }

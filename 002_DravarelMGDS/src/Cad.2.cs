@@ -1367,6 +1367,18 @@ namespace Dravarel.MGDS
     }
     //---------------------------------------------------------------------------
     /// <summary>
+    /// Lets the user pick a point or primitive, with no snap.
+    /// </summary>
+    /// <param name="argPos">Returned point position</param>
+    /// <param name="snap">Allowable snaps</param>
+    /// <param name="prompt">Prompt text for snap</param>
+    /// <returns>Snap type used</returns>
+    public static Snapped GetArg( out Cad.Vector argPos, ref string snap, string prompt )
+    {
+      return GetArg( out argPos, ref snap, prompt, Snap.Nothing );
+    }
+    //---------------------------------------------------------------------------
+    /// <summary>
     /// Retrieves details of an existing alias definition.
     /// </summary>
     /// <param name="aliasType">Type of alias [MATERIAL|LINESTYLE|SYMBOL]</param>

@@ -1002,6 +1002,20 @@ public struct Hit {
 /// <summary>
 /// Moves a Bspline curve knot and re-interpolates the Bspline chord.
 /// </summary>
+/// <summary>
+/// Selects the vertex VertexMove moves by its position rather than its index.
+/// </summary>
+public enum MoveType {
+	/// <summary>
+	/// The vertex nearest to the new position.
+	/// </summary>
+	e_Nearest = -1,
+	/// <summary>
+	/// The vertex farthest from the new position.
+	/// </summary>
+	e_Farthest = -2
+}
+
 	public static void VertexMove(int vertex, Vector pos, bool redraw) {
 		MCad.CadClearErrors();
 		if (MCad.CadVertexMove(vertex, ref pos, redraw) == MCad.FALSE) ApiErrorException("Cad.VertexMove");

@@ -920,6 +920,14 @@ namespace Dravarel.MGDS
             }
         }
 
+        /// <summary>
+        /// Sets the axes relative to the set axes.
+        /// </summary>
+        public static void SetAxes(ref Axes axes)
+        {
+            SetAxes(ref axes, AxesRelative.ToSetAxes);
+        }
+
 
         /// <summary>
         /// <para>

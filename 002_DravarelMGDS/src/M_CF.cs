@@ -608,4 +608,24 @@ internal class M_CF
   /// </summary>
   private M_CF() {}
 }//M_CF
+
+/// <summary>
+/// The native RECT layout, copied from a System.Drawing.Rectangle.
+/// </summary>
+[StructLayout( LayoutKind.Sequential )]
+internal struct RECT
+  {
+  public int left;
+  public int top;
+  public int right;
+  public int bottom;
+
+  public RECT( ref System.Drawing.Rectangle r )
+    {
+    left = r.Left;
+    top = r.Top;
+    right = r.Right;
+    bottom = r.Bottom;
+    }
+  }
 }//Dravarel.MGDS

@@ -1305,7 +1305,15 @@ namespace Dravarel.MGDS
         /// <summary>
         /// The obect is non-empty but not fully selected.
         /// </summary>
-        Partly=2
+        Partly=2,
+        /// <summary>
+        /// The program's name for No.
+        /// </summary>
+        Unselected = No,
+        /// <summary>
+        /// The program's name for No.
+        /// </summary>
+        NotSelected = No,
     }
 
     /// <summary>
@@ -2200,7 +2208,11 @@ namespace Dravarel.MGDS
         /// <summary>
         /// Leaves the file unsaved but retains their ownership.
         /// </summary>
-        DoNotDisown
+        DoNotDisown,
+        /// <summary>
+        /// The program's name for DoNotSave.
+        /// </summary>
+        No = DoNotSave,
     }
 
     /// <summary>
@@ -2253,7 +2265,23 @@ namespace Dravarel.MGDS
         /// <summary>
         /// Primitives necessary to fit the selection area to the outline of the polygon will be removed.
         /// </summary>
-        On
+        On,
+        /// <summary>
+        /// The program's name for In: entirely inside.
+        /// </summary>
+        ENTIRE = In,
+        /// <summary>
+        /// The program's name for Out.
+        /// </summary>
+        Outside = Out,
+        /// <summary>
+        /// The program's name for On: partly inside.
+        /// </summary>
+        e_Partial = On,
+        /// <summary>
+        /// The program's name for On, used with a two-point outline.
+        /// </summary>
+        ESCANPOLY = On,
     }
 
     /// <summary>
@@ -2325,7 +2353,27 @@ namespace Dravarel.MGDS
         /// <summary>
         /// Selection should be done at the primitive level.
         /// </summary>
-        Prim
+        Prim,
+        /// <summary>
+        /// The program's name for Obj.
+        /// </summary>
+        Object = Obj,
+        /// <summary>
+        /// The program's name for Obj.
+        /// </summary>
+        SELECTION_OBJECT = Obj,
+        /// <summary>
+        /// The program's name for Prim.
+        /// </summary>
+        Primitive = Prim,
+        /// <summary>
+        /// The program's name for Prim.
+        /// </summary>
+        SELECTION_PRIMITIVE = Prim,
+        /// <summary>
+        /// The program's name for Prim.
+        /// </summary>
+        e_Primitive = Prim,
     }
 
     /// <summary>
@@ -2393,7 +2441,23 @@ namespace Dravarel.MGDS
         /// <summary>
         /// Primitives necessary to fit the selection area to the outline of the polygon will be kept, the rest will be removed.
         /// </summary>
-        KeepOn
+        KeepOn,
+        /// <summary>
+        /// The program's name for SelOn: primitives crossing the outline.
+        /// </summary>
+        Lasso = SelOn,
+        /// <summary>
+        /// The program's name for SelOn, used with a two-point outline.
+        /// </summary>
+        InRegion = SelOn,
+        /// <summary>
+        /// The program's name for SelIn: the complete pass.
+        /// </summary>
+        cadSELP_COMP = SelIn,
+        /// <summary>
+        /// The program's name for SelOn: the incomplete pass.
+        /// </summary>
+        cadSELP_INCOMP = SelOn,
     }
 
     /// <summary>
@@ -2567,7 +2631,19 @@ namespace Dravarel.MGDS
         /// <summary>
         /// Snap to solid.
         /// </summary>
-        SESolid = Snap.SEClump + Snap.SEText
+        SESolid = Snap.SEClump + Snap.SEText,
+        /// <summary>
+        /// The program's name for Nothing.
+        /// </summary>
+        Free = Nothing,
+        /// <summary>
+        /// The program's name for SEVertex: end points.
+        /// </summary>
+        Entpt = SEVertex,
+        /// <summary>
+        /// The program's name for SEPrimitive: any primitive.
+        /// </summary>
+        SnapAny = SEPrimitive,
     }
 
     /// <summary>
@@ -2604,6 +2680,266 @@ namespace Dravarel.MGDS
         /// Always put the hit point on the negative side of the primitive.
         /// </summary>
         Down
+    }
+
+    /// <summary>
+    /// Specifies how a pick returned by GetArg ended. Zero is never returned; it marks a failed call.
+    /// </summary>
+    [Serializable]
+    public enum Snapped
+    {
+        /// <summary>
+        /// A point was picked; the nearest primitive is made current.
+        /// </summary>
+        Point = 1,
+        /// <summary>
+        /// The Backspace key ended the pick.
+        /// </summary>
+        Backspace = 2,
+        /// <summary>
+        /// The Return key ended the pick.
+        /// </summary>
+        Return = 3,
+        /// <summary>
+        /// A double-click ended the pick.
+        /// </summary>
+        DoubleClick = 4,
+        /// <summary>
+        /// A point was picked (another name for Point).
+        /// </summary>
+        Yes = Point,
+        /// <summary>
+        /// A point was snapped (another name for Point).
+        /// </summary>
+        pointSnapped = Point,
+        /// <summary>
+        /// An object was picked (another name for Point).
+        /// </summary>
+        Obj = Point,
+        /// <summary>
+        /// The pick was made (another name for Point).
+        /// </summary>
+        Done = Point,
+        /// <summary>
+        /// The pick was cancelled; it ends as Return does.
+        /// </summary>
+        Cancel = Return
+    }
+
+    /// <summary>
+    /// Specifies which layers are removed when masking layers for slicing.
+    /// </summary>
+    [Serializable]
+    public enum Snip
+    {
+        /// <summary>
+        /// Remove nothing.
+        /// </summary>
+        DelNone = 0,
+        /// <summary>
+        /// Remove those above the plane.
+        /// </summary>
+        DelAbove = 1,
+        /// <summary>
+        /// Remove those below the plane.
+        /// </summary>
+        DelBelow = 2,
+        /// <summary>
+        /// Remove both above and below the plane.
+        /// </summary>
+        DelBetween = 3
+    }
+
+    /// <summary>
+    /// Specifies the kind of file a new session is started with.
+    /// </summary>
+    [Serializable]
+    public enum StartFileType
+    {
+        /// <summary>
+        /// Start with a text (command) file.
+        /// </summary>
+        TextFile = 1
+    }
+
+    /// <summary>
+    /// Specifies a style type.
+    /// </summary>
+    [Serializable]
+    public enum Style
+    {
+        /// <summary>
+        /// A material style.
+        /// </summary>
+        Material = 0,
+        /// <summary>
+        /// A line style.
+        /// </summary>
+        Linestyle = 1,
+        /// <summary>
+        /// A symbol style.
+        /// </summary>
+        Symbol = 2
+    }
+
+    /// <summary>
+    /// Specifies the system the application runs on.
+    /// </summary>
+    [Serializable]
+    public enum Sys
+    {
+        /// <summary>
+        /// The system type is not known.
+        /// </summary>
+        Unknown = 0,
+        /// <summary>
+        /// Windows.
+        /// </summary>
+        Windows = 1,
+        /// <summary>
+        /// VMS.
+        /// </summary>
+        VMS = 2
+    }
+
+    /// <summary>
+    /// Specifies the type of a toolbar control.
+    /// </summary>
+    [Serializable]
+    public enum TBar
+    {
+        /// <summary>
+        /// A control.
+        /// </summary>
+        Control = 0,
+        /// <summary>
+        /// A status message.
+        /// </summary>
+        StatusMessage = 1,
+        /// <summary>
+        /// A progress bar.
+        /// </summary>
+        ProgressBar = 2
+    }
+
+    /// <summary>
+    /// Specifies the type of a toolbar button.
+    /// </summary>
+    [Serializable]
+    public enum TBarButton
+    {
+        /// <summary>
+        /// A bitmap button.
+        /// </summary>
+        Bitmap = 0,
+        /// <summary>
+        /// A toggle button.
+        /// </summary>
+        Toggle = 1,
+        /// <summary>
+        /// A checkbox button.
+        /// </summary>
+        Checkbox = 2,
+        /// <summary>
+        /// A radio button.
+        /// </summary>
+        Radio = 3
+    }
+
+    /// <summary>
+    /// Specifies the orientation of the View Controls.
+    /// </summary>
+    [Serializable]
+    public enum ViewControlOrient
+    {
+        /// <summary>
+        /// Horizontal.
+        /// </summary>
+        Horizontal = 0,
+        /// <summary>
+        /// Vertical.
+        /// </summary>
+        Vertical = 1
+    }
+
+    /// <summary>
+    /// Specifies the containment constraint of a projection view box.
+    /// </summary>
+    [Serializable]
+    public enum ViewFix
+    {
+        /// <summary>
+        /// Contain the entire box.
+        /// </summary>
+        Entire = 0,
+        /// <summary>
+        /// Minimise the view.
+        /// </summary>
+        Minimise = 1,
+        /// <summary>
+        /// Keep the view.
+        /// </summary>
+        View = 2,
+        /// <summary>
+        /// Maximise the view.
+        /// </summary>
+        Maximise = 3,
+        /// <summary>
+        /// Contain the drawing.
+        /// </summary>
+        Drawing = 4
+    }
+
+    /// <summary>
+    /// Specifies the changes in effect when the view is nudged.
+    /// </summary>
+    [Serializable]
+    public enum ViewNudge
+    {
+        /// <summary>
+        /// Change all (the default).
+        /// </summary>
+        ChangeAll = 0,
+        /// <summary>
+        /// Nudge all (mgs 5.1 and older).
+        /// </summary>
+        NudgeAll = 1
+    }
+
+    /// <summary>
+    /// Specifies the dimension mode of a window.
+    /// </summary>
+    [Serializable]
+    public enum WndDimension
+    {
+        /// <summary>
+        /// Two-dimensional.
+        /// </summary>
+        TwoD = 0,
+        /// <summary>
+        /// Three-dimensional.
+        /// </summary>
+        ThreeD = 1,
+        /// <summary>
+        /// Cycle through the window modes.
+        /// </summary>
+        System = 2
+    }
+
+    /// <summary>
+    /// Specifies the projection of a window.
+    /// </summary>
+    [Serializable]
+    public enum WndProjection
+    {
+        /// <summary>
+        /// Orthographic projection (look from point of view).
+        /// </summary>
+        Orthographic = 0,
+        /// <summary>
+        /// Camera mode.
+        /// </summary>
+        Camera = 1
     }
     #endregion  // Enumerations
 }

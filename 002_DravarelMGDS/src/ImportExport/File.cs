@@ -23,4 +23,12 @@ namespace Dravarel.MGDS.ImportExport
 
 		private string m_Filename;
 	}
+
+	/// <summary>
+	/// The type of a file named in the results; left unset, the enum's default.
+	/// </summary>
+	public enum FileType
+	{
+		Default
+	}
 }

@@ -26,4 +26,12 @@ namespace Dravarel.MGDS.Export.DWGPublish
             return CreateImp<Options>(xml, Dravarel.MGDS.Export.PublishBase.Options.ExtraTypesStatic);
         }
 	}
+
+	/// <summary>
+	/// The DWG release written.
+	/// </summary>
+	public enum Format
+	{
+		Release_2004
+	}
 }

@@ -411,4 +411,52 @@ namespace Dravarel.MGDS.Export.DXFDWG
 
         #endregion
     }
+
+    /// <summary>
+    /// The DXF or DWG release written.
+    /// </summary>
+    public enum Format
+    {
+        Release_2004
+    }
+
+    /// <summary>
+    /// What is done when an external reference file exists.
+    /// </summary>
+    public enum WhenXrefFileExists
+    {
+        Use
+    }
+
+    /// <summary>
+    /// The view exported.
+    /// </summary>
+    public enum WhichView
+    {
+        Current
+    }
+
+    /// <summary>
+    /// The units of paper space.
+    /// </summary>
+    public enum PaperSpaceUnits
+    {
+        ModelSpace
+    }
+
+    /// <summary>
+    /// The units of inserted blocks.
+    /// </summary>
+    public enum InsertionUnits
+    {
+        Millimetres
+    }
+
+    /// <summary>
+    /// How raster file paths are written.
+    /// </summary>
+    public enum RasterPaths
+    {
+        Absolute
+    }
 }

@@ -85,4 +85,44 @@ namespace Dravarel.MGDS.Export.PDF
             return CreateImp<Options>(xml, PublishBase.Options.ExtraTypesStatic);
         }
 	}
+
+	/// <summary>
+	/// The PDF version written.
+	/// </summary>
+	public enum Format
+	{
+		PDF_1_6
+	}
+
+	/// <summary>
+	/// Which PDF layers are made.
+	/// </summary>
+	public enum LayerCreation
+	{
+		All
+	}
+
+	/// <summary>
+	/// What printing the document allows.
+	/// </summary>
+	public enum PrintSecurity
+	{
+		Normal
+	}
+
+	/// <summary>
+	/// What changes the document allows.
+	/// </summary>
+	public enum ChangeSecurity
+	{
+		Any
+	}
+
+	/// <summary>
+	/// What copying of content the document allows.
+	/// </summary>
+	public enum ContentSecurity
+	{
+		Any
+	}
 }

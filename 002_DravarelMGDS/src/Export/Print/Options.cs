@@ -131,4 +131,28 @@ namespace Dravarel.MGDS.Export.Print
 		private ScalingMode m_ScalingMode;
 		private Orientation? m_Orientation;
 	}
+
+	/// <summary>
+	/// How colours are printed.
+	/// </summary>
+	public enum ColourMode
+	{
+		FromView
+	}
+
+	/// <summary>
+	/// How the drawing is scaled; left unset, the enum's default.
+	/// </summary>
+	public enum ScalingMode
+	{
+		Default
+	}
+
+	/// <summary>
+	/// The paper orientation.
+	/// </summary>
+	public enum Orientation
+	{
+		Default
+	}
 }

@@ -17,4 +17,12 @@ namespace Dravarel.MGDS.Export.Print
 
 		PrintAlignment m_PrintAlignment = PrintAlignment.CentreCentre;
 	}
+
+	/// <summary>
+	/// Where the drawing sits on the paper.
+	/// </summary>
+	public enum PrintAlignment
+	{
+		CentreCentre
+	}
 }

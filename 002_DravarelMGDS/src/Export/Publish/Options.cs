@@ -21,4 +21,12 @@ namespace Dravarel.MGDS.Export.Publish
         {
         }
 	}
+
+	/// <summary>
+	/// How faithfully line styles are written.
+	/// </summary>
+	public enum LinestyleFidelity
+	{
+		Appearance
+	}
 }

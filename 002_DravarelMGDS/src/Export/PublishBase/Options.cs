@@ -293,4 +293,20 @@ namespace Dravarel.MGDS.Export.PublishBase
 
         #endregion
     }
+
+    /// <summary>
+    /// Where pen colours come from.
+    /// </summary>
+    public enum PenColours
+    {
+        FromView
+    }
+
+    /// <summary>
+    /// How colours are written.
+    /// </summary>
+    public enum OutputColours
+    {
+        Colour
+    }
 }

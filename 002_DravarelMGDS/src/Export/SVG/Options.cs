@@ -26,4 +26,12 @@ namespace Dravarel.MGDS.Export.SVG
             return CreateImp<Options>(xml, Dravarel.MGDS.Export.PublishBase.Options.ExtraTypesStatic);
         }
 	}
+
+	/// <summary>
+	/// The SVG text encoding; left unset, the enum's default.
+	/// </summary>
+	public enum Encoding
+	{
+		Default
+	}
 }

@@ -36,4 +36,13 @@ namespace Dravarel.MGDS.Export.SingleUserFile
 		private PhotoOptions m_InternalPhotos = PhotoOptions.Copied;
 		private PhotoOptions m_ExternalPhotos;
 	}
+
+	/// <summary>
+	/// How photos are written.
+	/// </summary>
+	public enum PhotoOptions
+	{
+		Default,
+		Copied
+	}
 }

@@ -22,4 +22,12 @@ namespace Dravarel.MGDS.Export.XML
 
 		private Encoding m_Encoding;
 	}
+
+	/// <summary>
+	/// The XML text encoding; left unset, the enum's default.
+	/// </summary>
+	public enum Encoding
+	{
+		Default
+	}
 }

@@ -168,4 +168,12 @@ namespace Dravarel.MGDS.Import.DXFDWG
 		private string m_DimlstyleChain = "DIM";
 		private string m_XrefFallbackSearchPath = @".\";
 	}
+
+	/// <summary>
+	/// The units of the file read; left unset, the enum's default.
+	/// </summary>
+	public enum Units
+	{
+		Default
+	}
 }

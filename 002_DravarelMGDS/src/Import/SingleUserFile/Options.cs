@@ -45,4 +45,12 @@ namespace Dravarel.MGDS.Import.SingleUserFile
 		private string m_RasterFileFallbackPath;
 		private WhenMnemonicClash m_WhenMnemonicClash;
 	}
+
+	/// <summary>
+	/// What is done when a mnemonic clashes; left unset, the enum's default.
+	/// </summary>
+	public enum WhenMnemonicClash
+	{
+		Default
+	}
 }
