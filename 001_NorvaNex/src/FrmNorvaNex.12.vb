@@ -29,7 +29,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         For i As Integer = 0 To selpri.Length - 1
             selpri(i).MakeCurrent()
             ResetPrim()
-            If IsCurPriTypeLine() Then
+            If HECad.IsCurPriTypeLine() Then
                 ' Whenever processUndetFSColor is non-zero, every line passes this test and OrElse
                 ' skips reading the colour.
                 If processUndetFSColor <> 0 OrElse GetSetColour() = 6 Then
@@ -67,16 +67,16 @@ Partial Public NotInheritable Class FrmNorvaNex
                 ResetPrim()
                 Dim pricolor = GetSetColour()
 
-                Dim objname = GetCurObjName()
-                If IsCurPriTypeLine() Then
-                    Dim length = GetCurPriLen()
+                Dim objname = HECad.GetCurObjName()
+                If HECad.IsCurPriTypeLine() Then
+                    Dim length = HECad.GetCurPriLen()
                     If Strings.Left(objname, 2) <> "FS" Then
                         ' Objects whose name starts with "FS" are skipped. Colour 6 counts, or any
                         ' colour when processGetWindowColor is -1, and the length must be over 100
                         ' and at most 12000.
                         If ((pricolor = 6) Or (processGetWindowColor = -1)) And ((length <= 12000) And (length > 100)) Then
-                            Dim p1 = GetCurPriPt(1)
-                            Dim p2 = GetCurPriPt(2)
+                            Dim p1 = HECad.GetCurPriPt(1)
+                            Dim p2 = HECad.GetCurPriPt(2)
                             ' Vertical lines are skipped here because their slope would divide by
                             ' zero.
                             If p1.x <> p2.x Then
@@ -134,7 +134,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     CurPriLink(selprmlist(numpri - 1).plink)
                     ResetPrim()
                     Dim pricolor = GetSetColour()
-                    If IsCurPriTypeLine() Then
+                    If HECad.IsCurPriTypeLine() Then
                         If selprmlist(numpri - 1).vlink <> myvlink Then ' 自身以外で それが色６なら・・・
                             If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
                                 mode = mode Or JointMode.NoLongPieceUp
@@ -193,7 +193,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         For i As Integer = 0 To selpri.Length - 1
             selpri(i).MakeCurrent()
             ResetPrim()
-            If IsCurPriTypeLine() Then
+            If HECad.IsCurPriTypeLine() Then
                 If processUndetFSColor <> 0 OrElse GetSetColour() = 6 Then
                     mode = mode Or JointMode.NoAngleDown
                     Exit For
@@ -221,13 +221,13 @@ Partial Public NotInheritable Class FrmNorvaNex
                 CurPriLink(selprmlist(numpri - 1).plink)
                 ResetPrim()
                 Dim pricolor = GetSetColour()
-                Dim objname = GetCurObjName()
-                If IsCurPriTypeLine() Then
-                    Dim length = GetCurPriLen()
+                Dim objname = HECad.GetCurObjName()
+                If HECad.IsCurPriTypeLine() Then
+                    Dim length = HECad.GetCurPriLen()
                     If Strings.Left(objname, 2) <> "FS" Then
                         If ((pricolor = 6) Or (processGetWindowColor = -1)) And ((length <= 12000) And (length > 100)) Then
-                            Dim p1 = GetCurPriPt(1)
-                            Dim p2 = GetCurPriPt(2)
+                            Dim p1 = HECad.GetCurPriPt(1)
+                            Dim p2 = HECad.GetCurPriPt(2)
                             If p1.x <> p2.x Then
                                 Dim angle As Double = (p1.y - p2.y) / (p1.x - p2.x)
                                 If (mode And (JointMode.RightDirection)) <> 0 Then
@@ -277,7 +277,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     CurPriLink(selprmlist(numpri - 1).plink)
                     ResetPrim()
                     Dim pricolor = GetSetColour()
-                    If IsCurPriTypeLine() Then
+                    If HECad.IsCurPriTypeLine() Then
                         If selprmlist(numpri - 1).vlink <> myvlink Then ' 自身以外で それが色６なら・・・
                             If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
                                 mode = mode Or JointMode.NoLongPieceDown
@@ -315,7 +315,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     CurPriLink(selprmlist(numpri - 1).plink)
                     ResetPrim()
                     Dim pricolor = GetSetColour()
-                    If IsCurPriTypeLine() Then
+                    If HECad.IsCurPriTypeLine() Then
                         If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
                             mode = mode Or JointMode.NoPieceCenter
                             Exit Sub
@@ -369,7 +369,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     CurPriLink(selprmlist(numpri - 1).plink)
                     ResetPrim()
                     Dim pricolor = GetSetColour()
-                    If IsCurPriTypeLine() Then
+                    If HECad.IsCurPriTypeLine() Then
                         If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
                             mode = mode Or JointMode.NoLongPieceCenter
                             Exit Sub
@@ -404,8 +404,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                 CurPriLink(selprmlist(numpri - 1).plink)
                 ResetPrim()
                 Dim pricolor = GetSetColour()
-                If IsCurPriTypeLine() Then
-                    Dim length = GetCurPriLen()
+                If HECad.IsCurPriTypeLine() Then
+                    Dim length = HECad.GetCurPriLen()
                     ' Only lines from 50 to 300 long, inclusive, count.
                     If ((pricolor = 6) Or (processUndetFSColor = 0)) And ((length >= 50) And (length <= 300)) Then
                         mode = mode Or JointMode.NoNormalPieceUp
@@ -438,7 +438,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 CurPriLink(selprmlist(numpri - 1).plink)
                 ResetPrim()
                 Dim pricolor = GetSetColour()
-                If IsCurPriTypeLine() Then
+                If HECad.IsCurPriTypeLine() Then
                     ' Unlike the upper check, any line length qualifies here.
                     If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
                         mode = mode Or JointMode.NoNormalPieceDown

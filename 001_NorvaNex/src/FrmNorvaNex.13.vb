@@ -50,8 +50,8 @@ Partial Public NotInheritable Class FrmNorvaNex
             CurObjLink(selobjlist(i).vlink)
             llink = GetCurLayLink()
             vlink = GetCurObjLink()
-            shaft_no = GetCurLayName()
-            newObjName = GetCurObjName()
+            shaft_no = HECad.GetCurLayName()
+            newObjName = HECad.GetCurObjName()
 
             ' Strips a number suffix added by this routine, e.g. "FS:C:012" becomes "FS:C", so
             ' renumbered objects still group with new ones.
@@ -209,7 +209,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     vlink = plink Mod 65536
                     CurLayLink(llink)
                     CurObjLink(vlink)
-                    newObjName = GetCurObjName()
+                    newObjName = HECad.GetCurObjName()
                 End If
             Else
                 ' New group: the next number is used, the previous head receives its count, and
@@ -231,7 +231,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 vlink = plink Mod 65536
                 CurLayLink(llink)
                 CurObjLink(vlink)
-                newObjName = GetCurObjName()
+                newObjName = HECad.GetCurObjName()
 
                 ' A group opened by the last entry has one piece, so its count is written now.
                 If kobetuNum2 = 0 Then
@@ -274,7 +274,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     ' ヘッダースに番号マークする
                     '2012/3/21
                     '2012/6/6
-                    newObjName = GetCurObjName()
+                    newObjName = HECad.GetCurObjName()
                     If IsNumeric(Microsoft.VisualBasic.Right(newObjName, 3)) Then
                         newObjName = Microsoft.VisualBasic.Left(newObjName, Len(newObjName) - 4)
                     End If
@@ -296,7 +296,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 '現在の属性値から、次の数字を設定する　･･･全くない場合
                 LW_old = Str(num_check)
                 AttVal("RDAI", LW_old)
-                newObjName = GetCurObjName()
+                newObjName = HECad.GetCurObjName()
 
                 If IsNumeric(Microsoft.VisualBasic.Right(newObjName, 3)) Then
                     newObjName = Microsoft.VisualBasic.Left(newObjName, Len(newObjName) - 4)
@@ -308,8 +308,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                 End If
             End If
 
-            shaft_no = GetCurLayName()
-            newObjName = GetCurObjName()  'ヘッダースに,おかれた文字を含める　2012/3/5
+            shaft_no = HECad.GetCurLayName()
+            newObjName = HECad.GetCurObjName()  'ヘッダースに,おかれた文字を含める　2012/3/5
             ' Same "layer,...,llink,vlink" layout as ObjList, so SetCurrentObject and
             ' SelectAddSelList can read the links back.
             SelList.Items.Add(shaft_no & "," & newObjName & "/" & "合番" & Format(num_check, "000") & "/" & "個数" & Str(kobetuNum) & "," & Str(llink) & "," & Str(vlink))
@@ -361,14 +361,14 @@ Partial Public NotInheritable Class FrmNorvaNex
                     If IsNumeric(s1) Then
                         If Val(s1) <> kobetuNum Then
                             SelectAdd()
-                            viewlayname = GetCurLayName()
-                            newObjName = GetCurObjName()
+                            viewlayname = HECad.GetCurLayName()
+                            newObjName = HECad.GetCurObjName()
                             SelList.Items.Add(viewlayname & "," & newObjName & "," & Str(llink) & "," & Str(vlink))
                         End If
                     Else
                         SelectAdd()
-                        viewlayname = GetCurLayName()
-                        newObjName = GetCurObjName()
+                        viewlayname = HECad.GetCurLayName()
+                        newObjName = HECad.GetCurObjName()
                         SelList.Items.Add(viewlayname & "," & newObjName & "," & Str(llink) & "," & Str(vlink))
 
                     End If
@@ -399,7 +399,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         vlink = GetCurObjLink()
         gheight = 3.5  '配置テキストの大きさを考慮する
         gwidth = 3.5
-        Dim axesScale As Double = GetSetAxesScale()
+        Dim axesScale As Double = HECad.GetSetAxesScale()
 
         kaku(0) = mypos
         kaku(1) = mypos
@@ -450,7 +450,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             kaku(2).y = kaku(0).y + gheight * axesScale
 
             SetSelPoly(3, kaku)
-            SelectPoly(2)
+            Dravarel.MGDS.Cad.SelectPoly(2)
             If GetNumSelPrim() <= 1 Then
                 mypos = kaku(0)
                 Exit Do
@@ -629,27 +629,27 @@ ErrHandler:
         ' リストからすべてのオブジェクトを選択
         For kobetuNum As Integer = 0 To SelList.Items.Count - 1
             SetCurrentObject(CStr(SelList.Items.Item(kobetuNum)))
-            Dim currentObjname As String = GetCurObjName()
+            Dim currentObjname As String = HECad.GetCurObjName()
             ' Only objects with these name parts are coloured; others are skipped.
             If InStr(currentObjname, "FS:C:") > 0 Or InStr(currentObjname, "FS:K:") > 0 Or InStr(currentObjname, "FS:2CB:") > 0 Then
-                Dim AngleSetting As Vector = GetCurObjAxes()
+                Dim AngleSetting As Vector = HECad.GetCurObjAxes()
                 ' Angle x is zeroed before the hook is read, then set to 0 or π (Atan(1)*4) for
                 ' the chosen direction.
                 AngleSetting.x = 0
 
                 SetAxesAngle(AngleSetting)
 
-                Dim vAxes As Vector = GetCurObjHook()
+                Dim vAxes As Vector = HECad.GetCurObjHook()
                 AngleSetting.x = If(isRightOriented, 0, Math.Atan(1) * 4)
                 CurObjAxes(AngleSetting)
 
                 If PrimScan("E") Then
                     Do
-                        If IsCurPriTypeLine() Then
+                        If HECad.IsCurPriTypeLine() Then
                             Dim ratio As Double
 
                             GetCurPriPt(1, AngleSetting)
-                            ratio = GetCurPriLen()
+                            ratio = HECad.GetCurPriLen()
                             SelectAdd()
                             ' Lines shorter than processMinDBLength keep their colour. Longer ones
                             ' get 7 or 4 by whether point 1 lies above the hook and by direction.
@@ -700,8 +700,8 @@ ErrHandler:
         End If
         llink = GetCurLayLink()
         vlink = GetCurObjLink()
-        Dim viewLayerName = GetCurLayName()
-        Dim newObjName = GetCurObjName()
+        Dim viewLayerName = HECad.GetCurLayName()
+        Dim newObjName = HECad.GetCurObjName()
         GetAttVal(mnem, attval)
         SelList.Items.Add(viewLayerName & "," & newObjName & "/" & mnem & "=" & attval & "," & Str(llink) & "," & Str(vlink))
     End Sub

@@ -543,7 +543,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         ' W is the RDMN width less 10; Str puts a space before a positive number,
                         ' so 150 gives "/W 140".
                         process = "5(PL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(myx1) & "/P" & Str(myx2) & ")"
-                        ap.PL("5", itaatu, width - 10, myx1, myx2, 0)
+                        ap.PL("5", itaatu, width - 10, myx1, myx2, 0.0)
                     Else
                         process = "5(PL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(myx1) & "/P" & Str(myx2) & "/Z" & Str(pt.z) & ")"
                         ap.PL("5", itaatu, width - 10, myx1, myx2, pt.z)
@@ -551,7 +551,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 Else
                     If pt.z = 0 Then
                         process = "6(PL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(myx1) & "/P" & Str(myx2) & ")"
-                        ap.PL("6", itaatu, width - 10, myx1, myx2, 0)
+                        ap.PL("6", itaatu, width - 10, myx1, myx2, 0.0)
                     Else
                         process = "6(PL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(myx1) & "/P" & Str(myx2) & "/Z" & Str(pt.z) & ")"
                         ap.PL("6", itaatu, width - 10, myx1, myx2, pt.z)
@@ -562,7 +562,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             If x1 < x2 Then 'do 符号なし
                 If pt.z = 0 Then
                     process = "7(PL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(myx1) & "/P" & Str(myx2) & ")"
-                    ap.PL("7", itaatu, width - 10, myx1, myx2, 0)
+                    ap.PL("7", itaatu, width - 10, myx1, myx2, 0.0)
                 Else
                     process = "7(PL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(myx1) & "/P" & Str(myx2) & "/Z" & Str(pt.z) & ")"
                     ap.PL("7", itaatu, width - 10, myx1, myx2, pt.z)
@@ -570,7 +570,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             Else
                 If pt.z = 0 Then
                     process = "8(PL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(myx1) & "/P" & Str(myx2) & ")"
-                    ap.PL("8", itaatu, width - 10, myx1, myx2, 0)
+                    ap.PL("8", itaatu, width - 10, myx1, myx2, 0.0)
                 Else
                     process = "8(PL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(myx1) & "/P" & Str(myx2) & "/Z" & Str(pt.z) & ")"
                     ap.PL("8", itaatu, width - 10, myx1, myx2, pt.z)

@@ -54,12 +54,12 @@ Partial Public NotInheritable Class FrmNorvaNex
                 Objectno = Val(Trim(Mid(ky, ex + 1)))
                 CadMGDS.CurLayLink(LayNo)
                 CadMGDS.CurObjLink(Objectno)
-                CurAxes = GetCurObjAxes()
+                CurAxes = HECad.GetCurObjAxes()
                 ' Only objects whose axes are all zero are annotated. The first rotated one shows
                 ' the message and ends the whole run through Exit Do, leaving the remaining
                 ' entries undone.
                 If CurAxes.x = 0.0# And CurAxes.y = 0.0# And CurAxes.z = 0.0# Then
-                    OBJTNM = GetCurObjName()
+                    OBJTNM = HECad.GetCurObjName()
                     CadMGDS.GetAttVal("RDNU", LinF)  '本数
                     ' "C" in RDNU marks a multi-piece item. It is skipped with a message and the
                     ' loop goes on to the next entry. LinF is then reused for RDWD.
@@ -69,7 +69,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         CadMGDS.GetAttVal("RDHL", RinVal)  '高さ指定値
                         CadMGDS.ResetObject()
                         Dim ObjP As VECTOR
-                        ObjP = GetCurObjHook()
+                        ObjP = HECad.GetCurObjHook()
                         Dim L, R, T, B As Double
                         ' The output order is left, bottom, right, top.
                         CadMGDS.GetCurObjExtent(L, B, R, T)
@@ -79,7 +79,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         BOXWK.x = L - 200
                         BOXWK.y += 990
                         '寸法設定
-                        OBJTNM = GetCurObjName()
+                        OBJTNM = HECad.GetCurObjName()
                         CadMGDS.DeselectAll()
                         CadMGDS.SetJust("BL")
                         CadMGDS.SetCharStyle("ゴシック25")
@@ -282,7 +282,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                             CadMGDS.LineTo(BOXWK)
                         End If
                         '-------------------------------------------------------------------------------------- Y軸方向に回転する記号
-                        CurAxes = GetSetAxesAngle()
+                        CurAxes = HECad.GetSetAxesAngle()
                         Dim RRZ As Double = CurAxes.z
                         CurAxes.z = Math.Atan(1) * 2
                         CadMGDS.SetAxesAngle(CurAxes)
@@ -291,7 +291,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         Dim RotObjP As VECTOR
                         ' The hook is read again after the axes turn; the marks below are placed
                         ' from this value.
-                        RotObjP = GetCurObjHook()
+                        RotObjP = HECad.GetCurObjHook()
                         CadMGDS.DeselectAll()
                         CadMGDS.SetCharStyle("ゴシック18")
                         Dim KIKOST As Integer

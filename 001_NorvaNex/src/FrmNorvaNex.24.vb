@@ -122,18 +122,18 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                 ' Only FS: and GP: objects are collected, and other selected objects are
                 ' ignored.
-                If Left(bfobj, 3) = "FS:" Or Left(bfobj, 3) = "GP:" Then
+                If Strings.Left(bfobj, 3) = "FS:" Or Strings.Left(bfobj, 3) = "GP:" Then
                     Cad.GetAttVal("RDPA", rdpa)
                     Cad.GetAttVal("RDLG", rdld)
                     Cad.GetAttVal("RDMN", rdmn)
-                    If Left(bfobj, 6) = "FS:2CB" Or Left(bfobj, 6) = "FS:2CC" Then
+                    If Strings.Left(bfobj, 6) = "FS:2CB" Or Strings.Left(bfobj, 6) = "FS:2CC" Then
                         '普通C型鋼
                         Mid(rdmn, 1, 3) = "  C"
                         slice1 = InStr(rdmn, "x")
                         slice2 = InStr(slice1 + 1, rdmn, "x")
                         slice3 = InStr(slice2 + 1, rdmn, "x")
-                        rdmn1 = Left(rdmn, slice1)
-                        rdmn4 = Right(rdmn, Len(rdmn) - slice2 + 1)
+                        rdmn1 = Strings.Left(rdmn, slice1)
+                        rdmn4 = Strings.Right(rdmn, Len(rdmn) - slice2 + 1)
                         flhgt = Val(Mid(rdmn, slice1 + 1, slice2 - slice1 - 1))
 
                         ' Halves the figure between the first and second x using integer
@@ -150,14 +150,14 @@ Partial Public NotInheritable Class FrmNorvaNex
                         End If
                         rdmn = rdmn1 & Format(flhgt, "###") & hhh & rdmn4
                         rdmn = Trim(rdmn)
-                    ElseIf Left(bfobj, 6) = "FS:2CW" Then
+                    ElseIf Strings.Left(bfobj, 6) = "FS:2CW" Then
                         'ワイド
                         Mid(rdmn, 1, 3) = "  C"
                         slice1 = InStr(rdmn, "x")
                         slice2 = InStr(slice1 + 1, rdmn, "x")
                         slice3 = InStr(slice2 + 1, rdmn, "x")
-                        rdmn1 = Left(rdmn, slice1)
-                        rdmn4 = Right(rdmn, Len(rdmn) - slice2 + 1)
+                        rdmn1 = Strings.Left(rdmn, slice1)
+                        rdmn4 = Strings.Right(rdmn, Len(rdmn) - slice2 + 1)
                         flhgt = Val(Mid(rdmn, slice1 + 1, slice2 - slice1 - 1))
                         '少し長めのワイドが存在している為対応策作成。(10/10/04)
                         If flhgt = STRINGS_2CW_WIDE Then
@@ -215,10 +215,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                         End If
                         rdmn = rdmn1 & Format(flhgt, "###") & hhh & rdmn4
                         rdmn = Trim(rdmn)
-                    ElseIf Left(bfobj, 5) = "FS:2L" Or Left(bfobj, 5) = "GP:2L" Then
+                    ElseIf Strings.Left(bfobj, 5) = "FS:2L" Or Strings.Left(bfobj, 5) = "GP:2L" Then
                         ' A leading 2L becomes L, so the member groups under the name without
                         ' the 2.
-                        If Left(rdmn, 2) = "2L" Then Mid(rdmn, 1, 2) = " L"
+                        If Strings.Left(rdmn, 2) = "2L" Then Mid(rdmn, 1, 2) = " L"
                         rdmn = Trim(rdmn)
                     End If
 
@@ -251,7 +251,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                         End If
                     End If
-                    If Left(bfobj, 4) = "FS:2" Or Left(bfobj, 4) = "GP:2" Then
+                    If Strings.Left(bfobj, 4) = "FS:2" Or Strings.Left(bfobj, 4) = "GP:2" Then
 
                         ' A double member yields two entries with the same links, marked ｱ or
                         ' ｲ after the five-digit length. The marker decides whether RDST or
@@ -291,7 +291,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         rddn = llink * 65536 + vlink
                         Cad.AttVal("RDST", "-1")
                         tlhgt(j) = tlhgt(j) + rdlt
-                        If Left(bfobj, 4) = "FS:K" Then
+                        If Strings.Left(bfobj, 4) = "FS:K" Then
                             ' FS:K members count the shortfall to the next 2000 mm, so 2350
                             ' adds 1650.
                             notdsp(j) = notdsp(j) + (2000 - rdlt Mod 2000)
@@ -392,7 +392,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     ' average of 3500 gives 8000.
                     selmtlhght = tlhgt(j)
 
-                    If Left(objline, 4) = "FS:K" Then
+                    If Strings.Left(objline, 4) = "FS:K" Then
                         If selmtlhght < 1 Then
                             mtlhgt = 6000
                         ElseIf selmtlhght <= 2000 Then
@@ -506,7 +506,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 ' 1500 would leave -1000, so it is skipped.
                                 wrk_area = mtlhgt - (rstlnt + slenmt1)
                                 If wrk_area >= 0 Then
-                                    If Left(objline, 4) = "FS:K" Then
+                                    If Strings.Left(objline, 4) = "FS:K" Then
                                         If wrk_area >= tlhgt(j) \ 2 Then
                                             wrk_area = 0
                                         ElseIf mtlhgt >= rstlnt + slenmt1 + notdsp(j) Then
@@ -643,7 +643,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                         selmtlhght = tlhgt(j)
 
-                        If Left(objline, 4) = "FS:K" Then
+                        If Strings.Left(objline, 4) = "FS:K" Then
                             ' The second pass picks stock from the member's own length instead
                             ' of the group average.
                             Select Case slenmt
@@ -745,7 +745,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 If Val(rdst1) = -1 Then
                                     wrk_area = mtlhgt - (rstlnt + slenmt1)
                                     If wrk_area >= 0 Then
-                                        If Left(objline, 4) = "FS:K" Then
+                                        If Strings.Left(objline, 4) = "FS:K" Then
                                             ' As in the first pass, any candidate with wrk_area
                                             ' zero or more ends up taken. Here a fitting
                                             ' candidate always reaches one of the two branches
@@ -885,9 +885,9 @@ Partial Public NotInheritable Class FrmNorvaNex
                 str_def = SelList.Items(j)
                 slice1 = InStr(str_def, "/")
                 If String.IsNullOrEmpty(fsbnm) Then
-                    fsbnm = Left(str_def, slice1 - 1)
+                    fsbnm = Strings.Left(str_def, slice1 - 1)
                 Else
-                    If Left(str_def, slice1 - 1) <> fsbnm Then
+                    If Strings.Left(str_def, slice1 - 1) <> fsbnm Then
                         Jqprt.Print("    " & fsbnm)
                         TotalLnt = 0
                         For k = 1 To 12
@@ -903,7 +903,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         For k = 1 To 12
                             numb(k) = 0
                         Next
-                        fsbnm = Left(str_def, slice1 - 1)
+                        fsbnm = Strings.Left(str_def, slice1 - 1)
                     End If
                 End If
                 slice2 = InStr(slice1 + 1, str_def, ",")

@@ -80,7 +80,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             ' "C".
             tfln = $"{Tc0}{Tdan}{".fsp"}"
             ' 出力先ファイル追加
-            If Right$(workPath, 1) = "\" Then
+            If Strings.Right$(workPath, 1) = "\" Then
                 tfln = workPath & tfln
             Else
                 tfln = workPath & "\" & tfln
@@ -129,36 +129,36 @@ Partial Public NotInheritable Class FrmNorvaNex
                     GetAttVal("RDHN", Tc10)             ' 下地材フリー記号
                     GetAttVal("RDHW", Teditangle)       ' 斜め材の角度
                     ' データを出力
-                    Print(fp, Tc0 + vbCrLf)
-                    Print(fp, Tmeome + vbCrLf)
-                    Print(fp, Trare + vbCrLf)
-                    Print(fp, Tdan + vbCrLf)
-                    Print(fp, Tsch + vbCrLf)
-                    Print(fp, Tsung + vbCrLf)
-                    Print(fp, Tkeikan + vbCrLf)
-                    Print(fp, Tlen0 + vbCrLf)
-                    Print(fp, Ttype + vbCrLf)
-                    Print(fp, Tomote + vbCrLf)
-                    Print(fp, Ttc0 + vbCrLf)
-                    Print(fp, Ttlen0 + vbCrLf)
-                    Print(fp, Ttype0 + vbCrLf)
-                    Print(fp, Tsch0 + vbCrLf)
-                    Print(fp, Tsur + vbCrLf)
-                    Print(fp, Tsnr + vbCrLf)
-                    Print(fp, Tyoma + vbCrLf)
-                    Print(fp, Tpitch + vbCrLf)
-                    Print(fp, Trns + vbCrLf)
-                    Print(fp, Tomote0 + vbCrLf)
-                    Print(fp, Tsizen + vbCrLf)
-                    Print(fp, Tsizeu + vbCrLf)
-                    Print(fp, Tbn0 + vbCrLf)
-                    Print(fp, Tbn1 + vbCrLf)
-                    Print(fp, vObjName + vbCrLf)
-                    Print(fp, userName + vbCrLf)
-                    Print(fp, Tc10 + vbCrLf)
-                    Print(fp, Teditangle + vbCrLf)
-                    Print(fp, vbCrLf)
-                    Print(fp, vbCrLf)
+                    FileSystem.Print(fp, Tc0 + vbCrLf)
+                    FileSystem.Print(fp, Tmeome + vbCrLf)
+                    FileSystem.Print(fp, Trare + vbCrLf)
+                    FileSystem.Print(fp, Tdan + vbCrLf)
+                    FileSystem.Print(fp, Tsch + vbCrLf)
+                    FileSystem.Print(fp, Tsung + vbCrLf)
+                    FileSystem.Print(fp, Tkeikan + vbCrLf)
+                    FileSystem.Print(fp, Tlen0 + vbCrLf)
+                    FileSystem.Print(fp, Ttype + vbCrLf)
+                    FileSystem.Print(fp, Tomote + vbCrLf)
+                    FileSystem.Print(fp, Ttc0 + vbCrLf)
+                    FileSystem.Print(fp, Ttlen0 + vbCrLf)
+                    FileSystem.Print(fp, Ttype0 + vbCrLf)
+                    FileSystem.Print(fp, Tsch0 + vbCrLf)
+                    FileSystem.Print(fp, Tsur + vbCrLf)
+                    FileSystem.Print(fp, Tsnr + vbCrLf)
+                    FileSystem.Print(fp, Tyoma + vbCrLf)
+                    FileSystem.Print(fp, Tpitch + vbCrLf)
+                    FileSystem.Print(fp, Trns + vbCrLf)
+                    FileSystem.Print(fp, Tomote0 + vbCrLf)
+                    FileSystem.Print(fp, Tsizen + vbCrLf)
+                    FileSystem.Print(fp, Tsizeu + vbCrLf)
+                    FileSystem.Print(fp, Tbn0 + vbCrLf)
+                    FileSystem.Print(fp, Tbn1 + vbCrLf)
+                    FileSystem.Print(fp, vObjName + vbCrLf)
+                    FileSystem.Print(fp, userName + vbCrLf)
+                    FileSystem.Print(fp, Tc10 + vbCrLf)
+                    FileSystem.Print(fp, Teditangle + vbCrLf)
+                    FileSystem.Print(fp, vbCrLf)
+                    FileSystem.Print(fp, vbCrLf)
                 End If
             Next
         End Using

@@ -157,7 +157,7 @@ Partial Public Class FrmNorvaNex
                     Cad.CurLayLink(selprmlist(i).llink)
                     Cad.CurObjLink(selprmlist(i).vlink)
                     Cad.CurPriLink(selprmlist(i).plink)
-                    If IsCurPriTypeText() Then
+                    If HECad.IsCurPriTypeText() Then
                         ' The text of each text primitive is replaced by its own RDAI value before
                         ' it is added to the selection for copying.
                         Cad.GetAttVal("RDAI", zantai)  '合番取出し
@@ -215,7 +215,7 @@ Partial Public Class FrmNorvaNex
         Cad.GetAttVal("RDMN", s)
 
         Dim obsolete As Double
-        obsolete = GetCurPriLen()
+        obsolete = HECad.GetCurPriLen()
         AttValRduwRdsm(s, obsolete)
     End Sub
 
@@ -242,7 +242,7 @@ Partial Public Class FrmNorvaNex
 
         Cad.CurPriLink(1)
         Cad.GetAttVal("RDMN", s)
-        oldLineLen = GetCurPriLen()
+        oldLineLen = HECad.GetCurPriLen()
         uw = materials.GetUnitWeightOrDefault(s)
         s = ""
         totalWeight = 0.0#

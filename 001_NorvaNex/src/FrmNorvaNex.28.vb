@@ -61,7 +61,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     ' plus ":NLErr", and the remaining list items are not processed. If the
                     ' name has no "mm", only its first character is kept.
                     If Not MyProcessLine(lineLay, lineObj) Then
-                        Dim NaLayer As String = GetCurObjName()
+                        Dim NaLayer As String = HECad.GetCurObjName()
                         Dim NaLayerint As Integer = InStr(NaLayer, "mm")
                         NaLayer = Strings.Left(NaLayer, NaLayerint + 1)
                         Dravarel.MGDS.Cad.CurObjName(NaLayer + ":NLErr")
@@ -69,8 +69,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                         Exit Sub
                     End If
 
-                    Dim onePt As Dravarel.MGDS.Cad.Vector = GetCurObjHook()
-                    Dim Naiyoh2 As String = GetCurObjName()
+                    Dim onePt As Dravarel.MGDS.Cad.Vector = HECad.GetCurObjHook()
+                    Dim Naiyoh2 As String = HECad.GetCurObjName()
                     Sketch1 = ""
                     OKtmp = Naiyoh2 & "に合成するまぐさの胴縁は" & vbCrLf & vbCrLf
                     ' The y values from the extent are replaced below by values based on the
@@ -123,7 +123,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Dravarel.MGDS.Cad.SelectAdd()
                             ix1 = Dravarel.MGDS.Cad.GetCurLayLink()
                             ix2 = Dravarel.MGDS.Cad.GetCurObjLink()
-                            Dim scanName As String = GetCurObjName()
+                            Dim scanName As String = HECad.GetCurObjName()
                             ' The check is by name, so a strip sharing the main strip's name
                             ' is left out of the message, though its links can still go into
                             ' Sketch1.
@@ -268,7 +268,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     Dravarel.MGDS.Cad.CurObjLink(L2)
                     Call SetMyAngleAndScale()
                     If Not MyProcessLine(lineLay, lineObj) Then
-                        Rtmp = GetCurObjName()
+                        Rtmp = HECad.GetCurObjName()
 
                         t = InStr(Rtmp, "mm")
                         Rtmp = Strings.Left(Rtmp, t + 1)
@@ -283,13 +283,13 @@ Partial Public NotInheritable Class FrmNorvaNex
                         Exit Sub
                     End If
 
-                    Dim onePt As Dravarel.MGDS.Cad.Vector = GetCurObjHook()
-                    Rtmp = GetCurObjName()
+                    Dim onePt As Dravarel.MGDS.Cad.Vector = HECad.GetCurObjHook()
+                    Rtmp = HECad.GetCurObjName()
                     Dravarel.MGDS.Cad.CurPriLink(1)
                     ' This is the length of the main strip's first primitive. A candidate
                     ' whose first primitive is within processLengthErr of it counts as the
                     ' matching strip.
-                    Dim shutterWidth As Double = GetCurPriLen()
+                    Dim shutterWidth As Double = HECad.GetCurPriLen()
                     l11 = 0 : l22 = 0 : SumPLG = 0 : Rtmp2 = ""
                     OKtmp = Rtmp & "に合成するシャッターボックスの胴縁は" & vbCrLf & vbCrLf
 
@@ -348,13 +348,13 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Dravarel.MGDS.Cad.SelectAdd()
                             ix1 = Dravarel.MGDS.Cad.GetCurLayLink()
                             ix2 = Dravarel.MGDS.Cad.GetCurObjLink()
-                            Rtmp = GetCurObjName()
+                            Rtmp = HECad.GetCurObjName()
                             Dravarel.MGDS.Cad.GetAttVal("RDSN", PS1)
                             Dravarel.MGDS.Cad.GetAttVal("RDAI", PS2)
                             ' Only the object link is compared here, not the layer link.
                             If L2 <> ix2 Then
                                 Dravarel.MGDS.Cad.CurPriLink(1)
-                                If Math.Abs(GetCurPriLen() - shutterWidth) <= processLengthErr Then
+                                If Math.Abs(HECad.GetCurPriLen() - shutterWidth) <= processLengthErr Then
                                     l11 = ix1
                                     l22 = ix2
                                     ' A width match is prepended and marked with "*" in the
@@ -417,10 +417,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Dravarel.MGDS.Cad.SelectPrim()
                             If Dravarel.MGDS.Cad.PrimScan("E") Then
                                 Do
-                                    If IsCurPriLineNP(2) Then
+                                    If HECad.IsCurPriLineNP(2) Then
                                         Dravarel.MGDS.Cad.GetCurPriPt(1, p1s)
                                         Dravarel.MGDS.Cad.GetCurPriPt(2, p2s)
-                                        If GetCurPriLen() < processShutterTB Then
+                                        If HECad.GetCurPriLen() < processShutterTB Then
                                             If Math.Abs(p1s.y - pspacey1) < 15 Then
                                                 p1s.y = pspacey1
                                                 Dravarel.MGDS.Cad.VertexMove(0, p1s, False)
@@ -451,10 +451,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Dravarel.MGDS.Cad.CurObjLink(t2ei)
                             If Dravarel.MGDS.Cad.PrimScan("E") Then
                                 Do
-                                    If IsCurPriLineNP(2) Then
+                                    If HECad.IsCurPriLineNP(2) Then
                                         Dravarel.MGDS.Cad.GetCurPriPt(1, p1s)
                                         Dravarel.MGDS.Cad.GetCurPriPt(2, p2s)
-                                        lineLen = GetCurPriLen()
+                                        lineLen = HECad.GetCurPriLen()
                                         If p1s.y = p2s.y And lineLen < 100 Then
                                             If s1 AndAlso (Math.Abs(p1s.y - pspacey1) <= 40 And p1s.y <> pspacey1) Then
                                                 Dravarel.MGDS.Cad.SelectAdd()
@@ -507,10 +507,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                                     Dravarel.MGDS.Cad.SelectPrim()
                                     If Dravarel.MGDS.Cad.PrimScan("E") Then
                                         Do
-                                            If IsCurPriLineNP(2) Then
+                                            If HECad.IsCurPriLineNP(2) Then
                                                 Dravarel.MGDS.Cad.GetCurPriPt(1, p1s)
                                                 Dravarel.MGDS.Cad.GetCurPriPt(2, p2s)
-                                                If GetCurPriLen() <= processShutterTB Then
+                                                If HECad.GetCurPriLen() <= processShutterTB Then
                                                     If Math.Abs(p1s.y - pspacey1) < 15 Then
                                                         p1s.y = pspacey1
                                                         Dravarel.MGDS.Cad.VertexMove(0, p1s, False)
@@ -537,10 +537,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                                     Dravarel.MGDS.Cad.CurObjLink(t2ei)
                                     If Dravarel.MGDS.Cad.PrimScan("E") Then
                                         Do
-                                            If IsCurPriLineNP(2) Then
+                                            If HECad.IsCurPriLineNP(2) Then
                                                 Dravarel.MGDS.Cad.GetCurPriPt(1, p1s)
                                                 Dravarel.MGDS.Cad.GetCurPriPt(2, p2s)
-                                                lineLen = GetCurPriLen()
+                                                lineLen = HECad.GetCurPriLen()
                                                 If p1s.y = p2s.y And lineLen < 100 Then
                                                     If s1 AndAlso (Math.Abs(p1s.y - pspacey1) <= 40 And p1s.y <> pspacey1) Then
                                                         Dravarel.MGDS.Cad.SelectAdd()
@@ -560,7 +560,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 ' primitive's length after snapping, with two decimals, and
                                 ' RDNU is set to "C".
                                 Dravarel.MGDS.Cad.CurPriLink(1)
-                                PS3 = Format(GetCurPriLen, "####0.00")
+                                PS3 = Format(HECad.GetCurPriLen, "####0.00")
                                 Dravarel.MGDS.Cad.AttVal("RDLG", PS3)
                                 Dravarel.MGDS.Cad.AttVal("RDNU", "C")
                             Loop

@@ -71,7 +71,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     SetMyAngleAndScale()
 
                     If MyProcessLine(lineLayLink, lineObjLink) = False Then
-                        objname = GetCurObjName()
+                        objname = HECad.GetCurObjName()
                         Dim pp As Integer = InStr(objname, "mm")
                         objname = Microsoft.VisualBasic.Left(objname, pp + 1)
                         objname = objname & ":NLErr"
@@ -85,9 +85,9 @@ Partial Public NotInheritable Class FrmNorvaNex
                         Exit Sub
                     End If
 
-                    Dim h As Cad.Vector = GetCurObjHook()
+                    Dim h As Cad.Vector = HECad.GetCurObjHook()
 
-                    objname = GetCurObjName()
+                    objname = HECad.GetCurObjName()
                     Dim wlLayerLink As Integer = 0
                     Dim wlObjLink As Integer = 0
                     Dim wlLayerObjLink As String = ""
@@ -159,7 +159,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Cad.SelectAdd()
                             scanLayLink = Cad.GetCurLayLink()
                             scanObjLink = Cad.GetCurObjLink()
-                            objname = GetCurObjName()
+                            objname = HECad.GetCurObjName()
                             ' The scan also finds the main strip itself, which is left out here so
                             ' it is neither listed nor counted twice.
                             If vlink <> scanObjLink Then
@@ -169,7 +169,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 ' and its links are kept in wlLayerLink and wlObjLink, with the
                                 ' last such piece winning. Short pieces are appended. Every pair
                                 ' ends in a comma, e.g. "3,17,3,21,".
-                                If GetCurPriLen() > processMagusaRL Then
+                                If HECad.GetCurPriLen() > processMagusaRL Then
                                     wlLayerLink = scanLayLink
                                     wlObjLink = scanObjLink
                                     wlLayerObjLink = wlLayerLink & "," & wlObjLink & "," & wlLayerObjLink
@@ -244,10 +244,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Cad.SelectPrim()
                             If Cad.PrimScan("E") = True Then
                                 Do
-                                    If IsCurPriLineNP(2) = True Then
+                                    If HECad.IsCurPriLineNP(2) = True Then
                                         Cad.GetCurPriPt(1, v1)
                                         Cad.GetCurPriPt(2, v2)
-                                        If GetCurPriLen() < processMagusaRL Then
+                                        If HECad.GetCurPriLen() < processMagusaRL Then
 
                                             ' A short line end within 15 of a main strip end is
                                             ' moved exactly onto it. With an end at 2400, a point
@@ -287,10 +287,10 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                             If Cad.PrimScan("E") = True Then
                                 Do
-                                    If IsCurPriLineNP(2) = True Then
+                                    If HECad.IsCurPriLineNP(2) = True Then
                                         Cad.GetCurPriPt(1, v1)
                                         Cad.GetCurPriPt(2, v2)
-                                        Dim kugi As Double = GetCurPriLen()
+                                        Dim kugi As Double = HECad.GetCurPriLen()
                                         ' Horizontal lines shorter than 100 near a snapped end
                                         ' count as stray nail marks. With the end at 2400, a mark
                                         ' at 2370 is selected and deleted, while one exactly at
@@ -358,10 +358,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                                     Cad.SelectPrim()
                                     If Cad.PrimScan("E") = True Then
                                         Do
-                                            If IsCurPriLineNP(2) = True Then
+                                            If HECad.IsCurPriLineNP(2) = True Then
                                                 Cad.GetCurPriPt(1, v1)
                                                 Cad.GetCurPriPt(2, v2)
-                                                If GetCurPriLen() < processMagusaRL Then
+                                                If HECad.GetCurPriLen() < processMagusaRL Then
 
                                                     If Math.Abs(v1.y - maxximax) < 15 Then
                                                         v1.y = maxximax
@@ -393,10 +393,10 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                                     If Cad.PrimScan("E") = True Then
                                         Do
-                                            If IsCurPriLineNP(2) = True Then
+                                            If HECad.IsCurPriLineNP(2) = True Then
                                                 Cad.GetCurPriPt(1, v1)
                                                 Cad.GetCurPriPt(2, v2)
-                                                Dim kugi As Double = GetCurPriLen()
+                                                Dim kugi As Double = HECad.GetCurPriLen()
                                                 If v1.y = v2.y And kugi < 100 Then
                                                     If updatemaxbohden = True Then
                                                         If Math.Abs(v1.y - maxximax) <= 40 And v1.y <> maxximax Then
@@ -425,7 +425,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 ' after snapping, since moved ends change it; 1234.5 is stored as
                                 ' "1234.50".
                                 Cad.CurPriLink(1)
-                                objL = Format(GetCurPriLen(), "####0.00")
+                                objL = Format(HECad.GetCurPriLen(), "####0.00")
                                 Cad.AttVal("RDLG", objL)
                                 Cad.AttVal("RDNU", "C")
                             Loop
@@ -621,7 +621,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
             ' Rotation about z is set to 0 while the extent is read and zoomed, and restored
             ' afterwards.
-            Dim v1 As Cad.Vector = GetSetAxesAngle()
+            Dim v1 As Cad.Vector = HECad.GetSetAxesAngle()
             angle = v1.z
             v1.z = 0.0#
             Cad.SetAxesAngle(v1)
@@ -704,7 +704,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         angle.z = 0
         ' The scale is read before origin and angle are zeroed and written back afterwards, so
         ' only origin and rotation are reset.
-        Dim currentScale As Double = GetSetAxesScale()
+        Dim currentScale As Double = HECad.GetSetAxesScale()
         Cad.SetAxesOrg(angle)
         Cad.SetAxesAngle(angle)
         Cad.SetAxesScale(currentScale)
@@ -756,8 +756,8 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                         Cad.CurLayLink(llink)
                         Cad.CurObjLink(vlink)
-                        Layer = GetCurLayName()
-                        objname = GetCurObjName()
+                        Layer = HECad.GetCurLayName()
+                        objname = HECad.GetCurObjName()
                         ' Written in the comma layout the parsers here expect; Str puts a space
                         ' before non-negative numbers, which they Trim.
                         ObjList.Items.Add(Layer & "," & objname & "," & Str(llink) & "," & Str(vlink))

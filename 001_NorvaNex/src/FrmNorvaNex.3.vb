@@ -84,7 +84,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     ap.Wpl("9", itaatu, width - 10, wp, hp, v.z)
                 Else
                     process = "9(WPL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(wp) & "/P" & Str(hp) & ")"
-                    ap.Wpl("9", itaatu, width - 10, wp, hp, 0)
+                    ap.Wpl("9", itaatu, width - 10, wp, hp, 0.0)
                 End If
             Else '受け止めフック:右
                 If v.z <> 0 Then
@@ -92,7 +92,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     ap.Wpl("A", itaatu, width - 10, wp, hp, v.z)
                 Else
                     process = "A(WPL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(wp) & "/P" & Str(hp) & ")"
-                    ap.Wpl("A", itaatu, width - 10, wp, hp, 0)
+                    ap.Wpl("A", itaatu, width - 10, wp, hp, 0.0)
                 End If
             End If
             Exit Sub
@@ -333,10 +333,10 @@ Partial Public NotInheritable Class FrmNorvaNex
         Else
             If y1 > objHookY Then '受け止めフック:左
                 process = "9(WPL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(wp) & "/P" & Str(hp) & ")"
-                ap.Wpl("9", itaatu, width - 10, wp, hp, 0)
+                ap.Wpl("9", itaatu, width - 10, wp, hp, 0.0)
             Else '受け止めフック:右
                 process = "A(WPL" & Str(itaatu) & "/W" & Str(width - 10) & "/H" & Str(wp) & "/P" & Str(hp) & ")"
-                ap.Wpl("A", itaatu, width - 10, wp, hp, 0)
+                ap.Wpl("A", itaatu, width - 10, wp, hp, 0.0)
             End If
         End If
     End Sub

@@ -11,7 +11,6 @@ Partial Public Class FrmNorvaNex
 
     Partial Public Class OutputSketch
 
-        Private Const Cm As Double = 567
         Private Const C900p5 As Double = 1467.5
 
 
@@ -344,13 +343,13 @@ Partial Public Class FrmNorvaNex
             For Each style In allStyles
                 ' Each style's ToString text is appended after the TTCharstyle document type and
                 ' sent as its own definition.
-                SetXMLCharstyle(xmlDocType & style.ToString())
+                Cad.SetXMLCharstyle(xmlDocType & style.ToString())
             Next
         End Sub
 
         Private Shared Sub SetXmlLineStyle()
             ' A dotted pattern with gap and dash each of length 1 in drawing units.
-            SetXMLLinestyle(HECad.GetXmlDocType("Linestyle") + "<Linestyle Name='点線01'>" + vbCrLf + _
+            Cad.SetXMLLinestyle(HECad.GetXmlDocType("Linestyle") + "<Linestyle Name='点線01'>" + vbCrLf + _
                                   "<PatternStroke CoordinateSpace='Drawing' Phasing='Angle'>" + vbCrLf + _
                                   "<EndOfStart/>" + vbCrLf + _
                                   "<VariableGap Length='0.1E1'/>" + vbCrLf + _
@@ -375,7 +374,7 @@ Partial Public Class FrmNorvaNex
                 c = InStr(compo2no, ",")
                 Dim ptr = InStr(c + 1, compo2no, ",")
                 Do While c
-                    x = Val(Trim(Left(compo2no, c - 1)))
+                    x = Val(Trim(Strings.Left(compo2no, c - 1)))
                     y = Val(Trim(Mid(compo2no, c + 1, ptr - c - 1)))
                     CurLayLink(CInt(x))
                     CurObjLink(CInt(y))

@@ -208,7 +208,7 @@ Partial Public Class FrmNorvaNex
 
                 'polyselect
                 Call SetSelPoly(2, cutpt)
-                Call SelectPoly(SelectionPoly.InRegion)
+                Call Cad.SelectPoly(SelectionPoly.InRegion)
                 t = GetNumSelPrim()
                 If t > 0 Then
                     ' ReDim discards the previous contents, and the loop below reads indices t

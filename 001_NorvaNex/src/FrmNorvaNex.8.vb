@@ -58,7 +58,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         ' 右開きの場合、-1を乗じる
         Dim ner As Integer
         ' A missing "RDYD" attribute reads as "", so ner is 1. ner only affects the T32 case.
-        If GetAttributeOrDefault("RDYD", "") = "右" Then
+        If HECad.GetAttributeOrDefault("RDYD", "") = "右" Then
             ner = -1
         Else
             ner = 1
@@ -596,7 +596,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 rettemp.X += 20 * dirflag
                 LineTo(rettemp)
                 Dim fakeLineEx As String
-                fakeLineEx = GetCurObjName()
+                fakeLineEx = HECad.GetCurObjName()
                 Dim fakeLinePosition01 As Integer
                 Dim faleLinePosition02 As Integer
                 Dim fakeLinePosition03 As Integer

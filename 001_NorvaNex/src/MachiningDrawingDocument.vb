@@ -1,7 +1,7 @@
 Option Explicit On
 
 Imports System.Text.RegularExpressions
-Imports HECad
+Imports NorvaNex.HECad
 Imports HECad.DrawText
 Imports Dravarel.MGDS
 Imports Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6

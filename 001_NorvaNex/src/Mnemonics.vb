@@ -1,6 +1,6 @@
 Imports System.Collections.ObjectModel
 Imports Dravarel.MGDS
-Imports HECad
+Imports NorvaNex.HECad
 
 ''' <summary>
 ''' Holds the fixed set of numeric attributes and registers them in the open drawing. Each instance

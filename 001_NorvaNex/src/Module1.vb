@@ -12,6 +12,15 @@ Friend Module Module1
         End Set
     End Property
 
+    ''' <summary>
+    ''' Colour 0, set before the front-piece lines are drawn.
+    ''' </summary>
+    Public Const defCOLOR_0 As Integer = 0
+    ''' <summary>
+    ''' A pick of a free point, with no snap.
+    ''' </summary>
+    Public Const SnapPoint As Dravarel.MGDS.Snap = Dravarel.MGDS.Snap.Nothing
+
     Public processOldStreet As String = " "
     Public processDirection, processYoungDirection, processWebDirecton As String
     Public processLimitDate As String

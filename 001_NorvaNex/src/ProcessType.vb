@@ -17,6 +17,10 @@ Public Enum ProcessType
     T17
     T22 = 22
     T25 = 25
+    ''' <summary>
+    ''' The angle piece of FS:2CW:, FS:2MC: and FS:2KC: members; it is drawn as T25.
+    ''' </summary>
+    MC_CW_T25 = T25
     T31 = 31
     T32
     T33

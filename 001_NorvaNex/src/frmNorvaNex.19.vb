@@ -85,7 +85,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 				Dim athandle As String
 
 				conv.Start()
-				strFilePath = GetSetData() ' さぁ、ファイル名を呼び出すでぇ！へへへ。
+				strFilePath = HECad.GetSetData() ' さぁ、ファイル名を呼び出すでぇ！へへへ。
 
 				SelList.Items.Clear()
 
@@ -114,7 +114,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 					Call Cad.CurObjLink(selobjlist(ii).vlink) 'アクティブ・オブジェクトをセットする
 					Dim currentLayLink As Integer = Cad.GetCurLayLink
 					Dim currentObjLink As Integer = Cad.GetCurObjLink
-					Dim layname As String = GetCurLayName()
+					Dim layname As String = HECad.GetCurLayName()
 
 					Call Cad.GetAttVal("RDPA", strName)
 					Call Cad.GetAttVal("RDSL", strSelAttr)
