@@ -19,9 +19,13 @@ install_missing() {
 }
 
 start_printing() {
-  # A cups-pdf printer as the default: printed pages land as PDF files in ~/PDF.
+  # A cups-pdf printer as the default: printed pages land as PDF files in ~/PDF. The GSCall line
+  # gives each font subset a name of its own, so the Japanese text of the PDF stays extractable.
+  grep -q '^GSCall ' /etc/cups/cups-pdf.conf || cat >> /etc/cups/cups-pdf.conf <<'EOF2'
+GSCall %s -q -dCompatibilityLevel=%s -dNOPAUSE -dBATCH -dSAFER -sDEVICE=pdfwrite -sOutputFile="%s" -dAutoRotatePages=/PageByPage -dAutoFilterColorImages=false -dColorImageFilter=/FlateEncode -dPDFSETTINGS=/prepress -c '/cupsfixdict 8 dict def /definefont { cupsfixdict begin /cfF exch def /cfK exch def cfF /FontType known { cfF /FontType get 42 eq { cfF /FontName known { /cfA cfF /FontName get 64 string cvs def /cfB cfK 64 string cvs def /cfS cfA length cfB length add 1 add string def cfS 0 cfA putinterval cfS cfA length (-) putinterval cfS cfA length 1 add cfB putinterval cfF /FontName cfS cvn put } if } if } if cfK cfF end //definefont exec } bind def' -f %s
+EOF2
   pgrep -x cupsd >/dev/null || cupsd
-  for i in $(seq 1 20); do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
+  for i in $(seq 50); do lpstat -r 2>/dev/null | grep -q 'is running' && break; sleep 0.2; done
   if ! lpstat -d 2>/dev/null | grep -q ': PDF$'; then
     lpadmin -p PDF -v cups-pdf:/ -E -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
     lpadmin -d PDF
