@@ -315,52 +315,301 @@ Partial Public NotInheritable Class FrmNorvaNex
 
         <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Maintainability", "CA1506")>
         Private Sub Func(ByVal form As FrmNorvaNex)
-            ' Info to write if the file doesn't exist already
+            ' 1ページ目の加工図を描く白紙の図面を開く
             CadOperation.CadCreateBlankManFile()
 
-            Dim docid As String = ""
-            Cad.DocGetCurID(docid)
+            Dim docid2 As String = ""
+            Cad.DocGetCurID(docid2)
 
             '钢板信息
             SetPlatesInfo()
 
-            'member若干信息获得以及外框的制作
-            Dim rdwi As String = Nothing                    ' 部品W
-            Dim rdhi As String = Nothing                    ' 部品H
-            Dim rdpa As String = Nothing                    ' かすがい名称
-            Dim packing As String = Nothing                 ' まとめ用
+            ' ForEachSelListItems leaves in these what DrawPlateList takes, in the same order.
+            Dim constructionName As String = Nothing        ' 工事名
+            Dim thruName As String = Nothing                ' 通り名
+            Dim aiban As String = Nothing                   ' 合番
+            Dim dueDate As String = Nothing                 ' 納期
 
-            Dim ssize As Integer = 0                        ' スタッドボルトのサイズと本数
-            Dim wlen As Integer = 0                         ' レール長さ
-            Dim llink As Integer = 0                        ' レイヤリンク
-            Dim vlink As Integer = 0                        ' オブジェクトリンク
+            Dim kks As Integer = 0                          ' プレート記号を読む位置
+            Dim kkrad As Integer = 0
+            Dim holep As Integer = 0                        ' 孔ピッチ
+            Dim holeh As Integer = 0                        ' 端あき
 
-            Dim reh As Cad.Vector = Nothing            'レールの補正ベクターまたは数量
-            Dim value As String = Nothing                ' スタッドボルトの仕様
+            Dim cv As Cad.Vector = Nothing                  ' 作図位置
+            Dim options As String = Nothing                 ' 文字の配置
 
-            Dim w1 As Cad.Vector = Nothing        '設定画設の中
-            Dim w21 As Cad.Vector = Nothing
-            Dim w22 As Cad.Vector = Nothing
+            Dim inip As Cad.Vector = Nothing                ' ページの始点
+            Dim leftp As Cad.Vector = Nothing               ' ページ枠の左上
+            Dim rightp As Cad.Vector = Nothing              ' ページ枠の右下
 
-            Dim beamType As String = Nothing       ' B,E,D,H型 スケジュールライン
+            Dim itaatu As String = Nothing                  ' 板厚
 
-            Dim rdnu As String = Nothing       ' 部品NO. 部品番号を含んでいる
+            Dim holewide As String = Nothing                ' 孔径
 
-            Dim linenum As Integer = 0       ' グループ連番？
+            Dim pagecnt As Integer = 0                      ' 加工図のページ数
 
-            ForEachSelListItems(form, docid, rdwi, rdhi, rdpa, packing, ssize, wlen, llink, vlink, reh, value,
-                                w1, w21, w22, beamType, rdnu, linenum)
+            ForEachSelListItems(form, docid2, constructionName, thruName, aiban, dueDate, kks, kkrad, holep, holeh, cv, options,
+                                inip, leftp, rightp, itaatu, holewide, pagecnt)
 
-            DrawPlateList(docid, rdwi, rdhi, rdpa, packing, ssize, wlen, llink, vlink, reh, value,
-                                      w1, w21, w22, beamType, rdnu, linenum)
+            DrawPlateList(docid2, constructionName, thruName, aiban, dueDate, kks, kkrad, holep, holeh, cv, options,
+                                      inip, leftp, rightp, itaatu, holewide, pagecnt)
 
-            ' linenum only sizes the progress bar here; the page loop does not stop at it.
-            PrintMachiningDrawingDocuments(form, linenum)
+            ' pagecnt only sizes the progress bar here; the page loop does not stop at it.
+            PrintMachiningDrawingDocuments(form, pagecnt)
 
             ResetAngleAndScale()
 
         End Sub
 
+        ''' <summary>
+        ''' Draws each member of the selection list into a column of a page drawing (a blank
+        ''' document per page, the first one opened by Func): the page header, the member's
+        ''' header, its cross section, outline and processing marks, and the members composed
+        ''' onto it (CompoOutput). Plates met on the way are counted into the plate table. The
+        ''' ByRef parameters are left holding what DrawPlateList takes: the last member's names,
+        ''' plate thickness and hole size, the page frame and the page count. kks, kkrad, holep,
+        ''' holeh, cv, options and inip are working values there as here.
+        ''' </summary>
+        Private Sub ForEachSelListItems(ByVal form As FrmNorvaNex, ByRef docid2 As String,
+                                        ByRef constructionName As String, ByRef thruName As String,
+                                        ByRef aiban As String, ByRef dueDate As String,
+                                        ByRef kks As Integer, ByRef kkrad As Integer, ByRef holep As Integer, ByRef holeh As Integer,
+                                        ByRef cv As Cad.Vector, ByRef options As String, ByRef inip As Cad.Vector,
+                                        ByRef leftp As Cad.Vector, ByRef rightp As Cad.Vector,
+                                        ByRef itaatu As String, ByRef holewide As String,
+                                        ByRef pagecnt As Integer)
+            ' Only the page metrics and CurrentX/CurrentY are used; nothing is printed.
+            Dim prt As New Printer
+
+            ' ページ枠: 左上と右下
+            leftp = New Cad.Vector(prt.ScaleLeft, prt.ScaleTop + prt.ScaleHeight, 0)
+            rightp = New Cad.Vector(prt.ScaleLeft + prt.ScaleWidth, prt.ScaleTop, 0)
+
+            Dim yhi As Single                       ' ページ上端 (PrintHeader)
+            Dim ylo As Single = prt.ScaleTop        ' ページ下端
+            Dim linenum As Integer = 0              ' ページ内の列。0 で新しいページ
+            Dim lastpacking As String = ""
+            Dim lastmaterial As String = ""
+            Dim plop As Integer = 1
+
+            For i As Integer = 0 To form.SelList.Items.Count - 1
+                form.ProgressBar.Value = i
+                Application.DoEvents()
+                If form.loopfinish Then
+                    Exit For
+                End If
+
+                Dim myllink As Integer, myvlink As Integer
+                GetMyLLinkVLink(CStr(form.SelList.Items(i)), myllink, myvlink)
+
+                ' Attributes and geometry are read in the distributed drawing.
+                Cad.DocFind(False, myDocId)
+                Cad.DocResynch()
+                Cad.CurLayLink(myllink)
+                Cad.CurObjLink(myvlink)
+
+                Dim objname As String = HECad.GetCurObjName()
+                Dim number As String = HECad.GetAttributeOrDefault("RDNU")
+                Dim length As String = HECad.GetAttributeOrDefault("RDLG")
+                If Not IsValidNumberAndLength(number, length) Then
+                    Continue For
+                End If
+                constructionName = HECad.GetAttributeOrDefault("RCN4")
+                thruName = HECad.GetAttributeOrDefault("RDSN")
+                aiban = HECad.GetAttributeOrDefault("RDAI")
+                dueDate = HECad.GetAttributeOrDefault("RDLD")
+                Dim paint As String = HECad.GetAttributeOrDefault("RDPI")
+                Dim packing As String = HECad.GetAttributeOrDefault("RDPA")
+                Dim beamType As String = HECad.GetAttributeOrDefault("RDMN")
+                Dim processType As String = HECad.GetAttributeOrDefault("RDPT")
+                Dim arrowDirection As String = HECad.GetAttributeOrDefault("RDDR")
+                Dim direction As String = HECad.GetAttributeOrDefault("RDLC")
+                Dim compono As String = HECad.GetAttributeOrDefault("ROBJ")
+                Dim compo2no As String = HECad.GetAttributeOrDefault("R3DN")
+                Dim rdwi As String = HECad.GetAttributeOrDefault("RDWI")
+                Dim rdhi As String = HECad.GetAttributeOrDefault("RDHI")
+                itaatu = HECad.GetAttributeOrDefault("RDHT")
+                holewide = HECad.GetAttributeOrDefault("RDHW")
+                ' The web face list goes right of the member and the lip face list left; for 左 and
+                ' 下 they trade sides, as in CompoOutputLoop.
+                Dim webDirection As String = HECad.GetAttributeOrDefault("RDWD")
+                Dim rightList As String = HECad.GetAttributeOrDefault(If(webDirection = "左" Or webDirection = "下", "RDHL", "RDWL"))
+                Dim leftList As String = HECad.GetAttributeOrDefault(If(webDirection = "左" Or webDirection = "下", "RDWL", "RDHL"))
+
+                UpdateRdpr()
+
+                ' The hook and the smaller x of the first line's ends, in the member's own axes, as
+                ' CompoOutput reads them.
+                CadOperation.SetMyAngleAndScale()
+                Dim hook As Cad.Vector = HECad.GetCurObjHook()
+                Cad.SelectPrim()
+                Cad.CurPriLink(1)
+                Dim minX As Single = CSng(Math.Min(HECad.GetCurPriPt(1).x, HECad.GetCurPriPt(2).x))
+                Cad.SelectObject()
+
+                Cad.DocFind(False, docid2)
+                Cad.DocResynch()
+
+                ' 改ページ
+                If ShouldStartNewPage(packing, lastpacking, beamType, lastmaterial, linenum, prt, processType, rdwi, rdhi) Then
+                    linenum = 0
+                End If
+                If linenum = 0 Then
+                    If pagecnt > 0 Then
+                        CadOperation.CadCreateBlankManFile()
+                        Cad.DocGetCurID(docid2)
+                    End If
+                    pagecnt += 1
+                    SetXmlStyles()
+                    PrintHeader(yhi, constructionName, thruName, aiban, dueDate, paint, linenum, prt, cv, options, pagecnt, inip)
+                End If
+
+                ' The column, counted from the right, and the member's centre line.
+                Dim xlo As Single = GetXLo(linenum, prt)
+                Dim xhi As Single = GetXHi(xlo)
+                Dim xorg As Single = (xlo + xhi) / 2
+                ' The member goes below the cross sections (down to yhi - 1700) and the plate
+                ' figures CompoOutputLoop puts up to 850 above its top. Its hook, at the middle of
+                ' the member, lands on yw as in CompoOutputLoop, and the scale leaves 850 below.
+                Dim ytop As Single = yhi - 1700 - 850
+                Dim yw As Single = (ytop + ylo) / 2 - 850
+                Dim myscale As Single = (ytop - ylo - 3400) / CSng(Val(length))
+                Dim yend As Single = yw - myscale * (minX - CSng(hook.x))
+                ' List value 0 is at the minX end; the marks are drawn 850 below the point given.
+                Dim ybase As Single = yend + 850
+
+                ' 断面図
+                Dim flange As Double = MachiningDrawingDocument.DrawCrossSection(objname, xorg, yhi, beamType, direction, CharStyleName.Measurement)
+
+                ' 外形
+                Cad.DeselectAll()
+                Cad.SetLineStyle("DEFAULT")
+                cv.x = xorg - flange
+                cv.y = yend
+                Cad.MoveTo(cv)
+                cv.x = xorg + flange
+                Cad.LineTo(cv)
+                cv.y = yend - myscale * CSng(Val(length))
+                Cad.LineTo(cv)
+                cv.x = xorg - flange
+                Cad.LineTo(cv)
+                cv.y = yend
+                Cad.LineTo(cv)
+
+                ' 加工位置: "value,code," pairs after the last "#"
+                Dim movept As Integer = 0
+                For Each onRight As Boolean In {True, False}
+                    Dim side As String = If(onRight, rightList, leftList)
+                    Dim list() As String = Mid(side, InStrRev(side, "#") + 1).Split(","c)
+                    Dim lastPlate As String = ""
+                    For k As Integer = 0 To list.Length - 2 Step 2
+                        If Not IsNumeric(list(k)) Then
+                            Continue For
+                        End If
+                        Dim xpos As Single = ybase - CSng(list(k)) * myscale
+                        Dim tmppos As String = CStr(Math.Round(Val(list(k)), MidpointRounding.AwayFromZero))
+                        Dim tmpprc As String = list(k + 1)
+                        Dim textStr As String = Nothing
+                        Cad.DeselectAll()
+                        Cad.SetCharStyle(CharStyleName.Measurement)
+                        If onRight Then
+                            DrawSunpou2(cv, options, xorg, xpos, tmppos, tmpprc, objname, textStr, flange)
+                        Else
+                            DrawSunpou(cv, options, xorg, xpos, tmppos, tmpprc, objname, textStr, flange)
+                        End If
+
+                        ' A bare plate code 4..9 or A repeats the last bracketed plate of the list.
+                        Dim repeated As Boolean = Len(tmpprc) = 1 AndAlso InStr("456789A", tmpprc) > 0 AndAlso Len(lastPlate) > 2
+                        If repeated Then
+                            tmpprc &= Mid(lastPlate, 2)
+                        End If
+                        kks = InStr(tmpprc, "(")
+                        kkrad = InStr(kks + 1, tmpprc, ")")
+                        If kks > 0 And kkrad > 0 Then
+                            lastPlate = tmpprc
+                            Dim platep As String = Mid(tmpprc, kks + 1, kkrad - kks - 1)
+                            holep = If(InStr(platep, "/P") > 0, CInt(Val(Mid(platep, InStr(platep, "/P") + 2))), 0)
+                            ' 6 and 8 put the plate above the line, the others below.
+                            Dim above As Boolean = tmpprc.StartsWith("6") Or tmpprc.StartsWith("8")
+                            If onRight And above Then
+                                DrawNige2(holep, cv, xorg, xpos, movept, flange)
+                            ElseIf onRight Then
+                                DrawNige(holep, cv, xorg, xpos, movept, flange)
+                            ElseIf above Then
+                                DrawNige4(holep, cv, xorg, xpos, movept, flange)
+                            Else
+                                DrawNige3(holep, cv, xorg, xpos, movept, flange)
+                            End If
+                            Dim pieceNo As Integer = CountPlate(platep, objname, holep, thruName, aiban)
+                            If Not repeated And pieceNo > 0 Then
+                                DrawPieceName(CharStyleName.Piece, pieceNo, If(onRight, GetPieceNamePositionRight(tmpprc, xorg, xpos, flange), GetPieceNamePositionLeft(tmpprc, xorg, xpos, flange)))
+                            End If
+                        End If
+                    Next
+                Next
+
+                ' まぐさ・短い胴縁 (ROBJ)
+                If InStr(compono, ",") > 0 Then
+                    CompoOutput(form, ytop, ylo, myscale, xorg, compono, prt, processType, myDocId, docid2, CInt(yhi), maxplate, platetype, platecount, tmpplatecount, plop, myllink, myvlink)
+                End If
+
+                ' 数量の台数. AddMaterialsCountFor3D leaves another object current, so it and the
+                ' member header come after CompoOutput, which needs the main member current.
+                Dim materialsCount As Integer = GetMaterialsCount(beamType)
+                AddMaterialsCountForMagusa(compono, materialsCount)
+                AddMaterialsCountFor3D(compo2no, materialsCount)
+
+                Cad.DocFind(False, docid2)
+                Cad.DocResynch()
+                PrintHeader2(thruName, aiban, holewide, ylo, yhi, beamType, packing, compono, number, length, materialsCount, arrowDirection, processType, xhi)
+                Cad.DrawExtent()
+                Cad.SaveView()
+
+                linenum += 1
+                lastpacking = packing
+                lastmaterial = beamType
+            Next i
+        End Sub
+
+        ''' <summary>
+        ''' Counts one plate of the main member into the plate table and returns its number, under
+        ''' the type name CompoOutputLoop uses: an angle over 0.1 rad is dropped, WPL is PL, "/P-"
+        ''' is "/P " and a PL with a pitch on a 2CW member is RP. Past limitOfPlateCount types the
+        ''' plate is reported, not counted, and 0 is returned. tmpplatecount is left to
+        ''' CompoOutputLoop's summaries.
+        ''' </summary>
+        Private Function CountPlate(ByVal platep As String, ByVal oname As String, ByVal len1 As Integer, ByVal thruName As String, ByVal aiban As String) As Integer
+            Dim opa As Integer = InStr(platep, "S")
+            If opa > 1 And InStr(platep, "rad") > opa AndAlso Math.Abs(Val(Mid(platep, opa + 1))) > 0.1 Then
+                platep = Strings.Left(platep, opa - 2)
+            End If
+            If InStr(platep, "WPL") > 0 Then
+                Mid(platep, InStr(platep, "WPL"), 3) = " PL"
+                platep = Trim(platep)
+            End If
+            If InStr(platep, "/P-") > 0 Then
+                Mid(platep, InStr(platep, "/P-"), 3) = "/P "
+            End If
+            If InStr(oname, ":2CW:") > 0 And InStr(platep, "PL") > 0 And len1 > 0 Then
+                Mid(platep, InStr(platep, "PL"), 3) = "RP "
+            End If
+
+            For p As Integer = 1 To maxplate
+                If platetype(p) = platep Then
+                    platecount(p) += 1
+                    Return p
+                End If
+            Next
+            If maxplate < limitOfPlateCount Then
+                maxplate += 1
+                platetype(maxplate) = platep
+                platecount(maxplate) = 1
+                tmpplatecount(maxplate) = 0
+                Return maxplate
+            End If
+            MsgBox(PlatesOverErrorMessage(thruName, aiban))
+            Return 0
+        End Function
 
         Public Shared Sub PrintMachiningDrawingDocuments(form As FrmNorvaNex, pagecnt As Integer)
             ' 有効なアクティブウィンドウにする。
@@ -455,7 +704,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                    ShouldStartNewPage5(linenum, rdwi, rdhi)
         End Function
 
-        Private Shared Sub CompoOutput(form As FrmNorvaNex, yhi As Double, ylo As Double, myscale As Single, xorg As Single, compono As String, ByRef prt As Printer, tmpc As String, docid As String, docid2 As String, sectionY As Integer, maxplate As Integer, platetype As String(), platecount As Integer(), tmpplatecount As Integer(), plop As Integer, myllink As Integer, myvlink As Integer)
+        Private Shared Sub CompoOutput(form As FrmNorvaNex, yhi As Double, ylo As Double, myscale As Single, xorg As Single, compono As String, ByRef prt As Printer, tmpc As String, docid As String, docid2 As String, sectionY As Integer, ByRef maxplate As Integer, platetype As String(), platecount As Integer(), tmpplatecount As Integer(), plop As Integer, myllink As Integer, myvlink As Integer)
             Dim pos1 As Integer, pos2 As Integer, pos3 As Integer
             Dim pt1 As Cad.Vector, pt2 As Cad.Vector
             Dim minX As Single, halfWidth As Single

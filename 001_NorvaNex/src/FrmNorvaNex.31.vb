@@ -822,10 +822,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Next
 
                             If msgexit = False Then
-                                ' New types are stored only up to index 101, so the three arrays
-                                ' need an upper bound of at least 101. Past that limit the type is
+                                ' New types are stored only up to index 100, the arrays' upper
+                                ' bound (limitOfPlateCount). Past that limit the type is
                                 ' reported with rdsn and rdai and is not counted.
-                                If maxplate < 101 Then
+                                If maxplate < 100 Then
 
                                     maxplate += 1
 
@@ -1508,7 +1508,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Next
 
                             If msgexit = False Then
-                                If maxplate < 101 Then
+                                If maxplate < 100 Then
 
                                     maxplate += 1
 
