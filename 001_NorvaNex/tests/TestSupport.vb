@@ -3,51 +3,112 @@ Imports Dravarel.MGDS
 
 ''' <summary>
 ''' Answers the modal dialogs the program shows while a test runs. A timer on the test's thread
-''' hands each open modal form (message box, input box or dialog) to the test's answer function;
-''' the texts of the message boxes are kept in Messages.
+''' hands each open modal form (message box, input box, file dialog or the program's own dialogs)
+''' to Answer, which closes it with a result, or returns DialogResult.None after it has filled and
+''' clicked what it needs. File dialogs take the next path of Files. The texts of the message boxes
+''' are kept in Messages.
 ''' </summary>
 Public NotInheritable Class DialogAnswerer
     Implements IDisposable
 
     Private ReadOnly _timer As New Timer With {.Interval = 50}
-    Private ReadOnly _answer As Func(Of Form, DialogResult)
     Private ReadOnly _seen As New HashSet(Of Form)
 
+    Public Property Answer As Func(Of Form, DialogResult)
+    Public ReadOnly Property Files As New Queue(Of String)
     Public ReadOnly Property Messages As New List(Of String)
 
-    ''' <summary>
-    ''' answer returns the result the form is closed with, or DialogResult.None to leave it open
-    ''' (after the test function has itself filled or clicked what it needs).
-    ''' </summary>
-    Public Sub New(answer As Func(Of Form, DialogResult))
-        _answer = answer
+    Public Sub New(Optional answer As Func(Of Form, DialogResult) = Nothing)
+        Me.Answer = If(answer, AddressOf AcceptButtonResult)
         AddHandler _timer.Tick, AddressOf Tick
         _timer.Start()
     End Sub
 
     Private Sub Tick(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-            If Not f.Modal OrElse Not f.Visible Then Continue For
-            If _seen.Add(f) AndAlso f.GetType().Name = "MessageBoxForm" Then Messages.Add(MessageText(f))
-            Dim result = _answer(f)
+            If Not f.Modal OrElse Not f.Visible OrElse f.IsDisposed Then Continue For
+            Dim first = _seen.Add(f)
+            If first AndAlso f.GetType().Name = "MessageBoxForm" Then Messages.Add(MessageText(f))
+            If f.GetType().Name = "DialogForm" Then
+                If first Then ChooseFile(f, Files.Dequeue())
+                Continue For
+            End If
+            Dim result = Answer(f)
             If result <> DialogResult.None Then f.DialogResult = result
         Next
     End Sub
 
-    Public Shared Function MessageText(f As Form) As String
+    Private Shared Function MessageText(f As Form) As String
         Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Return If(field Is Nothing, f.Text, CStr(field.GetValue(f)))
     End Function
 
     ''' <summary>
-    ''' Closes every dialog with OK (a message box with its first answer).
+    ''' Types the path into the file dialog's name box and clicks Open (or Save).
     ''' </summary>
-    Public Shared Function AcceptAll() As DialogAnswerer
-        Return New DialogAnswerer(Function(f) If(f.AcceptButton IsNot Nothing, f.AcceptButton.DialogResult, DialogResult.OK))
+    Private Shared Sub ChooseFile(f As Form, path As String)
+        f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+        f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Closes a dialog as its accept button would, a message box with OK or Yes.
+    ''' </summary>
+    Public Shared Function AcceptButtonResult(f As Form) As DialogResult
+        If f.AcceptButton IsNot Nothing Then Return f.AcceptButton.DialogResult
+        Dim yes = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Yes")
+        Return If(yes Is Nothing, DialogResult.OK, DialogResult.Yes)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         _timer.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' The program as a user runs it, behind the licence check: the test's licensed init file, the
+''' main form shown (Load and Shown run) and, given a drawing, ファイル ▸ 開く with that drawing
+''' chosen in the file dialog. Dispose closes the form (the init file and the steel catalogue are
+''' written) and every drawing still open in the CAD.
+''' </summary>
+Public NotInheritable Class ProgramSession
+    Implements IDisposable
+
+    Public ReadOnly Property Form As FrmNorvaNex
+    Public ReadOnly Property Dialogs As New DialogAnswerer()
+    Public ReadOnly Property DrawingPath As String
+
+    Public Sub New(Optional drawing As String = Nothing, Optional configure As Action = Nothing)
+        WriteLicensedInitFile(configure)
+        _Form = New FrmNorvaNex()
+        Form.Show()
+        Application.DoEvents()
+        If drawing IsNot Nothing Then
+            _DrawingPath = CopyDrawing(drawing)
+            Dialogs.Files.Enqueue(DrawingPath)
+            Form.mnuOpen.PerformClick()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a menu item and lets the form process what the click left queued.
+    ''' </summary>
+    Public Sub Click(item As ToolStripMenuItem)
+        item.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Form.Close()
+        Form.Dispose()
+        Using conv As New Conversation
+            conv.Start()
+            Dim id As String = Nothing
+            While Cad.GetSessionCount() > 0 AndAlso Cad.DocFirst(id)
+                Cad.CloseFile(Save.DoNotSave)
+            End While
+        End Using
+        Dialogs.Dispose()
     End Sub
 End Class
 
@@ -96,7 +157,6 @@ Public Module TestFiles
         DeleteReadOnly(InitFilePath)
         OpenInitFile(InitializationFileOperation.Create)
         userName = "試験鉄工所"
-        installDate = CStr(Now)
         userSerialNumber = CalcMyId(userName, installDate, "")
         userPassword = Trim(Str(CorrectPassword(userSerialNumber, installDate)))
         workPath = Home
