@@ -826,7 +826,9 @@ API int CadDocGetCurNameWF(u16 *b, int32_t cap) { DOC(0); return out(b, cap, D->
 API int CadDocGetNameWF(u16 *b, int32_t cap) { DOC(0); return out(b, cap, D->path); }
 API int CadGetSetDataWF(u16 *b, int32_t cap) { DOC(0); return out(b, cap, D->path); }
 API int CadGetPrefBlankManFileWF(u16 *b, int32_t cap) { return out(b, cap, blankpath()); }
-API int CadGetTitleWF(u16 *b, int32_t cap) { return out(b, cap, "CAD stand-in"); }
+/* No CAD window stands behind the stand-in, so its title is empty: AppActivate("") then
+ * returns without raising a window. */
+API int CadGetTitleWF(u16 *b, int32_t cap) { return out(b, cap, ""); }
 API int CadGetXMLDoctypeWF(u16 *b, int32_t cap, const u16 *element) {
     char t[600];
     snprintf(t, sizeof t, "<?xml version=\"1.0\"?>\n<!DOCTYPE %.500s>\n", A(element));
