@@ -60,8 +60,8 @@ run_tests() {
   local out=/tmp/norvanex-test.log
   local status=0
   # The program keeps its init file and steel catalogue in the home folder: tests get their own.
-  local home=/tmp/norvanex-test-home
-  rm -rf "$home"; mkdir -p "$home"
+  local home
+  home=$(mktemp -d /tmp/norvanex-test-home.XXXXXX)
   for t in 002_DravarelMGDS/tests/bin/Debug/net48/Dravarel.MGDS.Tests.dll \
            001_NorvaNex/tests/bin/Debug/net48/NorvaNex.Tests.dll; do
     HOME="$home" mono "$RUNNER" "$t" -noshadow -parallel none 2>&1 | tee -a "$out" || status=1
