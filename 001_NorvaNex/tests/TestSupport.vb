@@ -52,12 +52,14 @@ Public NotInheritable Class DialogAnswerer
     End Sub
 
     ''' <summary>
-    ''' Closes a dialog as its accept button would, a message box with OK or Yes.
+    ''' Closes a dialog as its accept button would, a message box with OK or Yes; a Retry/Cancel
+    ''' box (materials.csv missing) with Cancel, so it is not retried for ever.
     ''' </summary>
     Public Shared Function AcceptButtonResult(f As Form) As DialogResult
+        Dim buttons = f.Controls.OfType(Of Button)().Select(Function(b) b.Text).ToList()
+        If buttons.Contains("Retry") Then Return DialogResult.Cancel
         If f.AcceptButton IsNot Nothing Then Return f.AcceptButton.DialogResult
-        Dim yes = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Yes")
-        Return If(yes Is Nothing, DialogResult.OK, DialogResult.Yes)
+        Return If(buttons.Contains("Yes"), DialogResult.Yes, DialogResult.OK)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
