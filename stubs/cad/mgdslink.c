@@ -121,7 +121,7 @@ static int convs, sessions;
 static int errs[64][2], nerr;
 static char etext[8192];
 static Prim *clip; static int nclip;
-static double zoom[4] = {0, 1000, 1000, 0};
+static double zoom[4] = {0, 1000, 1000, 0}, lastzoom[4] = {0, 1000, 1000, 0};
 static int wndpos[4] = {0, 0, 1024, 768};
 static Vec *fl; static int nfl;          /* flattened primitive (see flatten) */
 static PriTriple *xl; static int nxl;    /* expanded selection (see expand) */
@@ -344,15 +344,19 @@ static int clsobj(const Obj *o, const Vec *poly, int m) {
     for (int i = 0; i < o->np; i++) k[clsprim(&o->p[i], poly, m)]++;
     return k[2] || (k[0] && k[1]) ? 2 : k[0] ? 0 : 1;
 }
+/* grows the extent e (xlo, ylo, xhi, yhi, in the set frame) by the flattened points */
+static void grow(double e[4]) {
+    for (int k = 0; k < nfl; k++) {
+        Vec l = toL(fl[k]);
+        e[0] = fmin(e[0], l.x); e[1] = fmin(e[1], l.y); e[2] = fmax(e[2], l.x); e[3] = fmax(e[3], l.y);
+    }
+}
 /* extent of an object in the set frame (the hook for an empty object) */
 static void extent(const Obj *o, double e[4]) {
     e[0] = e[1] = INFINITY; e[2] = e[3] = -INFINITY;
     for (int i = 0; i < (o->np ? o->np : 1); i++) {
         if (o->np) flatten(&o->p[i]); else nfl = 0, *PUSH(fl, nfl) = o->hook;
-        for (int k = 0; k < nfl; k++) {
-            Vec l = toL(fl[k]);
-            e[0] = fmin(e[0], l.x); e[1] = fmin(e[1], l.y); e[2] = fmax(e[2], l.x); e[3] = fmax(e[3], l.y);
-        }
+        grow(e);
     }
 }
 /* '*' is any run without ':', '**' any run; an empty pattern matches everything */
@@ -1503,14 +1507,45 @@ API int CadGetArgWF(Vec *argPos, u16 *snap_sb, int32_t snap_max, const u16 *prom
 API int CadEchoW(const u16 *echoStr) { (void)echoStr; return 1; }
 
 /* ===================== O. View / window ===================== */
-API int CadDrawExtent(void) { return 1; }
-API int CadDrawLastView(void) { return 1; }
-API int CadZoomArea(double left, double top, double right, double bottom, int32_t padding) {
-    (void)padding;
+/* The view is the zoom area (left, top, right, bottom); the one before it is kept for
+ * DrawLastView. An empty extent leaves the view as it is. */
+static void view(double left, double top, double right, double bottom) {
+    memcpy(lastzoom, zoom, sizeof zoom);
     zoom[0] = left; zoom[1] = top; zoom[2] = right; zoom[3] = bottom;
+}
+static void viewext(const double e[4]) { if (e[0] <= e[2]) view(e[0], e[3], e[2], e[1]); }
+API int CadDrawExtent(void) {
+    double e[4] = {INFINITY, INFINITY, -INFINITY, -INFINITY}, o[4];
+    for (int i = 0; D && i < D->g.nlay; i++)
+        for (int j = 0; j < D->g.lay[i].no; j++) {
+            extent(&D->g.lay[i].o[j], o);
+            e[0] = fmin(e[0], o[0]); e[1] = fmin(e[1], o[1]); e[2] = fmax(e[2], o[2]); e[3] = fmax(e[3], o[3]);
+        }
+    viewext(e);
     return 1;
 }
-API int CadZoomSelection(void) { return 1; }
+API int CadDrawLastView(void) {
+    double t[4];
+    memcpy(t, lastzoom, sizeof t);
+    view(t[0], t[1], t[2], t[3]);
+    return 1;
+}
+/* padding widens the area about its centre by that percentage of its size */
+API int CadZoomArea(double left, double top, double right, double bottom, int32_t padding) {
+    double dx = (right - left) * padding / 200.0, dy = (top - bottom) * padding / 200.0;
+    view(left - dx, top + dy, right + dx, bottom - dy);
+    return 1;
+}
+API int CadZoomSelection(void) {
+    double e[4] = {INFINITY, INFINITY, -INFINITY, -INFINITY};
+    for (int i = 0; D && i < D->nsel; i++) {
+        Obj *o = obj(&D->g, D->sel[i].llink, D->sel[i].vlink);
+        for (int k = 0; o && k < o->np; k++)
+            if (!D->sel[i].plink || o->p[k].plink == D->sel[i].plink) { flatten(&o->p[k]); grow(e); }
+    }
+    viewext(e);
+    return 1;
+}
 API int CadGetZoomArea(double *left, double *top, double *right, double *bottom) {
     *left = zoom[0]; *top = zoom[1]; *right = zoom[2]; *bottom = zoom[3];
     return 1;
