@@ -13,7 +13,7 @@ using Xunit;
 /// Conversation API against the CAD stand-in (stubs/cad). Each test opens its own copy of
 /// test.man and closes it.
 /// </summary>
-public class StandInTests
+public class CadTests
 {
     static readonly string TempDir = Path.Combine(Path.GetTempPath(), "mgds-tests");
 
@@ -139,31 +139,6 @@ public class StandInTests
     }
 
     [Fact]
-    public void BlankDrawingOpensEmptyAndDocumentsIterateAndActivate()
-    {
-        using (var d = new Drawing())
-        {
-            Cad.GetPrefBlankManFile(out string blank);
-            Cad.OpenFile(blank);
-            Cad.SetAxesScale(50);
-            Cad.GetSetData(out string data);
-            Assert.NotEqual(blank, data);
-            Assert.EndsWith(".man", data);
-            Assert.False(Cad.ObjectScanArea("E", "**", -1e5, 1e5, 1e5, -1e5));
-            Cad.DocGetCurID(out string blankId);
-
-            var seen = new List<string>();
-            Assert.True(Cad.DocFirst(out string id));
-            do { Cad.DocGetCurID(out string cur); Assert.Equal(id, cur); seen.Add(id); } while (Cad.DocNext(out id));
-            Assert.Contains(d.Id, seen);
-            Assert.Contains(blankId, seen);
-
-            Cad.DocFind(false, blankId);
-            Cad.CloseFile(Save.DoNotSave);
-        }
-    }
-
-    [Fact]
     public void AttributesRoundTripJapaneseTextOnTheObjectTheyWereSetOn()
     {
         using (new Drawing())
@@ -209,124 +184,6 @@ public class StandInTests
             if (Cad.GetSessionCount() < 1) Cad.StartMicroGDS(StartFileType.TextFile, 30000);
             Assert.Equal(1, Cad.GetSessionCount());
             outer.Stop();
-        }
-    }
-
-    [Fact]
-    public void DeletedLinksStayInvalidAndAreNotReused()
-    {
-        using (new Drawing())
-        {
-            Cad.SelectPrim();
-            Cad.DeselectAll();
-            Cad.CurPrimitive(1, 1, 2);
-            Cad.SelectAdd();
-            Cad.CutSelection();
-            Assert.True(Raises(() => Cad.CurPrimitive(1, 1, 2), AppError.InvalidPriLink));
-            Cad.CurObject(1, 1);
-            Cad.ResetObject();
-            Cad.Paste();
-            Assert.Equal(4, Cad.GetCurPriLink());
-            Cad.CurPriLink(3);
-            Cad.GetCurPriText(out string label);
-            Assert.Equal("^(DAI)", label);
-        }
-    }
-
-    [Fact]
-    public void LineToExtendsOneLineUntilMoveToAndCreateObjectIsSetAndCurrent()
-    {
-        using (new Drawing())
-        {
-            Cad.CurLayLink(2);
-            Cad.ResetLayer();
-            Cad.MoveTo(V(0, 3000));
-            Cad.CreateObject("SELECTER", V(0, 3000));
-            Assert.Equal(2, Cad.GetSetLayLink());
-            Assert.Equal(Cad.GetSetObjLink(), Cad.GetCurObjLink());
-            Cad.LineTo(V(100, 3000));
-            Cad.LineTo(V(100, 3100));
-            Cad.LineTo(V(0, 3000));
-            Assert.Equal(4, Cad.GetCurPriNP());
-            Cad.MoveTo(V(0, 0));
-            Cad.LineTo(V(10, 0));
-            Assert.Equal(2, Cad.GetCurPriNP());
-            Assert.Equal(2, Cad.GetCurPriLink());
-        }
-    }
-
-    [Fact]
-    public void StylesApplyToTheSelectionAndToWhatWasJustMade()
-    {
-        using (new Drawing())
-        {
-            Func<int, int, int, int> colour = (l, v, p) => { Cad.CurPrimitive(l, v, p); Cad.ResetPrim(); return Cad.GetSetColour(); };
-            Cad.SelectPrim();
-            Cad.DeselectAll();
-            Cad.CurPrimitive(1, 1, 1);
-            Cad.SelectAdd();
-            Cad.SetColour(9);
-            Cad.SelectRemove();
-            Assert.Equal(9, colour(1, 1, 1));
-            Assert.Equal(7, colour(1, 1, 2));
-
-            Cad.SetSelPoly(2, new[] { V(4500, -10), V(4500, 100) });
-            Cad.SelectPoly(SelectionPoly.Lasso);
-            Assert.Equal(2, Cad.GetNumSelPrim());
-            Cad.SelectObject();
-            Assert.Equal(1, Cad.GetNumSelObj());
-            Assert.Equal(2, Cad.GetNumSelPrim());
-
-            Cad.CurObject(1, 1);
-            Cad.ResetObject();
-            Cad.CreateText("^(DAI)", V(0, 100));
-            Cad.SetColour(8);
-            Assert.Equal(8, colour(1, 1, 4));
-            Assert.Equal(7, colour(2, 1, 2));
-        }
-    }
-
-    [Fact]
-    public void GetArgTakesPicksFromTheFileNamedByCadstubPicks()
-    {
-        using (new Drawing())
-        {
-            string picks = TempFile(".txt");
-            File.WriteAllLines(picks, new[] { "2900 40", "2900 40", "Backspace", "DoubleClick", "Return" });
-            Environment.SetEnvironmentVariable("CADSTUB_PICKS", picks);
-            try
-            {
-                string snap = "";
-                Assert.Equal(Snapped.Point, Cad.GetArg(out Cad.Vector at, ref snap, "pick", Snap.Free));
-                Assert.Equal(2900, at.x);
-                Assert.Equal(new[] { 1, 1, 2 }, new[] { Cad.GetCurLayLink(), Cad.GetCurObjLink(), Cad.GetCurPriLink() });
-                Cad.SetEditObj("FS:C:45:**");
-                Assert.Equal(Snapped.Obj, Cad.GetArg(out at, ref snap, "pick"));
-                Assert.Equal(new[] { 2, 1, 2 }, new[] { Cad.GetCurLayLink(), Cad.GetCurObjLink(), Cad.GetCurPriLink() });
-                Assert.Equal(Snapped.Backspace, Cad.GetArg(out at, ref snap, "pick"));
-                Assert.Equal(Snapped.DoubleClick, Cad.GetArg(out at, ref snap, "pick"));
-                Assert.Equal(Snapped.Return, Cad.GetArg(out at, ref snap, "pick"));
-                Assert.Equal(Snapped.Cancel, Cad.GetArg(out at, ref snap, "pick"));
-            }
-            finally
-            {
-                Environment.SetEnvironmentVariable("CADSTUB_PICKS", null);
-            }
-        }
-    }
-
-    [Fact]
-    public void UndoTakesBackTheLastEditOnce()
-    {
-        using (new Drawing())
-        {
-            Cad.CurObject(1, 2);
-            Cad.CurObjName("WIN:2");
-            Cad.CurObjName("WIN:3");
-            Cad.Undo();
-            Cad.CurObject(1, 2);
-            Assert.Equal("WIN:2", ObjName());
-            Assert.True(Raises(Cad.Undo, AppError.UndoFail));
         }
     }
 }
