@@ -283,7 +283,6 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Cad.AttVal("RDPR", rprg)
                             obj1 = HECad.GetCurObjName
                             If IsNumeric(Strings.Right(obj1, 3)) Then obj1 = Strings.Left(obj1, Len(obj1) - 4)
-                            obj1 = HECad.GetCurObjName
                             obj1 = obj1 & ":" & Format(bNidx, "000")
                             Cad.CurObjName(obj1)
                             Bi = Bi + 1
