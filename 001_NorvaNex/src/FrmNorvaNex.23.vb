@@ -550,7 +550,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 Case "4"  'UP
                                     SymP = BOXWK
                                     SymP.y = NowPitch
-                                    SymP.x = ObjP.x - 175
+                                    SymP.x = RotObjP.x - 175
                                     CadMGDS.CreateText("""UP""", SymP)
                                 Case "A"  '垂直溶接記号
                                     SymP = BOXWK
