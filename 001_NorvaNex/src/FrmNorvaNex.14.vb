@@ -400,7 +400,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 ' RET skips the polygon selection, so the count below reflects whatever was
                 ' already selected.
                 If error_Renamed = 2 Or error_Renamed = 4 Then
-                    Cad.SetSelPoly(tmp1, point)
+                    Cad.SetSelPoly(tmp1, point.Skip(1).ToArray())
 
                     ' 指定したポリゴン内とその境界線を通過しているオブジェクトを選択する
                     If error_Renamed = 4 Then
