@@ -28,7 +28,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     Cad.GetPriSelections(NumPri, selprmlist)
                     Cad.SelectPrim()
                     Dim bulge As Cad.Vector 'ダミー
-                    For i = 1 To NumPri
+                    For i = 0 To NumPri - 1
                         Cad.CurLayLink(selprmlist(i).llink)
                         Cad.CurObjLink(selprmlist(i).vlink)
                         Cad.CurPriLink(selprmlist(i).plink)
