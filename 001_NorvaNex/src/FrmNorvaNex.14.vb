@@ -524,6 +524,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     Cad.SelectPrim()
                     Dim Wsanni As String = HECad.GetSetUnits()
 
+                    loopfinish = False
                     ' Passed the last index, one less than the number of selected rows.
                     SetupProgressBar(ObjList.SelectedItems.Count - 1)
                     For List0 = 0 To ObjList.SelectedItems.Count - 1

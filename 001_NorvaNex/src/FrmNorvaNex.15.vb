@@ -259,6 +259,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     End Try
                 ElseIf OptPrim.Checked Then
                     Dim unitname As String = HECad.GetSetUnits()
+                    loopfinish = False
                     SetupProgressBar(ObjList.Items.Count - 1)
 
                     For i As Integer = 0 To ObjList.Items.Count - 1
