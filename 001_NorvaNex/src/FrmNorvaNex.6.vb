@@ -64,7 +64,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         End If
     End Function
 
-    Private Shared Sub CheckGDSAttribute(ByVal mnem As String, ByVal newAttVal As String)
+    Private Shared Sub CheckGDSAttribute(ByVal mnem As String, ByRef newAttVal As String)
         Dim pos As Integer
         Dim cleaned As String
         Dim code As Integer
