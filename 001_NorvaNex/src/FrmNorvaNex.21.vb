@@ -227,11 +227,11 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                     '保存ボタン   実行していい場合
                     afullpath = filedlg.FileName
-                    ' Finds the last backslash. Everything left of it is the folder and everything
+                    ' Finds the last folder separator. Everything left of it is the folder and everything
                     ' right of it is the file name.
                     pS = 0
                     Do
-                        pE = InStr(pS + 1, afullpath, "\")
+                        pE = InStr(pS + 1, afullpath, IO.Path.DirectorySeparatorChar)
                         If pE = 0 Then Exit Do
                         pS = pE
                     Loop
