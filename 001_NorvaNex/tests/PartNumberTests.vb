@@ -7,7 +7,7 @@ Imports Dravarel.MGDS
 ''' </summary>
 Public Class PartNumberTests
 
-    Private Shared Function Att(llink As Integer, vlink As Integer, mnem As String) As String
+    Friend Shared Function Att(llink As Integer, vlink As Integer, mnem As String) As String
         Using conv As New Conversation
             conv.Start()
             Cad.CurLayLink(llink)
@@ -19,7 +19,7 @@ Public Class PartNumberTests
         End Using
     End Function
 
-    Private Shared Sub SetAtt(llink As Integer, vlink As Integer, mnem As String, value As String)
+    Friend Shared Sub SetAtt(llink As Integer, vlink As Integer, mnem As String, value As String)
         Using conv As New Conversation
             conv.Start()
             Cad.CurLayLink(llink)
@@ -43,7 +43,7 @@ Public Class PartNumberTests
     ''' <summary>
     ''' Lists the FS: members in the object list and selects them all (F3, F7), as a user does.
     ''' </summary>
-    Private Shared Sub SelectAllMembers(s As ProgramSession)
+    Friend Shared Sub SelectAllMembers(s As ProgramSession)
         s.Form.Txtlook.Text = "FS:**"
         s.Click(s.Form.mnuShowObject)
         s.Click(s.Form.mnuSelectAllObject)
