@@ -578,7 +578,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             If selcnt > 0 Then
                 For k = ObjList.Items.Count - 1 To 0 Step -1
                     If ObjList.GetSelected(k) = False Then
-                        ObjList.Items.Remove(k)
+                        ObjList.Items.RemoveAt(k)
                     End If
                 Next
 
