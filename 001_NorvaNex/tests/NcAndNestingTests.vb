@@ -113,6 +113,8 @@ Public Class NcAndNestingTests
                           "K-50x50x2.3/定尺06m:003, 1500(A- 3)  残* 4500, 2, 7"}, File.ReadAllLines(Path.ChangeExtension(s.DrawingPath, ".mix")))
             Assert.Equal({" 1", " 1", " 1", " 2", " 1", " 3", " 2"}, {(1, 1), (1, 2), (1, 3), (1, 4), (2, 6), (2, 7), (2, 8)}.Select(Function(m) Att(m.Item1, m.Item2, "RDST")))
             Assert.Equal(" 2", Att(2, 8, "RDSt"))
+            ' The object list keeps what the first pass left for the second.
+            Assert.Equal({"K-50x50x2.3,01500 , 2, 7"}, s.Form.ObjList.Items.Cast(Of String)())
             Dim printed = PrintedSince(start)
             Assert.Contains("NX2024-0815工区 A通り 納期=2024/05/31 塗装=錆止め 梱包=1 Page. 1", printed)
             Assert.Contains("ファイル名：" & s.DrawingPath & " C-100x50x20x2.3 実質総延長： 15,001mm K-50x50x2.3 実質総延長： 1,500mm", printed)
