@@ -271,6 +271,7 @@ static void rmat(Vec a, double m[3][3]) {
     m[0][0] = cz * cy; m[0][1] = cz * sy * sx - sz * cx; m[0][2] = cz * sy * cx + sz * sx;
     m[1][0] = sz * cy; m[1][1] = sz * sy * sx + cz * cx; m[1][2] = sz * sy * cx - cz * sx;
     m[2][0] = -sy;     m[2][1] = cy * sx;                m[2][2] = cy * cx;
+    for (int i = 0; i < 9; i++) if (fabs(m[i / 3][i % 3]) < 1e-12) m[i / 3][i % 3] = 0;   /* sin(pi) is 0 for a half turn */
 }
 static Vec rot(Vec a, Vec v, int back) {
     double m[3][3];
@@ -1074,9 +1075,10 @@ API int CadSetScanPoly(int32_t n, Vec *pts) { return setpoly(__func__, D ? &D->s
 
 /* ===================== H. Selection ===================== */
 API int CadSelectObject(void) { DOC(0); normsel(D, 1); D->mode = 1; return 1; }
-/* SelectPrim in primitive mode starts a new selection: the program copies the selected lines out,
- * calls it, then selects only those it keeps (texts in MnuAibanleave, circles in MnuFindCircle). */
-API int CadSelectPrim(void) { DOC(0); if (D->mode == 2) D->nsel = 0; normsel(D, 2); D->mode = 2; return 1; }
+/* SelectPrim starts a new selection, in either mode: the program copies the selected lines out,
+ * calls it, then selects only those it keeps (texts in MnuAibanleave, circles in MnuFindCircle,
+ * the piece lines of the listed objects in MnuDelPiece). */
+API int CadSelectPrim(void) { DOC(0); D->nsel = 0; D->mode = 2; return 1; }
 API int CadGetSelectMode(void) { DOC(-1); return D->mode; }
 API int CadSelectAdd(void) {
     if (D && D->mode == 2) {
