@@ -207,20 +207,20 @@ Partial Public Class FrmNorvaNex
                 cutpt(2).x = cutpt(2).x + 200
 
                 'polyselect
-                Call SetSelPoly(2, cutpt)
+                Call SetSelPoly(2, {cutpt(1), cutpt(2)})
                 Call Cad.SelectPoly(SelectionPoly.InRegion)
                 t = GetNumSelPrim()
                 If t > 0 Then
-                    ' ReDim discards the previous contents, and the loop below reads indices t
-                    ' down to 1.
+                    ' ReDim discards the previous contents, and the loop below reads indices t - 1
+                    ' down to 0.
                     ReDim selprmlist(t)
                     Call GetPriSelections(t, selprmlist)
                     Call DeselectAll()
 
                     Do
-                        Call CurLayLink(selprmlist(t).llink)
-                        Call CurObjLink(selprmlist(t).vlink)
-                        Call CurPriLink(selprmlist(t).plink)
+                        Call CurLayLink(selprmlist(t - 1).llink)
+                        Call CurObjLink(selprmlist(t - 1).vlink)
+                        Call CurPriLink(selprmlist(t - 1).plink)
                         Call ResetPrim()
                         xs = GetSetColour()
                         ' A selected primitive in colour 6, 7 or 4 within 200 either side of the
