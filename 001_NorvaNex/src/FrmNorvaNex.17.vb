@@ -425,12 +425,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Dravarel.MGDS.Cad.CurObjLink(selobjlist(i).vlink)
                             ' Renaming to GP: lets the axis-piece import accept these objects.
                             Dravarel.MGDS.Cad.CurObjName("GP:")
+                            Dravarel.MGDS.Cad.AttVal("RDCR", setup.Txtclear0.Text)
+                            Dravarel.MGDS.Cad.AttVal("RDC2", setup.Txtclear1.Text)
 
                         Next i
-                        ' These run once after the loop, while the last selected object is
-                        ' current.
-                        Dravarel.MGDS.Cad.AttVal("RDCR", setup.Txtclear0.Text)
-                        Dravarel.MGDS.Cad.AttVal("RDC2", setup.Txtclear1.Text)
 
                         AddObjectToList()
 
