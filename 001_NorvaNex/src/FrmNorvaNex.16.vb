@@ -44,8 +44,8 @@ Partial Public Class FrmNorvaNex
                     cstop.Stop()
                     Return
                 End If
-                ' Selected primitives are addressed from index 1 to selprmnum, and index 0 is not
-                ' read.
+                ' GetPriSelections fills entries 0 to selprmnum - 1; cline keeps them at 1 to
+                ' selprmnum.
                 ReDim selprmlist(selprmnum)
                 If selprmnum = 0 Then
                     MsgBox("ＣＡＤの線を選択状態にしてください")
@@ -57,7 +57,7 @@ Partial Public Class FrmNorvaNex
                 ' Links are copied out before the loop because the cut and paste inside it change
                 ' the selection. Each line is then reached by its stored link.
                 For i = 1 To selprmnum
-                    cline(i) = selprmlist(i).plink
+                    cline(i) = selprmlist(i - 1).plink
                 Next
                 '------------------
                 SelectPrim()
@@ -73,8 +73,8 @@ Partial Public Class FrmNorvaNex
                     System.Windows.Forms.Application.DoEvents()
                     ProgressBar.Value = i
                     ' A NoLink error means the stored link no longer resolves, so the index moves
-                    ' on and the next stored link is tried. Any other ApiException leaves this
-                    ' retry loop with no new current primitive set.
+                    ' on and the next stored link is tried; past the last one the loop ends. Any
+                    ' other ApiException leaves this retry loop with no new current primitive set.
                     Do
                         Try
                             CurPrimitive(ln, op, cline(i))
@@ -83,6 +83,7 @@ Partial Public Class FrmNorvaNex
                             If ex.ErrorOccurred(AppErrorType.VectorError, AppError.NoLink) Then
                                 ' continue as command completed in error
                                 i = i + 1
+                                If i > selprmnum Then Exit While
                             Else
                                 Exit Do
                             End If
