@@ -1074,9 +1074,10 @@ API int CadSetScanPoly(int32_t n, Vec *pts) { return setpoly(__func__, D ? &D->s
 
 /* ===================== H. Selection ===================== */
 API int CadSelectObject(void) { DOC(0); normsel(D, 1); D->mode = 1; return 1; }
-/* SelectPrim in primitive mode starts a new selection: the program copies the selected lines out,
- * calls it, then selects only those it keeps (texts in MnuAibanleave, circles in MnuFindCircle). */
-API int CadSelectPrim(void) { DOC(0); if (D->mode == 2) D->nsel = 0; normsel(D, 2); D->mode = 2; return 1; }
+/* SelectPrim starts a new selection: the program copies the selected lines out, calls it, then
+ * selects only those it keeps (texts in MnuAibanleave, circles in MnuFindCircle); from object mode
+ * it then selects, colours and deselects one line at a time (MnuReverseWeb, MnuGiveWebColor). */
+API int CadSelectPrim(void) { DOC(0); D->nsel = 0; D->mode = 2; return 1; }
 API int CadGetSelectMode(void) { DOC(-1); return D->mode; }
 API int CadSelectAdd(void) {
     if (D && D->mode == 2) {
