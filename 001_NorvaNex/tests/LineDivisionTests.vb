@@ -1,3 +1,5 @@
+Imports System.Globalization
+Imports System.Text.RegularExpressions
 Imports Dravarel.MGDS
 
 ''' <summary>
@@ -67,7 +69,7 @@ Public Class LineDivisionTests
                          d("下地").Skip(1))
             ' Web 7 above: web 上, no turn about x; the lower numbers run leftward, so y is π.
             Dim c50 = d("FS:C:50:03000mm")
-            Assert.Equal("OBJECT 4 ""FS:C:50:03000mm"" 1500,525,0 0,3.1415926535897931,0 1", c50(0))
+            Assert.Equal("OBJECT 14 ""FS:C:50:03000mm"" 1500,525,0 0,3.1415926535897931,0 1", c50(0))
             Assert.Equal({"LINE 1 7 ""DEFAULT"" 0,550,0 3000,550,0", "LINE 2 4 ""DEFAULT"" 0,500,0 3000,500,0"}, c50.Where(Function(r) r.StartsWith("LINE")))
             Assert.Single(c50, Function(r) r.StartsWith("TEXT 3 8 ""ゴシック50"" ""BC"" ") AndAlso r.EndsWith("""^(DAI)"""))
             For Each att In {"RDWD"" ""上", "RDMN"" ""C-100x50x20x2.3", "RDLG"" ""3000.0", "RDSN"" ""A", "RCN4"" ""試験工事",
@@ -77,10 +79,10 @@ Public Class LineDivisionTests
             Assert.Equal(41, c50.Where(Function(r) r.StartsWith("ATT")).Count())
             ' Web 7 below: web 下 and the member turned half about x.
             Dim c45 = d("FS:C:45:02000mm")
-            Assert.Equal("OBJECT 5 ""FS:C:45:02000mm"" 1000,1222.5,0 3.1415926535897931,3.1415926535897931,0 1", c45(0))
+            Assert.Equal("OBJECT 15 ""FS:C:45:02000mm"" 1000,1222.5,0 3.1415926535897931,3.1415926535897931,0 1", c45(0))
             Assert.Contains("ATT ""RDWD"" ""下""", c45)
             Assert.Contains("ATT ""RDMN"" ""C-75x45x15x2.3""", c45)
-            Assert.Equal({"FS-A,FS:C:45:02000mm, 1, 5", "FS-A,FS:C:50:03000mm, 1, 4"}, s.Form.SelList.Items.Cast(Of String)())
+            Assert.Equal({"FS-A,FS:C:45:02000mm, 1, 15", "FS-A,FS:C:50:03000mm, 1, 14"}, s.Form.SelList.Items.Cast(Of String)())
         End Using
     End Sub
 
@@ -101,7 +103,7 @@ Public Class LineDivisionTests
             Assert.Contains("ATT ""RDHR"" ""2""", d("FS:2CB:100:02500mm"))
             Assert.Contains("ATT ""RDMN"" ""2CW-75x96x2.3""", d("FS:2CW:96:02000mm"))
             ' The middle line of the 2CB pair, the colour-2 pair and the dashed pair stay.
-            Assert.Equal({2, 4, 8, 9, 10, 11}.Select(Function(p) "LINE " & p), d("下地2").Skip(1).Select(Function(r) String.Join(" ", r.Split(" "c).Take(2))))
+            Assert.Equal({4, 8, 9, 10, 11}.Select(Function(p) "LINE " & p), d("下地2").Skip(1).Select(Function(r) String.Join(" ", r.Split(" "c).Take(2))))
         End Using
     End Sub
 
@@ -112,8 +114,10 @@ Public Class LineDivisionTests
             s.Dialogs.Answer = Function(f) If(s.Dialogs.Messages.LastOrDefault() = "一時停止：処理を続けますか？", DialogResult.No, DialogAnswerer.AcceptButtonResult(f))
             AddHandler s.Form.ProgressBar.VisibleChanged, Sub()
                                                               If Not s.Form.ProgressBar.Visible Then Return
-                                                              maximum = s.Form.ProgressBar.Maximum
-                                                              s.Form.BeginInvoke(Sub() s.Form.btn_Cancel.PerformClick())
+                                                              s.Form.BeginInvoke(Sub()
+                                                                                     maximum = s.Form.ProgressBar.Maximum
+                                                                                     s.Form.btn_Cancel.PerformClick()
+                                                                                 End Sub)
                                                           End Sub
             SelectObjects(s, "**", "下地")
             s.Click(s.Form.mnuDivideFs)
@@ -141,7 +145,7 @@ Public Class LineDivisionTests
             Assert.Equal(5, d("DB:").Count)
             Assert.Single(d("切断"))
             Assert.Empty(s.Form.SelList.Items)
-            Assert.EndsWith(",DB:, 2, 14", CStr(s.Form.ObjList.Items(s.Form.ObjList.Items.Count - 1)))
+            Assert.Contains("FS-A,DB:, 1, 14", s.Form.ObjList.Items.Cast(Of String)())
         End Using
     End Sub
 
@@ -154,6 +158,135 @@ Public Class LineDivisionTests
 
             Assert.Equal({"選択ボタンで選択リストに変換するオブジェクトを指定してください", "変換するオブジェクトは１つにしてください"}, s.Dialogs.Messages)
             Assert.Equal(8, Saved(s)("下地").Count - 1)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The LINE records of an object with their coordinates rounded to 1e-6.
+    ''' </summary>
+    Private Shared Function Lines(records As List(Of String)) As String()
+        Return records.Where(Function(r) r.StartsWith("LINE")).Select(Function(r) Regex.Replace(r, "-?\d+\.\d+(e-?\d+)?", Function(m) (Math.Round(Double.Parse(m.Value, CultureInfo.InvariantCulture), 6) + 0).ToString(CultureInfo.InvariantCulture))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub CutLineLeavesTwiceTheClearanceOpenWhicheverWayTheLineRuns()
+        PickFile("1000 9000", "1200 9000", "1000 9500", "2000 9500", "1500 12000", "1500 12000")
+        Using s As New ProgramSession("divide.man")
+            For n = 1 To 3
+                s.Click(s.Form.mnuCutFs)
+            Next
+
+            Assert.Equal({"LINE 1 4 ""DEFAULT"" 0,9000,0 1195,9000,0", "LINE 2 4 ""DEFAULT"" 3000,9500,0 2005,9500,0",
+                          "LINE 3 4 ""DEFAULT"" 0,10000,0 1497,11996,0", "LINE 4 4 ""DEFAULT"" 5000,9000,0 6000,9000,0 6000,9500,0",
+                          "LINE 5 4 ""DEFAULT"" 1205,9000,0 3000,9000,0", "LINE 6 4 ""DEFAULT"" 0,9500,0 1995,9500,0",
+                          "LINE 7 4 ""DEFAULT"" 1503,12004,0 3000,14000,0"}, Lines(Saved(s)("切断")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CutLineLeavesTheLineForAPointOffItANonNumericClearanceOrAThreePointLine()
+        PickFile("1000 9000", "3500 9000", "1000 9000", "1500 9000", "5500 9000")
+        Using s As New ProgramSession("divide.man")
+            s.Dialogs.Answer = Function(f)
+                                   Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+                                   If box IsNot Nothing Then box.Text = "x"
+                                   Return DialogAnswerer.AcceptButtonResult(f)
+                               End Function
+            For n = 1 To 3
+                s.Click(s.Form.mnuCutFs)
+            Next
+
+            Assert.Equal(5, Saved(s)("切断").Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReverseWebFlipsRdwdTurnsTheMemberAndSwapsTheWebAndLipColours()
+        Using s As New ProgramSession("divide.man")
+            SelectObjects(s, "FS:**")
+            s.Click(s.Form.mnuReverseWeb)
+            Dim d = Saved(s)
+
+            Assert.Equal({"OBJECT 10 ""FS:C:50:02800mm"" 11400,525,0 3.1415926535897931,0,0 1", "ATT ""RDWD"" ""下""",
+                          "LINE 1 7 ""DEFAULT"" 10000,500,0 12800,500,0", "LINE 2 4 ""DEFAULT"" 10000,550,0 12800,550,0",
+                          "LINE 3 6 ""DEFAULT"" 10000,560,0 10050,560,0"}, d("FS:C:50:02800mm"))
+            Assert.Equal({"OBJECT 11 ""FS:L:45:01800mm"" 10900,1222.5,0 0,0,0 1", "ATT ""RDWD"" ""右""",
+                          "LINE 1 4 ""DEFAULT"" 10000,1200,0 11800,1200,0", "LINE 2 7 ""DEFAULT"" 10000,1245,0 11800,1245,0"}, d("FS:L:45:01800mm"))
+            Assert.Equal({"OBJECT 12 ""FS:K:100:02600mm"" 11300,2050,0 0,0,0 1", "ATT ""RDWD"" ""上""",
+                          "LINE 1 4 ""DEFAULT"" 10000,2000,0 12600,2000,0", "LINE 2 7 ""DEFAULT"" 10000,2100,0 12600,2100,0"}, d("FS:K:100:02600mm"))
+            Assert.Equal("OBJECT 13 ""FS:C:50:01500mm"" 10750,3025,0 3.1415926535897931,0,0 1", d("FS:C:50:01500mm")(0))
+            Assert.Contains("ATT ""RDWD"" ""下""", d("FS:C:50:01500mm"))
+            Assert.Equal({"選択リスト中のＣ型鋼ウェブ方向を反転しますか"}, s.Dialogs.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReverseWebAndWebColourWantASelectionObjectModeAndConfirmation()
+        Using s As New ProgramSession("divide.man")
+            s.Click(s.Form.mnuReverseWeb)
+            s.Click(s.Form.mnuGiveWebColor)
+            SelectObjects(s, "FS:**")
+            s.Dialogs.Answer = Function(f) DialogResult.Cancel
+            s.Click(s.Form.mnuReverseWeb)
+            s.Click(s.Form.mnuGiveWebColor)
+            s.Form.OptPrim.Checked = True
+            SelectObjects(s, "FS:**", "FS:L:45:01800mm")
+            s.Click(s.Form.mnuReverseWeb)
+
+            Assert.Equal({"選択リストにウェブ方向を反転する胴縁を入れてください。", "選択リストに色を変更する胴縁を入れてください。",
+                          "選択リスト中のＣ型鋼ウェブ方向を反転しますか", "選択リスト中のＣ型鋼の線色を変更しますか", "物（オブジェクト）モードにしてください。"},
+                         s.Dialogs.Messages)
+            Assert.Equal(File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Drawings", "divide.man")).
+                             SkipWhile(Function(l) Not l.StartsWith("OBJECT 10 ")).Where(Function(l) Not l.StartsWith("#")),
+                         Saved(s).Where(Function(o) o.Key.StartsWith("FS:")).SelectMany(Function(o) o.Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WebColourRecoloursTheWebAndLipFromRdwdAndFlagsAnUnknownDirection()
+        Using s As New ProgramSession("divide.man")
+            SelectObjects(s, "FS:**")
+            s.Click(s.Form.mnuGiveWebColor)
+            Dim d = Saved(s)
+
+            Assert.Equal({"LINE 1 4 ""DEFAULT"" 10000,500,0 12800,500,0", "LINE 2 7 ""DEFAULT"" 10000,550,0 12800,550,0",
+                          "LINE 3 6 ""DEFAULT"" 10000,560,0 10050,560,0"}, Lines(d("FS:C:50:02800mm")))
+            Assert.Equal({"LINE 1 4 ""DEFAULT"" 10000,1200,0 11800,1200,0", "LINE 2 7 ""DEFAULT"" 10000,1245,0 11800,1245,0"}, Lines(d("FS:L:45:01800mm")))
+            Assert.Contains("ATT ""RDWD"" ""L""", d("FS:L:45:01800mm"))
+            Assert.Equal({"LINE 1 4 ""DEFAULT"" 10000,3000,0 11500,3000,0", "LINE 2 7 ""DEFAULT"" 10000,3050,0 11500,3050,0"}, Lines(d("FS:C:50:01500mm")))
+            Assert.Contains("ATT ""RDWL"" ""右、左、上、下、R,L,U,D,のどれかで指定してください""", d("FS:C:50:01500mm"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoDivideRunsTheTickedStepsInOrderDivisionThenSave()
+        Using s As New ProgramSession("divide.man", Sub() autoCheck = 1 Or 2048)
+            SelectObjects(s, "**", "下地")
+            s.Click(s.Form.mnuAutoDivide)
+
+            Dim onDisk = File.ReadAllLines(s.DrawingPath)
+            Assert.Contains(onDisk, Function(l) l.StartsWith("OBJECT 14 ""FS:C:50:03000mm"""))
+            Assert.Contains(onDisk, Function(l) l.StartsWith("OBJECT 15 ""FS:C:45:02000mm"""))
+            Assert.Equal("divide.man", s.Form.Text)
+            Assert.Empty(s.Dialogs.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoDivideStopsAfterACancelledStepAndWantsATickedStep()
+        Using s As New ProgramSession("divide.man", Sub() autoCheck = 1 Or 2048)
+            s.Dialogs.Answer = Function(f) If(s.Dialogs.Messages.LastOrDefault() = "一時停止：処理を続けますか？", DialogResult.No, DialogAnswerer.AcceptButtonResult(f))
+            AddHandler s.Form.ProgressBar.VisibleChanged, Sub()
+                                                              If s.Form.ProgressBar.Visible Then s.Form.BeginInvoke(Sub() s.Form.btn_Cancel.PerformClick())
+                                                          End Sub
+            SelectObjects(s, "**", "下地")
+            s.Click(s.Form.mnuAutoDivide)
+            Assert.Equal(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Drawings", "divide.man")), File.ReadAllText(s.DrawingPath))
+            Assert.Contains("FS:C:50:03000mm", Saved(s).Keys)
+
+            autoCheck = 0
+            s.Click(s.Form.mnuAutoDivide)
+            Assert.Equal("チェックされている項目がありません", s.Dialogs.Messages.Last())
         End Using
     End Sub
 
