@@ -347,6 +347,10 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                 .TxtHasami.Text = processDualPieceClearance
                 .CmbHd.Text = processHd
+                ' OK sets maxLLine from the (hidden) L-line list, so it holds the table too.
+                For i = 0 To maxLLine - 1
+                    .LLine.Items.Add(processLLine(i))
+                Next
 
                 .RadioButtonFor(processPieceHole).Checked = True
 

@@ -309,7 +309,13 @@ Partial Public Class FrmNorvaNex
         Using retForm = New FrmFSSetup
             retForm.Text = "胴縁線分割　初期値の入力"
             retForm.TxtPrgName.Text = processProject
-            retForm.TxtLimitDate.Text = processLimitDate
+            retForm.TxtStreetName.Text = processStreetName
+            retForm.TxtYoungName.Text = processYoungDirection
+            retForm.TxtOldstreet.Text = processOldStreet
+            retForm.TxtPackno.Text = PackingNum
+            retForm.TxtTop.Text = processTopName
+            retForm.TxtBtm.Text = processBtmName
+            retForm.TxtLimitDate.Value = CDate(processLimitDate)
             retForm.CmbPaint.Text = processPaint
             retForm.Txtclear0.Text = Format$(processClearance, "###0")
             retForm.Txtclear1.Text = Format$(process2HoleClearance, "###0")
@@ -387,7 +393,7 @@ Partial Public Class FrmNorvaNex
                 processProject = retForm.TxtPrgName.Text
                 processStreetName = retForm.TxtStreetName.Text
                 processOldStreet = retForm.TxtOldstreet.Text
-                processLimitDate = retForm.TxtLimitDate.Text
+                processLimitDate = retForm.TxtLimitDate.Value.ToShortDateString()
                 processPaint = retForm.CmbPaint.Text
                 ' CSng and CInt throw on empty or non-numeric text. Only the SafeConvert fields
                 ' fall back to defaults (2, 7, 60).

@@ -55,7 +55,7 @@ Public NotInheritable Class DialogAnswerer
     ''' Closes a dialog as its accept button would, a message box with OK or Yes.
     ''' </summary>
     Public Shared Function AcceptButtonResult(f As Form) As DialogResult
-        If f.AcceptButton IsNot Nothing Then Return f.AcceptButton.DialogResult
+        If f.AcceptButton IsNot Nothing AndAlso f.AcceptButton.DialogResult <> DialogResult.None Then Return f.AcceptButton.DialogResult
         Dim yes = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Yes")
         Return If(yes Is Nothing, DialogResult.OK, DialogResult.Yes)
     End Function
