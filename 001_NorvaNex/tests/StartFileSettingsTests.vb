@@ -17,8 +17,9 @@ Public Class StartFileSettingsTests
 
     ''' <summary>
     ''' An answer that hands each dialog of type T once to act, which fills, clicks and closes it as
-    ''' a user would (one it leaves open is cancelled), and accepts every other box. act runs from the message loop, outside the
-    ''' answerer's timer, so the timer answers the boxes its clicks bring up.
+    ''' a user would (one it leaves open is cancelled), and accepts every other box. act runs from
+    ''' the message loop, outside the answerer's timer, so the timer answers the boxes its clicks
+    ''' bring up.
     ''' </summary>
     Private Shared Function OnDialog(Of T As Form)(act As Action(Of T)) As Func(Of Form, DialogResult)
         Dim done As New HashSet(Of Form)
@@ -111,15 +112,18 @@ Public Class StartFileSettingsTests
     <Fact>
     Public Sub FrmKeyRefusesAWrongPin()
         WriteLicensedInitFile()
+        Dim result As DialogResult
         Using dialogs As New DialogAnswerer(OnDialog(Sub(k As FrmKey)
                                                          k.TxtPwd.Text = Trim(Str((CorrectPassword(k.LBLID.Text, installDate) + 1) Mod 10000))
                                                          k.CmdOK.PerformClick()
+                                                         result = k.DialogResult
                                                      End Sub))
             Using key As New FrmKey
                 key.LBLID.Text = userSerialNumber
-                ' Cancel is what makes CheckPassword write the init file and end the program.
-                Assert.Equal(DialogResult.Cancel, key.ShowDialog())
+                key.ShowDialog()
             End Using
+            ' Cancel is what makes CheckPassword write the init file and end the program.
+            Assert.Equal(DialogResult.Cancel, result)
             Assert.Equal({"パスワードをご確認ください"}, dialogs.Messages)
         End Using
     End Sub
