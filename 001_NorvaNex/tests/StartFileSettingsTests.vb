@@ -8,14 +8,6 @@ Imports Dravarel.MGDS
 Public Class StartFileSettingsTests
 
     ''' <summary>
-    ''' An installed program has its steel catalogue: without it every start asks about it.
-    ''' </summary>
-    Public Sub New()
-        Dim csv = Path.Combine(Home, "materials.csv")
-        If Not File.Exists(csv) Then File.WriteAllLines(csv, {"型鋼名,単位重量(kg/m)", "C-100x50x20x2.3,4.06"})
-    End Sub
-
-    ''' <summary>
     ''' An answer that hands each dialog of type T once to act, which fills, clicks and closes it as
     ''' a user would (one it leaves open is cancelled), and accepts every other box. act runs from
     ''' the message loop, outside the answerer's timer, so the timer answers the boxes its clicks
@@ -68,6 +60,7 @@ Public Class StartFileSettingsTests
     <Fact>
     Public Sub J01_FirstStartCreatesTheInitFileAndAsksForTheNameAndThePin()
         ' A first start: no init file, and no user name in the fresh process.
+        WriteSteelCatalogue()
         DeleteReadOnly(InitFilePath)
         userName = Nothing
         Dim keyShown = False, vendorFrameShown = True

@@ -82,6 +82,8 @@ Public NotInheritable Class ProgramSession
 
     Public Sub New(Optional drawing As String = Nothing, Optional configure As Action = Nothing)
         WriteLicensedInitFile(configure)
+        WriteSteelCatalogue()
+        Dialogs.Messages.Clear()
         _Form = New FrmNorvaNex()
         Form.Show()
         Application.DoEvents()
@@ -149,6 +151,19 @@ Public Module TestFiles
             File.SetAttributes(path, FileAttributes.Normal)
             File.Delete(path)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The steel catalogue an installed program has (else every start asks about it): the built-in
+    ''' table, where there is none.
+    ''' </summary>
+    Public Sub WriteSteelCatalogue()
+        If File.Exists(Path.Combine(Home, "materials.csv")) Then Return
+        Dim catalogue As New Materials()
+        Using New DialogAnswerer(Function(f) DialogResult.Cancel)
+            catalogue.Load()
+        End Using
+        catalogue.Save()
     End Sub
 
     ''' <summary>
