@@ -1075,9 +1075,10 @@ API int CadSetScanPoly(int32_t n, Vec *pts) { return setpoly(__func__, D ? &D->s
 
 /* ===================== H. Selection ===================== */
 API int CadSelectObject(void) { DOC(0); normsel(D, 1); D->mode = 1; return 1; }
-/* SelectPrim starts a new selection, in either mode: the program copies the selected lines out,
- * calls it, then selects only those it keeps (texts in MnuAibanleave, circles in MnuFindCircle,
- * the piece lines of the listed objects in MnuDelPiece). */
+/* SelectPrim starts a new selection: the program copies the selected lines out, calls it, then
+ * selects only those it keeps (texts in MnuAibanleave, circles in MnuFindCircle); from object mode
+ * it then selects, colours and deselects one line at a time (MnuReverseWeb, MnuGiveWebColor), or
+ * gathers the piece lines of the listed objects to cut (MnuDelPiece). */
 API int CadSelectPrim(void) { DOC(0); D->nsel = 0; D->mode = 2; return 1; }
 API int CadGetSelectMode(void) { DOC(-1); return D->mode; }
 API int CadSelectAdd(void) {
