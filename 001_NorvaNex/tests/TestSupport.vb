@@ -87,8 +87,6 @@ Public NotInheritable Class ProgramSession
         _Form = New FrmNorvaNex()
         Form.Show()
         Application.DoEvents()
-        ' A fresh home has no steel catalogue yet: that start-up message is not the job's.
-        Dialogs.Messages.Clear()
         If drawing IsNot Nothing Then
             _DrawingPath = CopyDrawing(drawing)
             Dialogs.Files.Enqueue(DrawingPath)
