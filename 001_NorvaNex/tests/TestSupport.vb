@@ -58,7 +58,7 @@ Public NotInheritable Class DialogAnswerer
     Public Shared Function AcceptButtonResult(f As Form) As DialogResult
         Dim buttons = f.Controls.OfType(Of Button)().Select(Function(b) b.Text).ToList()
         If buttons.Contains("Retry") Then Return DialogResult.Cancel
-        If f.AcceptButton IsNot Nothing Then Return f.AcceptButton.DialogResult
+        If f.AcceptButton IsNot Nothing AndAlso f.AcceptButton.DialogResult <> DialogResult.None Then Return f.AcceptButton.DialogResult
         Return If(buttons.Contains("Yes"), DialogResult.Yes, DialogResult.OK)
     End Function
 
