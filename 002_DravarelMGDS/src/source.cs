@@ -2271,9 +2271,10 @@ namespace Dravarel.MGDS
         /// </summary>
         ENTIRE = In,
         /// <summary>
-        /// The program's name for Out.
+        /// The program's name for On as well (partly inside): the lintel and shutter-box jobs scan
+        /// the strips near a member with it.
         /// </summary>
-        Outside = Out,
+        Outside = On,
         /// <summary>
         /// The program's name for On: partly inside.
         /// </summary>
