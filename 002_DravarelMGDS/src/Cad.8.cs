@@ -1003,15 +1003,15 @@ public struct Hit {
 /// Moves a Bspline curve knot and re-interpolates the Bspline chord.
 /// </summary>
 /// <summary>
-/// Selects the vertex VertexMove moves by its position rather than its index.
+/// Selects the vertex VertexMove moves by the end of the line rather than by its index.
 /// </summary>
 public enum MoveType {
 	/// <summary>
-	/// The vertex nearest to the new position.
+	/// The nearest end: the line's first vertex.
 	/// </summary>
 	e_Nearest = -1,
 	/// <summary>
-	/// The vertex farthest from the new position.
+	/// The farthest end: the line's last vertex.
 	/// </summary>
 	e_Farthest = -2
 }

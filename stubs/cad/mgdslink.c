@@ -18,7 +18,7 @@
  * CreateTextEx, CreateCircle, Paste) makes what it made current and the selection, so the
  * SetColour/SetLineStyle/SetCharStyle/SetJust calls the program makes right after it style
  * the new item. VertexMove takes 0-based vertex numbers (0 = first point), or -1 for the
- * vertex nearest to the position and -2 for the farthest.
+ * nearest end of the line (its first point) and -2 for the farthest (its last point).
  *
  * Drawing file format (plain UTF-8 text, one record a line; '#' starts a comment line).
  * Strings are in double quotes with \" \\ \n \t escapes; a point is x,y,z (z may be left
@@ -266,8 +266,11 @@ static double dot(Vec a, Vec b) { return a.x * b.x + a.y * b.y + a.z * b.z; }
 static Vec cross(Vec a, Vec b) { return (Vec){a.y * b.z - a.z * b.y, a.z * b.x - a.x * b.z, a.x * b.y - a.y * b.x}; }
 static double dist2(Vec a, Vec b) { return hypot(a.x - b.x, a.y - b.y); }
 /* R = Rz(a.z) * Ry(a.y) * Rx(a.x) */
+/* sine and cosine, exact at right angles (sin(pi) is 0, not 1.2e-16), so that quarter and half
+ * turns keep horizontal lines horizontal */
+static double exact(double v) { return fabs(v) < 1e-12 ? 0 : v; }
 static void rmat(Vec a, double m[3][3]) {
-    double cx = cos(a.x), sx = sin(a.x), cy = cos(a.y), sy = sin(a.y), cz = cos(a.z), sz = sin(a.z);
+    double cx = exact(cos(a.x)), sx = exact(sin(a.x)), cy = exact(cos(a.y)), sy = exact(sin(a.y)), cz = exact(cos(a.z)), sz = exact(sin(a.z));
     m[0][0] = cz * cy; m[0][1] = cz * sy * sx - sz * cx; m[0][2] = cz * sy * cx + sz * sx;
     m[1][0] = sz * cy; m[1][1] = sz * sy * sx + cz * cx; m[1][2] = sz * sy * cx - cz * sx;
     m[2][0] = -sy;     m[2][1] = cy * sx;                m[2][2] = cy * cx;
@@ -337,6 +340,8 @@ static int classify(const Vec *p, int n, const Vec *poly, int m) {
     }
     return m >= 3 && inpoly(p[0], poly, m) ? 0 : 1;
 }
+/* a scan for On takes what is partly inside: the crossing and the wholly inside */
+static int scanhit(int cls, int mode) { return cls == mode || (mode == 2 && cls == 0); }
 static int clsprim(const Prim *p, const Vec *poly, int m) { flatten(p); return classify(fl, nfl, poly, m); }
 static int clsobj(const Obj *o, const Vec *poly, int m) {
     if (!o->np) return classify(&o->hook, 1, poly, m);
@@ -1011,7 +1016,7 @@ static int objscan(int mode, const char *w, double box[4]) {
             if (box) {
                 extent(o, e);
                 if (e[2] < box[0] || e[0] > box[2] || e[3] < box[1] || e[1] > box[3]) continue;
-            } else if (clsobj(o, D->scan, D->nscan) != mode) continue;
+            } else if (!scanhit(clsobj(o, D->scan, D->nscan), mode)) continue;
             *PUSH(D->os, D->nos) = (ObjPair){D->g.lay[i].llink, o->vlink};
         }
     if (!D->nos) return 0;
@@ -1042,7 +1047,7 @@ API int CadObjectNext(void) {
 static int priscan(Obj *o, int mode) {
     D->pl = D->cl; D->po = D->co; D->nps = D->ips = 0;
     for (int i = 0; i < o->np; i++)
-        if (mode < 0 || clsprim(&o->p[i], D->scan, D->nscan) == mode) *PUSH(D->ps, D->nps) = o->p[i].plink;
+        if (mode < 0 || scanhit(clsprim(&o->p[i], D->scan, D->nscan), mode)) *PUSH(D->ps, D->nps) = o->p[i].plink;
     D->cp = D->nps ? D->ps[0] : 0;
     return D->nps > 0;
 }
@@ -1074,7 +1079,8 @@ API int CadSetScanPoly(int32_t n, Vec *pts) { return setpoly(__func__, D ? &D->s
 
 /* ===================== H. Selection ===================== */
 API int CadSelectObject(void) { DOC(0); normsel(D, 1); D->mode = 1; return 1; }
-API int CadSelectPrim(void) { DOC(0); normsel(D, 2); D->mode = 2; return 1; }
+/* from object mode the selected objects are dropped: primitive mode starts a selection of its own */
+API int CadSelectPrim(void) { DOC(0); if (D->mode == 1) D->nsel = 0; normsel(D, 2); D->mode = 2; return 1; }
 API int CadGetSelectMode(void) { DOC(-1); return D->mode; }
 API int CadSelectAdd(void) {
     if (D && D->mode == 2) {
@@ -1282,9 +1288,7 @@ API int CadVertexMove(int32_t vertex, const Vec *pos, int32_t redraw) {
     CURPRI;
     Vec w = toW(*pos);
     int k = vertex;
-    if (vertex == -1 || vertex == -2)
-        for (int i = k = 0; i < p->np; i++)
-            if (vertex == -1 ? dist2(p->pt[i], w) < dist2(p->pt[k], w) : dist2(p->pt[i], w) > dist2(p->pt[k], w)) k = i;
+    if (vertex == -1 || vertex == -2) k = vertex == -1 ? 0 : p->np - 1;   /* the near and the far end */
     if (k < 0 || k >= p->np) return FAIL(E_PARAM);
     snap(D);
     curpri(__func__)->pt[k] = w;
