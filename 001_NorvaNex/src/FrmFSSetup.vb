@@ -173,9 +173,8 @@ Public Class FrmFSSetup
         ' This is reached only when every check above passes. Any failed check exits first and
         ' leaves the dialog open for correction.
         Me.DialogResult = Windows.Forms.DialogResult.OK
-        ' maxLLine is set only on a successful confirm, so cancelling leaves its previous value,
-        ' and only from a shown list: the direct-mounting settings hide it unfilled.
-        If LLine.Visible Then maxLLine = LLine.Items.Count
+        ' maxLLine is set only on a successful confirm, so cancelling leaves its previous value.
+        maxLLine = LLine.Items.Count
 
     End Sub
 
