@@ -136,6 +136,8 @@ Public Class StartFileSettingsTests
         End Using
         Assert.Equal({"C-99x45x15x2.3", "L-40x40x3"}, beamTypes)
         Assert.Equal({"C-99x45x15x2.3,4.5", "L-40x40x3,1.83"}, File.ReadAllLines(csv))
+        ' Later sessions start from the built-in catalogue again.
+        File.Delete(csv)
     End Sub
 
     <Fact>

@@ -48,6 +48,8 @@ Public Class StartupTests
 
         m.Save()
         Assert.Equal({"C-100x50x20x2.3,4.06", """L-50x50,6"",2.5"}, File.ReadAllLines(csvPath, Encoding.UTF8))
+        ' Later sessions start from the built-in catalogue again.
+        File.Delete(csvPath)
     End Sub
 
     <Fact>
