@@ -347,6 +347,10 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                 .TxtHasami.Text = processDualPieceClearance
                 .CmbHd.Text = processHd
+                ' OK sets maxLLine from the (hidden) L-line list, so it holds the table too.
+                For i = 0 To maxLLine - 1
+                    .LLine.Items.Add(processLLine(i))
+                Next
 
                 .RadioButtonFor(processPieceHole).Checked = True
 
@@ -425,12 +429,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Dravarel.MGDS.Cad.CurObjLink(selobjlist(i).vlink)
                             ' Renaming to GP: lets the axis-piece import accept these objects.
                             Dravarel.MGDS.Cad.CurObjName("GP:")
+                            Dravarel.MGDS.Cad.AttVal("RDCR", setup.Txtclear0.Text)
+                            Dravarel.MGDS.Cad.AttVal("RDC2", setup.Txtclear1.Text)
 
                         Next i
-                        ' These run once after the loop, while the last selected object is
-                        ' current.
-                        Dravarel.MGDS.Cad.AttVal("RDCR", setup.Txtclear0.Text)
-                        Dravarel.MGDS.Cad.AttVal("RDC2", setup.Txtclear1.Text)
 
                         AddObjectToList()
 
