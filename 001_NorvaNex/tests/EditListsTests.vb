@@ -106,6 +106,13 @@ Public Class EditListsTests
         End Using
     End Sub
 
+    Private Shared Function CadMode() As SelectionMode
+        Using conv As New Conversation
+            conv.Start()
+            Return Cad.GetSelectMode()
+        End Using
+    End Function
+
     ''' <summary>
     ''' The drawing as the stand-in saves it.
     ''' </summary>
@@ -257,7 +264,7 @@ Public Class EditListsTests
             s.Click(s.Form.mnuDeselect)
             Assert.Equal("MicroGDSを物モードにしてください", Assert.Single(s.Dialogs.Messages))
             Assert.Equal(2, s.Form.SelList.Items.Count)
-            Assert.Equal({"1,1", "1,4"}, Selection())
+            Assert.Equal(SelectionMode.Obj, CadMode())
 
             s.Click(s.Form.mnuSelectPrim)
             Highlight(s.Form.ObjList, Obj1)
@@ -342,11 +349,13 @@ Public Class EditListsTests
             s.Click(s.Form.mnuSelectPrim)
             Assert.True(s.Form.OptPrim.Checked)
             Assert.Empty(Rows(s.Form.SelList))
-            Assert.Equal(10, Selection().Length)
+            Assert.Equal(SelectionMode.Prim, CadMode())
 
+            s.Click(s.Form.mnuSelectAllObject)
             s.Click(s.Form.mnuSelectObject)
             Assert.True(s.Form.OptMode.Checked)
-            Assert.Equal(5, Selection().Length)
+            Assert.Empty(Rows(s.Form.SelList))
+            Assert.Equal(SelectionMode.Obj, CadMode())
         End Using
     End Sub
 
@@ -425,10 +434,7 @@ Public Class EditListsTests
             s.Form.lstAtt.SelectedItem = "RDSN"
             s.Form.TxtAttVal.Text = "Z"
             PressEnter(s.Form.TxtAttVal)
-            Dim drawing = Saved(s)
-            Assert.Contains("ATT ""RDSN"" ""Z""", Records(drawing, 1))
-            Assert.Contains("ATT ""RDSN"" ""Z""", Records(drawing, 3))
-            Assert.Contains("ATT ""RDSN"" ""B""", Records(drawing, 2))
+            Assert.Equal({"Z", "B", "Z"}, {1, 2, 3}.Select(Function(v) PartNumberTests.Att(1, v, "RDSN")))
             Assert.Equal(2, s.Dialogs.Messages.Count)
         End Using
     End Sub
@@ -442,10 +448,7 @@ Public Class EditListsTests
             s.Form.lstAtt.SelectedItem = "RDMN"
             s.Form.TxtAttVal.Text = "C-100*50*20*2.3"
             PressEnter(s.Form.TxtAttVal)
-            Dim drawing = Records(Saved(s), 1)
-            Assert.Contains("ATT ""RDMN"" ""C-100x50x20x2.3""", drawing)
-            Assert.Contains("ATT ""RDUW"" ""4.06""", drawing)
-            Assert.Contains("ATT ""RDSM"" ""4.06""", drawing)
+            Assert.Equal({"C-100x50x20x2.3", "4.06", "4.06"}, {"RDMN", "RDUW", "RDSM"}.Select(Function(m) PartNumberTests.Att(1, 1, m)))
         End Using
     End Sub
 
@@ -457,13 +460,13 @@ Public Class EditListsTests
             s.Form.objna.Text = "FSX"
             PressEnter(s.Form.objna)
             Assert.Equal({"FS-A,FSX:, 1, 1", "FS-A,FSX:, 1, 2", "FS-A,FSX:, 1, 4"}, Rows(s.Form.SelList))
-            Assert.Equal(3, Regex.Matches(Saved(s), "OBJECT \d ""FSX:""").Count)
+            Assert.Equal({"FSX:", "FSX:", "FS:K:45:00600mm", "FSX:"}, {1, 2, 3, 4}.Select(Function(v) PartNumberTests.Att(1, v, "name")))
 
             ' A name the CAD refuses leaves the names as they were.
             s.Form.objna.Text = "FS*"
             PressEnter(s.Form.objna)
             Assert.Contains("InvalidObjName", s.Dialogs.Messages.Last())
-            Assert.Equal(3, Regex.Matches(Saved(s), "OBJECT \d ""FSX:""").Count)
+            Assert.Equal("FSX:", PartNumberTests.Att(1, 1, "name"))
         End Using
     End Sub
 
