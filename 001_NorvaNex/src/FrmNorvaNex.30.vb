@@ -528,6 +528,11 @@ Partial Public NotInheritable Class FrmNorvaNex
                         If kks > 0 And kkrad > 0 Then
                             lastPlate = tmpprc
                             Dim platep As String = Mid(tmpprc, kks + 1, kkrad - kks - 1)
+                            ' A slant over 0.1 rad is left out of the type, as in CompoOutputLoop.
+                            Dim slant As Integer = InStr(platep, "S")
+                            If slant > 1 AndAlso InStr(platep, "rad") > slant AndAlso Math.Abs(Val(Mid(platep, slant + 1))) > 0.1 Then
+                                platep = Strings.Left(platep, slant - 2)
+                            End If
                             holep = If(InStr(platep, "/P") > 0, CInt(Val(Mid(platep, InStr(platep, "/P") + 2))), 0)
                             ' 6 and 8 put the plate above the line, the others below.
                             Dim above As Boolean = tmpprc.StartsWith("6") Or tmpprc.StartsWith("8")
@@ -540,9 +545,11 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Else
                                 DrawNige3(holep, cv, xorg, xpos, movept, flange)
                             End If
-                            Dim pieceNo As Integer = CountPlate(platep, objname, holep, thruName, aiban)
-                            If Not repeated And pieceNo > 0 Then
-                                DrawPieceName(CharStyleName.Piece, pieceNo, If(onRight, GetPieceNamePositionRight(tmpprc, xorg, xpos, flange), GetPieceNamePositionLeft(tmpprc, xorg, xpos, flange)))
+                            ' Counted as CompoOutputLoop counts, but kept out of the per-piece
+                            ' counts its plate summaries print.
+                            CountPlate(PlateTypeName(platep, objname, holep), plop, maxplate, platetype, platecount, New Integer(limitOfPlateCount) {}, thruName, aiban)
+                            If Not repeated Then
+                                DrawPieceName(CharStyleName.Piece, plop, If(onRight, GetPieceNamePositionRight(tmpprc, xorg, xpos, flange), GetPieceNamePositionLeft(tmpprc, xorg, xpos, flange)))
                             End If
                         End If
                     Next
@@ -553,15 +560,21 @@ Partial Public NotInheritable Class FrmNorvaNex
                     CompoOutput(form, ytop, ylo, myscale, xorg, compono, prt, processType, myDocId, docid2, CInt(yhi), maxplate, platetype, platecount, tmpplatecount, plop, myllink, myvlink)
                 End If
 
-                ' 数量の台数. AddMaterialsCountFor3D leaves another object current, so it and the
-                ' member header come after CompoOutput, which needs the main member current.
+                ' 数量の台数. AddMaterialsCountFor3D reads the 3D partner in the distributed drawing
+                ' and leaves it current, so it and the member header come after CompoOutput, which
+                ' needs the main member current.
                 Dim materialsCount As Integer = GetMaterialsCount(beamType)
                 AddMaterialsCountForMagusa(compono, materialsCount)
+                Cad.DocFind(False, myDocId)
+                Cad.DocResynch()
                 AddMaterialsCountFor3D(compo2no, materialsCount)
 
+                ' The member header runs along the column, in axes turned as in PrintHeader.
                 Cad.DocFind(False, docid2)
                 Cad.DocResynch()
+                CadSetAxesAngle_90Degree()
                 PrintHeader2(thruName, aiban, holewide, ylo, yhi, beamType, packing, compono, number, length, materialsCount, arrowDirection, processType, xhi)
+                CadSetAxesAngleReset()
                 Cad.DrawExtent()
                 Cad.SaveView()
 
@@ -570,46 +583,6 @@ Partial Public NotInheritable Class FrmNorvaNex
                 lastmaterial = beamType
             Next i
         End Sub
-
-        ''' <summary>
-        ''' Counts one plate of the main member into the plate table and returns its number, under
-        ''' the type name CompoOutputLoop uses: an angle over 0.1 rad is dropped, WPL is PL, "/P-"
-        ''' is "/P " and a PL with a pitch on a 2CW member is RP. Past limitOfPlateCount types the
-        ''' plate is reported, not counted, and 0 is returned. tmpplatecount is left to
-        ''' CompoOutputLoop's summaries.
-        ''' </summary>
-        Private Function CountPlate(ByVal platep As String, ByVal oname As String, ByVal len1 As Integer, ByVal thruName As String, ByVal aiban As String) As Integer
-            Dim opa As Integer = InStr(platep, "S")
-            If opa > 1 And InStr(platep, "rad") > opa AndAlso Math.Abs(Val(Mid(platep, opa + 1))) > 0.1 Then
-                platep = Strings.Left(platep, opa - 2)
-            End If
-            If InStr(platep, "WPL") > 0 Then
-                Mid(platep, InStr(platep, "WPL"), 3) = " PL"
-                platep = Trim(platep)
-            End If
-            If InStr(platep, "/P-") > 0 Then
-                Mid(platep, InStr(platep, "/P-"), 3) = "/P "
-            End If
-            If InStr(oname, ":2CW:") > 0 And InStr(platep, "PL") > 0 And len1 > 0 Then
-                Mid(platep, InStr(platep, "PL"), 3) = "RP "
-            End If
-
-            For p As Integer = 1 To maxplate
-                If platetype(p) = platep Then
-                    platecount(p) += 1
-                    Return p
-                End If
-            Next
-            If maxplate < limitOfPlateCount Then
-                maxplate += 1
-                platetype(maxplate) = platep
-                platecount(maxplate) = 1
-                tmpplatecount(maxplate) = 0
-                Return maxplate
-            End If
-            MsgBox(PlatesOverErrorMessage(thruName, aiban))
-            Return 0
-        End Function
 
         Public Shared Sub PrintMachiningDrawingDocuments(form As FrmNorvaNex, pagecnt As Integer)
             ' 有効なアクティブウィンドウにする。

@@ -55,7 +55,6 @@ Partial Public NotInheritable Class FrmNorvaNex
             Dim jusl As String = ""
             Dim pbuf As Integer
             Dim mpf As Boolean = False
-            Dim msgexit As Boolean = False
             Dim q1, pa As Integer
             Dim mp As Integer
             Dim opa As Integer
@@ -764,26 +763,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         ' platep is the text inside the first pair of brackets, "H50/P100" in the
                         ' example. It is the key under which plates are counted, and the summary
                         ' loops parse it again.
-                        platep = Mid(olb, q1 + 1, pa - q1 - 1)
-
-                        If InStr(platep, "WPL") > 0 Then
-                            ' Mid overwrites exactly three characters with " PL", and Trim removes
-                            ' only outer spaces. A leading "WPL" therefore becomes "PL", while a
-                            ' "WPL" further in leaves a space in its place.
-                            Mid(platep, InStr(platep, "WPL"), 3) = " PL"
-                            platep = Trim(platep)
-
-                        End If
-
-                        If InStr(platep, "/P-") > 0 Then
-                            Mid(platep, InStr(platep, "/P-"), 3) = "/P "
-                        End If
-                        If InStr(oname, ":2CW:") > 0 And InStr(platep, "PL") > 0 And len1 > 0 Then
-                            ' Mid writes exactly three characters, so "RP " replaces "PL" together
-                            ' with the character after it; "PL9/P100" becomes "RP /P100". The
-                            ' summary loops recognise these types by their "RP" prefix.
-                            Mid(platep, InStr(platep, "PL"), 3) = "RP "
-                        End If
+                        platep = PlateTypeName(Mid(olb, q1 + 1, pa - q1 - 1), oname, len1)
 
                         q1 = InStr(shwl, "-")
                         pa = InStr(q1 + 1, shwl, "x")
@@ -794,51 +774,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                             End If
                         End If
 
-                        ' plop arrives ByVal and keeps the index of the last type matched, so a
-                        ' run of identical plates is counted without searching. The tables are
-                        ' used from index 1; index 0 is never searched.
-                        If platetype(plop) = platep Then
-                            ' Arrays are reference types, so these increments reach the caller
-                            ' even though the arrays are passed ByVal. platecount keeps the
-                            ' running total over every call. tmpplatecount holds only the count
-                            ' since its last summary and is zeroed when that summary line is
-                            ' written.
-                            platecount(plop) += 1
-                            tmpplatecount(plop) += 1
-                        Else
-
-                            ' When no stored type matches, the For leaves plop at maxplate + 1.
-                            ' That is the slot the new type takes once maxplate is incremented
-                            ' below, so the "p:" label drawn afterwards carries the new index.
-                            ' With maxplate = 0 the loop body never runs and plop ends at 1.
-                            For plop = 1 To maxplate
-                                msgexit = False
-                                If platep = platetype(plop) Then
-                                    platecount(plop) += 1
-                                    tmpplatecount(plop) += 1
-                                    msgexit = True
-                                    Exit For
-                                End If
-                            Next
-
-                            If msgexit = False Then
-                                ' New types are stored only up to index 100, the arrays' upper
-                                ' bound (limitOfPlateCount). Past that limit the type is
-                                ' reported with rdsn and rdai and is not counted.
-                                If maxplate < 100 Then
-
-                                    maxplate += 1
-
-                                    platetype(maxplate) = platep
-                                    platecount(maxplate) = 1
-                                    tmpplatecount(maxplate) = 1
-                                Else
-                                    MsgBox(PlatesOverErrorMessage(rdsn, rdai))
-                                End If
-
-                            End If
-
-                        End If
+                        CountPlate(platep, plop, maxplate, platetype, platecount, tmpplatecount, rdsn, rdai)
 
                         pt.x = basex + smpshut + 567
                         ' MCカラー記号書き込み（仮）
@@ -1468,19 +1404,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                         q1 = InStr(olb, "(")
                         pa = InStr(q1 + 1, olb, ")")
-                        platep = Mid(olb, q1 + 1, pa - q1 - 1)
-
-                        If InStr(platep, "WPL") > 0 Then
-                            Mid(platep, InStr(platep, "WPL"), 3) = " PL"
-                            platep = Trim(platep)
-                        End If
-
-                        If InStr(platep, "/P-") > 0 Then
-                            Mid(platep, InStr(platep, "/P-"), 3) = "/P "
-                        End If
-                        If InStr(oname, ":2CW:") > 0 And InStr(platep, "PL") > 0 And len1 > 0 Then
-                            Mid(platep, InStr(platep, "PL"), 3) = "RP "
-                        End If
+                        platep = PlateTypeName(Mid(olb, q1 + 1, pa - q1 - 1), oname, len1)
 
                         q1 = InStr(shwl, "-")
                         pa = InStr(q1 + 1, shwl, "x")
@@ -1492,35 +1416,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         End If
 
 
-                        If platetype(plop) = platep Then
-                            platecount(plop) += 1
-                            tmpplatecount(plop) += 1
-                        Else
-
-                            For plop = 1 To maxplate
-                                msgexit = False
-                                If platep = platetype(plop) Then
-                                    platecount(plop) += 1
-                                    tmpplatecount(plop) += 1
-                                    msgexit = True
-                                    Exit For
-                                End If
-                            Next
-
-                            If msgexit = False Then
-                                If maxplate < 100 Then
-
-                                    maxplate += 1
-
-                                    platetype(maxplate) = platep
-                                    platecount(maxplate) = 1
-                                    tmpplatecount(maxplate) = 1
-                                Else
-                                    MsgBox(PlatesOverErrorMessage(rdsn, rdai))
-                                End If
-                            End If
-
-                        End If
+                        CountPlate(platep, plop, maxplate, platetype, platecount, tmpplatecount, rdsn, rdai)
 
                         ' "p:" labels sit at basex - 680.5, between the leader text and the
                         ' member.
@@ -2057,6 +1953,89 @@ Partial Public NotInheritable Class FrmNorvaNex
 
             Loop
 
+        End Sub
+
+        ''' <summary>
+        ''' The type a plate is counted under: platep, the text inside the brackets of its code,
+        ''' with "WPL" written "PL", "/P-" written "/P " and, on a 2CW member (oname) whose plate
+        ''' has a pitch (len1), "PL" written "RP".
+        ''' </summary>
+        Private Shared Function PlateTypeName(ByVal platep As String, ByVal oname As String, ByVal len1 As Integer) As String
+            If InStr(platep, "WPL") > 0 Then
+                ' Mid overwrites exactly three characters with " PL", and Trim removes only outer
+                ' spaces. A leading "WPL" therefore becomes "PL", while a "WPL" further in leaves a
+                ' space in its place.
+                Mid(platep, InStr(platep, "WPL"), 3) = " PL"
+                platep = Trim(platep)
+
+            End If
+
+            If InStr(platep, "/P-") > 0 Then
+                Mid(platep, InStr(platep, "/P-"), 3) = "/P "
+            End If
+            If InStr(oname, ":2CW:") > 0 And InStr(platep, "PL") > 0 And len1 > 0 Then
+                ' Mid writes exactly three characters, so "RP " replaces "PL" together with the
+                ' character after it; "PL9/P100" becomes "RP /P100". The summary loops recognise
+                ' these types by their "RP" prefix.
+                Mid(platep, InStr(platep, "PL"), 3) = "RP "
+            End If
+            Return platep
+        End Function
+
+        ''' <summary>
+        ''' Counts one plate of type platep into the plate table and leaves its number in plop.
+        ''' maxplate, platetype and platecount carry the table across calls; tmpplatecount counts
+        ''' since the last plate summary. Past limitOfPlateCount types the plate is reported with
+        ''' rdsn and rdai, not counted, and plop is 0.
+        ''' </summary>
+        Private Shared Sub CountPlate(ByVal platep As String, ByRef plop As Integer, ByRef maxplate As Integer, ByVal platetype() As String, ByVal platecount() As Integer, ByVal tmpplatecount() As Integer, ByVal rdsn As String, ByVal rdai As String)
+            Dim msgexit As Boolean = False
+            ' plop keeps the index of the last type matched, so a run of identical plates is
+            ' counted without searching. The tables are used from index 1; index 0 is never
+            ' searched.
+            If platetype(plop) = platep Then
+                ' Arrays are reference types, so these increments reach the caller even though the
+                ' arrays are passed ByVal. platecount keeps the running total over every call.
+                ' tmpplatecount holds only the count since its last summary and is zeroed when
+                ' that summary line is written.
+                platecount(plop) += 1
+                tmpplatecount(plop) += 1
+            Else
+
+                ' When no stored type matches, the For leaves plop at maxplate + 1. That is the
+                ' slot the new type takes once maxplate is incremented below, so the "p:" label
+                ' drawn afterwards carries the new index. With maxplate = 0 the loop body never
+                ' runs and plop ends at 1.
+                For plop = 1 To maxplate
+                    msgexit = False
+                    If platep = platetype(plop) Then
+                        platecount(plop) += 1
+                        tmpplatecount(plop) += 1
+                        msgexit = True
+                        Exit For
+                    End If
+                Next
+
+                If msgexit = False Then
+                    ' New types are stored only up to index 100, the arrays' upper bound
+                    ' (limitOfPlateCount). Past that limit the type is reported with rdsn and
+                    ' rdai and is not counted.
+                    If maxplate < limitOfPlateCount Then
+
+                        maxplate += 1
+
+                        platetype(maxplate) = platep
+                        platecount(maxplate) = 1
+                        tmpplatecount(maxplate) = 1
+                    Else
+                        MsgBox(PlatesOverErrorMessage(rdsn, rdai))
+                        ' plop has run past the tables, where the next plate would look it up.
+                        plop = 0
+                    End If
+
+                End If
+
+            End If
         End Sub
 
     End Class
