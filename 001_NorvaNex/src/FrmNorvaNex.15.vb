@@ -545,7 +545,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         End If
                         sLine = SelList.Items(lp0)
                         'バイト数をカウント 漢字は2バイト
-                        If Encoding.Unicode.GetByteCount(sLine) >= mojisuu Then
+                        If Encoding.GetEncoding(932).GetByteCount(sLine) >= mojisuu Then
                             .Print("    " & Strings.Left(sLine, mojisuu))
                             .Print("      " & Mid(sLine, mojisuu + 1))
                             Linecount = Linecount + 2

@@ -383,9 +383,9 @@ Partial Public NotInheritable Class FrmNorvaNex
 					End If
 
 					' Flushes the subtotal on the last row or when the page nearly fills. Lines
-					' per page is ScaleHeight / TextHeight("0"). With 60, this fires past 50 and
-					' the check below breaks the page past 45. A material that crosses a page
-					' break gets one subtotal per page, while its per-type sums keep adding up.
+					' per page is ScaleHeight / TextHeight("0"). With 60, this would fire past 50,
+					' but the check below breaks the page past 45 first, so a material that
+					' crosses a page break gets one subtotal, at its end.
 					If ii = SelList.Items.Count - 1 Or i > piPrinter.ScaleHeight / piPrinter.TextHeight("0") - 10 Then
 						piPrinter.FontSize = printerFontSize(1)
 						piPrinter.Print("  -----------------------------------------------------------------------------------------")

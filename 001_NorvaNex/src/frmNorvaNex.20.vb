@@ -289,9 +289,9 @@ Partial Public Class FrmNorvaNex
                     Cad.AttVal("RDPR", hcomment10)
                 End If
 
-                ' On the first part, and whenever the page is full, the pending subtotal is
+                ' On the last part, and whenever the page is full, the pending subtotal is
                 ' printed and added to the totals.
-                If (i = 0 Or pagecnt > Printer.ScaleHeight / Printer.TextHeight("0") - 10) AndAlso swskg > 0 Then
+                If (i = SelList.Items.Count - 1 Or pagecnt > Printer.ScaleHeight / Printer.TextHeight("0") - 10) AndAlso swskg > 0 Then
                     Printer.FontSize = printerFontSize(1)
                     Printer.Print("  -------------------------------------------------------------------------------")
                     Printer.Print("  小計", Format(sumlen, "######.0mm"), Str(cnt) & "本", Format(swskg, "#####.0Kg"))
@@ -449,7 +449,7 @@ Err_MnuCutAndHoleList_Click:
                 End If
 
                 '前部材と現在の部材が異なれば
-                If maezz <> strno & hinban And maezz <> "" Or i = (SelList.Items.Count - 1) Then
+                If maezz <> strno & hinban And maezz <> "" Then
                     Printer.FontSize = printerFontSize(1)
                     Printer.Print(sumKaba & Space(cpos) & String.Format("{0,2}", Trim(sumKabb)) & "本")
                     pagecnt = pagecnt + 1
@@ -495,7 +495,11 @@ Err_MnuCutAndHoleList_Click:
 
                 i = i + 1
             Loop
-            ' The last package subtotal is printed here because no package change follows it.
+            ' The last group and the last package subtotal are printed here because no change
+            ' follows them.
+            Printer.FontSize = printerFontSize(1)
+            Printer.Print(sumKaba & Space(cpos) & String.Format("{0,2}", Trim(sumKabb)) & "本")
+            sjmhcnt = sjmhcnt + sumKabb
             If sjmhcnt > 0 Then
                 Printer.FontSize = printerFontSize(1)
                 Printer.Print("    ------梱包" & memjmh, "  小計", String.Format("{0,5}", sjmhcnt) & "本")
