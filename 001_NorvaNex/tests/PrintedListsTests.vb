@@ -34,8 +34,8 @@ Public Class PrintedListsTests
         Assert.Empty(s.Dialogs.Messages)
         pdf = PrintedPdf(since, mark)
         Assert.NotNull(pdf)
-        Dim text = PdfText(pdf, "-layout")
-        Return text.Split(ChrW(12)).Take(text.Split(ChrW(12)).Length - 1).ToArray()
+        Dim pages = PdfText(pdf, "-layout").Split(ChrW(12))
+        Return pages.Take(pages.Length - 1).ToArray()
     End Function
 
     ' The PDF printed last.
