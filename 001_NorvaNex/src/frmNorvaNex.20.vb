@@ -466,7 +466,7 @@ Err_MnuCutAndHoleList_Click:
                 If IsNumeric(hcomment2) Then
                     sumKaba = sumKaba & "(全" & String.Format("{0,2}", Trim(hcomment2)) & "本)"
                     cpos = 4
-                Else
+                ElseIf InStr(sumKaba, "(全") = 0 Then
                     cpos = 12
                 End If
                 '同じ梱包でない場合小計印刷

@@ -160,6 +160,8 @@ Public Class PrintedListsTests
             Assert.Matches("^C-100x50x20x2\.3 +A-4 +3000\.0mm\(全 1本\) +1本$", p(8))
             Assert.Matches("^------梱包P2 +小計 +1本$", p(9))
             Assert.Equal(10, p.Length)
+            ' The counts stand in one column, a group's as well.
+            Assert.Single(pages(0).Split(vbLf(0)).Where(Function(x) x.Contains("mm(全")).Select(Function(x) x.TrimEnd().Length).Distinct())
         End Using
     End Sub
 
