@@ -52,12 +52,14 @@ Public NotInheritable Class DialogAnswerer
     End Sub
 
     ''' <summary>
-    ''' Closes a dialog as its accept button would, a message box with OK or Yes.
+    ''' Closes a dialog as its accept button would, a message box with OK or Yes; a Retry/Cancel
+    ''' box (materials.csv missing) with Cancel, so it is not retried for ever.
     ''' </summary>
     Public Shared Function AcceptButtonResult(f As Form) As DialogResult
-        If f.AcceptButton IsNot Nothing Then Return f.AcceptButton.DialogResult
-        Dim yes = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Yes")
-        Return If(yes Is Nothing, DialogResult.OK, DialogResult.Yes)
+        Dim buttons = f.Controls.OfType(Of Button)().Select(Function(b) b.Text).ToList()
+        If buttons.Contains("Retry") Then Return DialogResult.Cancel
+        If f.AcceptButton IsNot Nothing AndAlso f.AcceptButton.DialogResult <> DialogResult.None Then Return f.AcceptButton.DialogResult
+        Return If(buttons.Contains("Yes"), DialogResult.Yes, DialogResult.OK)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -80,6 +82,8 @@ Public NotInheritable Class ProgramSession
 
     Public Sub New(Optional drawing As String = Nothing, Optional configure As Action = Nothing)
         WriteLicensedInitFile(configure)
+        WriteSteelCatalogue()
+        Dialogs.Messages.Clear()
         _Form = New FrmNorvaNex()
         Form.Show()
         Application.DoEvents()
@@ -147,6 +151,19 @@ Public Module TestFiles
             File.SetAttributes(path, FileAttributes.Normal)
             File.Delete(path)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The steel catalogue an installed program has (else every start asks about it): the built-in
+    ''' table, where there is none.
+    ''' </summary>
+    Public Sub WriteSteelCatalogue()
+        If File.Exists(Path.Combine(Home, "materials.csv")) Then Return
+        Dim catalogue As New Materials()
+        Using New DialogAnswerer(Function(f) DialogResult.Cancel)
+            catalogue.Load()
+        End Using
+        catalogue.Save()
     End Sub
 
     ''' <summary>

@@ -18,7 +18,7 @@
  * CreateTextEx, CreateCircle, Paste) makes what it made current and the selection, so the
  * SetColour/SetLineStyle/SetCharStyle/SetJust calls the program makes right after it style
  * the new item. VertexMove takes 0-based vertex numbers (0 = first point), or -1 for the
- * vertex nearest to the position and -2 for the farthest.
+ * nearest end of the line (its first point) and -2 for the farthest (its last point).
  *
  * Drawing file format (plain UTF-8 text, one record a line; '#' starts a comment line).
  * Strings are in double quotes with \" \\ \n \t escapes; a point is x,y,z (z may be left
@@ -121,7 +121,7 @@ static int convs, sessions;
 static int errs[64][2], nerr;
 static char etext[8192];
 static Prim *clip; static int nclip;
-static double zoom[4] = {0, 1000, 1000, 0};
+static double zoom[4] = {0, 1000, 1000, 0}, lastzoom[4] = {0, 1000, 1000, 0};
 static int wndpos[4] = {0, 0, 1024, 768};
 static Vec *fl; static int nfl;          /* flattened primitive (see flatten) */
 static PriTriple *xl; static int nxl;    /* expanded selection (see expand) */
@@ -266,11 +266,15 @@ static double dot(Vec a, Vec b) { return a.x * b.x + a.y * b.y + a.z * b.z; }
 static Vec cross(Vec a, Vec b) { return (Vec){a.y * b.z - a.z * b.y, a.z * b.x - a.x * b.z, a.x * b.y - a.y * b.x}; }
 static double dist2(Vec a, Vec b) { return hypot(a.x - b.x, a.y - b.y); }
 /* R = Rz(a.z) * Ry(a.y) * Rx(a.x) */
+/* sine and cosine, exact at right angles (sin(pi) is 0, not 1.2e-16), so that quarter and half
+ * turns keep horizontal lines horizontal */
+static double exact(double v) { return fabs(v) < 1e-12 ? 0 : v; }
 static void rmat(Vec a, double m[3][3]) {
-    double cx = cos(a.x), sx = sin(a.x), cy = cos(a.y), sy = sin(a.y), cz = cos(a.z), sz = sin(a.z);
+    double cx = exact(cos(a.x)), sx = exact(sin(a.x)), cy = exact(cos(a.y)), sy = exact(sin(a.y)), cz = exact(cos(a.z)), sz = exact(sin(a.z));
     m[0][0] = cz * cy; m[0][1] = cz * sy * sx - sz * cx; m[0][2] = cz * sy * cx + sz * sx;
     m[1][0] = sz * cy; m[1][1] = sz * sy * sx + cz * cx; m[1][2] = sz * sy * cx - cz * sx;
     m[2][0] = -sy;     m[2][1] = cy * sx;                m[2][2] = cy * cx;
+    for (int i = 0; i < 9; i++) if (fabs(m[i / 3][i % 3]) < 1e-12) m[i / 3][i % 3] = 0;   /* sin(pi) is 0 for a half turn */
 }
 static Vec rot(Vec a, Vec v, int back) {
     double m[3][3];
@@ -337,6 +341,8 @@ static int classify(const Vec *p, int n, const Vec *poly, int m) {
     }
     return m >= 3 && inpoly(p[0], poly, m) ? 0 : 1;
 }
+/* a scan for On takes what is partly inside: the crossing and the wholly inside */
+static int scanhit(int cls, int mode) { return cls == mode || (mode == 2 && cls == 0); }
 static int clsprim(const Prim *p, const Vec *poly, int m) { flatten(p); return classify(fl, nfl, poly, m); }
 static int clsobj(const Obj *o, const Vec *poly, int m) {
     if (!o->np) return classify(&o->hook, 1, poly, m);
@@ -344,15 +350,19 @@ static int clsobj(const Obj *o, const Vec *poly, int m) {
     for (int i = 0; i < o->np; i++) k[clsprim(&o->p[i], poly, m)]++;
     return k[2] || (k[0] && k[1]) ? 2 : k[0] ? 0 : 1;
 }
+/* grows the extent e (xlo, ylo, xhi, yhi, in the set frame) by the flattened points */
+static void grow(double e[4]) {
+    for (int k = 0; k < nfl; k++) {
+        Vec l = toL(fl[k]);
+        e[0] = fmin(e[0], l.x); e[1] = fmin(e[1], l.y); e[2] = fmax(e[2], l.x); e[3] = fmax(e[3], l.y);
+    }
+}
 /* extent of an object in the set frame (the hook for an empty object) */
 static void extent(const Obj *o, double e[4]) {
     e[0] = e[1] = INFINITY; e[2] = e[3] = -INFINITY;
     for (int i = 0; i < (o->np ? o->np : 1); i++) {
         if (o->np) flatten(&o->p[i]); else nfl = 0, *PUSH(fl, nfl) = o->hook;
-        for (int k = 0; k < nfl; k++) {
-            Vec l = toL(fl[k]);
-            e[0] = fmin(e[0], l.x); e[1] = fmin(e[1], l.y); e[2] = fmax(e[2], l.x); e[3] = fmax(e[3], l.y);
-        }
+        grow(e);
     }
 }
 /* '*' is any run without ':', '**' any run; an empty pattern matches everything */
@@ -1007,7 +1017,7 @@ static int objscan(int mode, const char *w, double box[4]) {
             if (box) {
                 extent(o, e);
                 if (e[2] < box[0] || e[0] > box[2] || e[3] < box[1] || e[1] > box[3]) continue;
-            } else if (clsobj(o, D->scan, D->nscan) != mode) continue;
+            } else if (!scanhit(clsobj(o, D->scan, D->nscan), mode)) continue;
             *PUSH(D->os, D->nos) = (ObjPair){D->g.lay[i].llink, o->vlink};
         }
     if (!D->nos) return 0;
@@ -1038,7 +1048,7 @@ API int CadObjectNext(void) {
 static int priscan(Obj *o, int mode) {
     D->pl = D->cl; D->po = D->co; D->nps = D->ips = 0;
     for (int i = 0; i < o->np; i++)
-        if (mode < 0 || clsprim(&o->p[i], D->scan, D->nscan) == mode) *PUSH(D->ps, D->nps) = o->p[i].plink;
+        if (mode < 0 || scanhit(clsprim(&o->p[i], D->scan, D->nscan), mode)) *PUSH(D->ps, D->nps) = o->p[i].plink;
     D->cp = D->nps ? D->ps[0] : 0;
     return D->nps > 0;
 }
@@ -1070,7 +1080,11 @@ API int CadSetScanPoly(int32_t n, Vec *pts) { return setpoly(__func__, D ? &D->s
 
 /* ===================== H. Selection ===================== */
 API int CadSelectObject(void) { DOC(0); normsel(D, 1); D->mode = 1; return 1; }
-API int CadSelectPrim(void) { DOC(0); normsel(D, 2); D->mode = 2; return 1; }
+/* SelectPrim starts a new selection: the program copies the selected lines out, calls it, then
+ * selects only those it keeps (texts in MnuAibanleave, circles in MnuFindCircle); from object mode
+ * it then selects, colours and deselects one line at a time (MnuReverseWeb, MnuGiveWebColor), or
+ * gathers the piece lines of the listed objects to cut (MnuDelPiece). */
+API int CadSelectPrim(void) { DOC(0); D->nsel = 0; D->mode = 2; return 1; }
 API int CadGetSelectMode(void) { DOC(-1); return D->mode; }
 API int CadSelectAdd(void) {
     if (D && D->mode == 2) {
@@ -1278,9 +1292,7 @@ API int CadVertexMove(int32_t vertex, const Vec *pos, int32_t redraw) {
     CURPRI;
     Vec w = toW(*pos);
     int k = vertex;
-    if (vertex == -1 || vertex == -2)
-        for (int i = k = 0; i < p->np; i++)
-            if (vertex == -1 ? dist2(p->pt[i], w) < dist2(p->pt[k], w) : dist2(p->pt[i], w) > dist2(p->pt[k], w)) k = i;
+    if (vertex == -1 || vertex == -2) k = vertex == -1 ? 0 : p->np - 1;   /* the near and the far end */
     if (k < 0 || k >= p->np) return FAIL(E_PARAM);
     snap(D);
     curpri(__func__)->pt[k] = w;
@@ -1503,14 +1515,45 @@ API int CadGetArgWF(Vec *argPos, u16 *snap_sb, int32_t snap_max, const u16 *prom
 API int CadEchoW(const u16 *echoStr) { (void)echoStr; return 1; }
 
 /* ===================== O. View / window ===================== */
-API int CadDrawExtent(void) { return 1; }
-API int CadDrawLastView(void) { return 1; }
-API int CadZoomArea(double left, double top, double right, double bottom, int32_t padding) {
-    (void)padding;
+/* The view is the zoom area (left, top, right, bottom); the one before it is kept for
+ * DrawLastView. An empty extent leaves the view as it is. */
+static void view(double left, double top, double right, double bottom) {
+    memcpy(lastzoom, zoom, sizeof zoom);
     zoom[0] = left; zoom[1] = top; zoom[2] = right; zoom[3] = bottom;
+}
+static void viewext(const double e[4]) { if (e[0] <= e[2]) view(e[0], e[3], e[2], e[1]); }
+API int CadDrawExtent(void) {
+    double e[4] = {INFINITY, INFINITY, -INFINITY, -INFINITY}, o[4];
+    for (int i = 0; D && i < D->g.nlay; i++)
+        for (int j = 0; j < D->g.lay[i].no; j++) {
+            extent(&D->g.lay[i].o[j], o);
+            e[0] = fmin(e[0], o[0]); e[1] = fmin(e[1], o[1]); e[2] = fmax(e[2], o[2]); e[3] = fmax(e[3], o[3]);
+        }
+    viewext(e);
     return 1;
 }
-API int CadZoomSelection(void) { return 1; }
+API int CadDrawLastView(void) {
+    double t[4];
+    memcpy(t, lastzoom, sizeof t);
+    view(t[0], t[1], t[2], t[3]);
+    return 1;
+}
+/* padding widens the area about its centre by that percentage of its size */
+API int CadZoomArea(double left, double top, double right, double bottom, int32_t padding) {
+    double dx = (right - left) * padding / 200.0, dy = (top - bottom) * padding / 200.0;
+    view(left - dx, top + dy, right + dx, bottom - dy);
+    return 1;
+}
+API int CadZoomSelection(void) {
+    double e[4] = {INFINITY, INFINITY, -INFINITY, -INFINITY};
+    for (int i = 0; D && i < D->nsel; i++) {
+        Obj *o = obj(&D->g, D->sel[i].llink, D->sel[i].vlink);
+        for (int k = 0; o && k < o->np; k++)
+            if (!D->sel[i].plink || o->p[k].plink == D->sel[i].plink) { flatten(&o->p[k]); grow(e); }
+    }
+    viewext(e);
+    return 1;
+}
 API int CadGetZoomArea(double *left, double *top, double *right, double *bottom) {
     *left = zoom[0]; *top = zoom[1]; *right = zoom[2]; *bottom = zoom[3];
     return 1;
