@@ -1,5 +1,6 @@
 Imports System.Diagnostics
 Imports Dravarel.MGDS
+Imports NorvaNex.Tests.PartNumberTests
 
 ''' <summary>
 ''' The printed lists (issue 12): J27 selection list, J51 member list and its .sum file, J53
@@ -7,22 +8,6 @@ Imports Dravarel.MGDS
 ''' printlists.man holds FS members as sorting and numbering leave them.
 ''' </summary>
 Public Class PrintedListsTests
-
-    Public Sub New()
-        ' The steel catalogue the program loads at start; without it the start asks to retry.
-        Dim csv = Path.Combine(Home, "materials.csv")
-        If Not File.Exists(csv) Then File.WriteAllText(csv, "型鋼名,単位重量(kg/m)" & vbCrLf & "C-75x45x15x2.3,4.27" & vbCrLf, System.Text.Encoding.UTF8)
-    End Sub
-
-    ''' <summary>
-    ''' The FS members of the drawing searched into the object list and all selected (F3, F7),
-    ''' as a user fills the lists before printing.
-    ''' </summary>
-    Private Shared Sub SelectAllMembers(s As ProgramSession)
-        s.Form.Txtlook.Text = "FS:**"
-        s.Click(s.Form.mnuShowObject)
-        s.Click(s.Form.mnuSelectAllObject)
-    End Sub
 
     ''' <summary>
     ''' Clicks a list's menu item and returns the printed pages, found by a text only that list
@@ -193,7 +178,6 @@ Public Class PrintedListsTests
     <Fact>
     Public Sub TheListsAskForMembersFirst()
         Using s As New ProgramSession("printlists.man")
-            s.Dialogs.Answer = Function(f) DialogResult.OK
             For Each item In {s.Form.mnuWarning, s.Form.mnuProcessList, s.Form.mnuCutAndHolelist, s.Form.mnuPackingList}
                 s.Click(item)
             Next
@@ -240,7 +224,7 @@ Public Module Printouts
     End Function
 
     Private Function Run(file As String, args As String) As String
-        Using p = Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Using p = Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = System.Text.Encoding.UTF8})
             Dim output = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
             Return output
