@@ -58,7 +58,7 @@ Public NotInheritable Class DialogAnswerer
     Public Shared Function AcceptButtonResult(f As Form) As DialogResult
         Dim buttons = f.Controls.OfType(Of Button)().Select(Function(b) b.Text).ToList()
         If buttons.Contains("Retry") Then Return DialogResult.Cancel
-        If f.AcceptButton IsNot Nothing Then Return f.AcceptButton.DialogResult
+        If f.AcceptButton IsNot Nothing AndAlso f.AcceptButton.DialogResult <> DialogResult.None Then Return f.AcceptButton.DialogResult
         Return If(buttons.Contains("Yes"), DialogResult.Yes, DialogResult.OK)
     End Function
 
@@ -82,6 +82,8 @@ Public NotInheritable Class ProgramSession
 
     Public Sub New(Optional drawing As String = Nothing, Optional configure As Action = Nothing)
         WriteLicensedInitFile(configure)
+        WriteSteelCatalogue()
+        Dialogs.Messages.Clear()
         _Form = New FrmNorvaNex()
         Form.Show()
         Application.DoEvents()
@@ -149,6 +151,19 @@ Public Module TestFiles
             File.SetAttributes(path, FileAttributes.Normal)
             File.Delete(path)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The steel catalogue an installed program has (else every start asks about it): the built-in
+    ''' table, where there is none.
+    ''' </summary>
+    Public Sub WriteSteelCatalogue()
+        If File.Exists(Path.Combine(Home, "materials.csv")) Then Return
+        Dim catalogue As New Materials()
+        Using New DialogAnswerer(Function(f) DialogResult.Cancel)
+            catalogue.Load()
+        End Using
+        catalogue.Save()
     End Sub
 
     ''' <summary>
