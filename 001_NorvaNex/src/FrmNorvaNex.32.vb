@@ -79,7 +79,7 @@ Partial Public Class FrmNorvaNex
         End Sub
 
         ''' <summary>
-        ''' Mirror of DrawNige2 on the left side, strokes drawn downward.
+        ''' Mirror of DrawNige2 on the left side, strokes drawn upward.
         ''' </summary>
         Private Shared Sub DrawNige4(ByVal holep As Integer, ByRef cv As Vector, ByVal xorg As Single, ByVal xpos As Single, ByRef movept As Integer, ByVal flange As Double)
             If holep > 0 Then movept = 737
@@ -104,7 +104,7 @@ Partial Public Class FrmNorvaNex
         End Sub
 
         ''' <summary>
-        ''' Mirror of DrawNige on the left side, strokes drawn upward.
+        ''' Mirror of DrawNige on the left side, strokes drawn downward.
         ''' </summary>
         Private Shared Sub DrawNige3(ByVal holep As Integer, ByRef cv As Vector, ByVal xorg As Single, ByVal xpos As Single, ByRef movept As Integer, ByVal flange As Double)
             If holep > 0 Then movept = 737
