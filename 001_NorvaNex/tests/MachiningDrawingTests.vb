@@ -122,7 +122,8 @@ Public Class MachiningDrawingTests
         Dim plates = r.Pages.Last()
         Assert.Equal("試験工事 A- 9 007page", plates.Name)
         Assert.Contains(plates.Texts, Function(t) t.Text.Contains("A通り  プレートリスト   納期=2026/12/24   Page.007"))
-        Assert.Equal({"P:1", "P:2", "P:4", "P:5"}, plates.Texts.Select(Function(t) t.Text).Where(Function(t) t.StartsWith("P:")))
+        Assert.Equal({"P:1", "P:2", "P:4", "P:5"},
+                     plates.Texts.Select(Function(t) t.Text).Where(Function(t) t.StartsWith("P:")))
         Assert.True(plates.Has("4個"))
 
         Assert.Equal({"L 50/W 90/H 30/P 0, 1", "PL 6/W 90/H 30/P 0, 4", "RP 6/W 60/H 30/P 0, 0",
@@ -136,11 +137,13 @@ Public Class MachiningDrawingTests
         ' 2 and 3 have no process type: 2 shares page 1 with 1, 3 starts a page as the two columns
         ' are full, 4 as its steel differs; 5 (まぐさ) joins 4; 6 and 7 are processed; 9 is packed
         ' apart.
-        Dim members = r.Pages.Take(6).Select(Function(p) String.Join(" ", p.Texts.Select(Function(t) t.Text).Where(Function(t) t.StartsWith("A- "))))
+        Dim members = r.Pages.Take(6).Select(
+            Function(p) String.Join(" ", p.Texts.Select(Function(t) t.Text).Where(Function(t) t.StartsWith("A- "))))
         Assert.Equal({"A- 1 A- 2", "A- 3", "A- 4 A- 5", "A- 6", "A- 7", "A- 9"}, members)
 
-        ' One C per member times RDNU; with a lintel (ROBJ) or a 2-material steel as 本(台): 5 has
-        ' its lintel piece, 6 is 2CW and its 3D partner has a lintel, 7 is 2CW.
+        ' RDNU pieces, as 本(台) with the pieces of one set when the member has a lintel (ROBJ) or
+        ' a 2-material steel: 5 has its lintel piece, 6 is 2CW and its 3D partner has a lintel, 7
+        ' is 2CW.
         Assert.True(r.Pages(0).Has("2本"))
         Assert.True(r.Pages(2).Has("2本(1台)"))
         Assert.True(r.Pages(3).Has("3本(1台)"))
@@ -149,12 +152,14 @@ Public Class MachiningDrawingTests
 
     <Fact>
     Public Sub APlateTypePastTheHundredthIsReportedAndNotCounted()
-        File.WriteAllLines(DefaultPieceRecordFile, Enumerable.Range(1, 99).Select(Function(i) "PL 9/W " & i & "/H 30/P 0").Append("PL 6/W 90/H 30/P 0"))
+        File.WriteAllLines(DefaultPieceRecordFile,
+                           Enumerable.Range(1, 99).Select(Function(i) "PL 9/W " & i & "/H 30/P 0").Append("PL 6/W 90/H 30/P 0"))
         Using s As New ProgramSession("machining.man")
             PartNumberTests.SelectAllMembers(s)
             s.Click(s.Form.mnuoutputSketch)
-            ' Member 1's left plate, member 2's angle and member 5's lintel piece bring new types.
-            Assert.Equal({"合番A- 1", "合番A- 2", "合番A- 5"}, s.Dialogs.Messages.Select(Function(m) m.Substring(0, m.IndexOf("の"))))
+            ' Member 1's left plate, member 2's angle piece and 5's lintel piece are new types.
+            Assert.Equal({"合番A- 1", "合番A- 2", "合番A- 5"},
+                         s.Dialogs.Messages.Select(Function(m) m.Substring(0, m.IndexOf("の"))))
             Dim records = File.ReadAllLines(Path.ChangeExtension(s.DrawingPath, ".pcs"))
             Assert.Equal(100, records.Length)
             Assert.Equal("PL 6/W 90/H 30/P 0, 4", records.Last())
