@@ -8,28 +8,6 @@ Imports Dravarel.MGDS
 Public Class ComposeTests
 
     ''' <summary>
-    ''' Fills the lists as a user does: 検索条件の設定 with the name pattern and 対象ﾘｽﾄの検索 fill
-    ''' the object list, 対象ﾘｽﾄの全部を選択 the selection list.
-    ''' </summary>
-    Private Shared Sub FindMembers(s As ProgramSession, pattern As String, Optional toSelList As Boolean = True)
-        s.Click(s.Form.mnuReferSetup)
-        s.Form.Txtlook.Text = pattern
-        s.Click(s.Form.mnuShowObject)
-        If toSelList Then s.Click(s.Form.mnuSelectAllObject)
-    End Sub
-
-    Private Shared Function Att(vlink As Integer, mnem As String) As String
-        Using conv As New Conversation
-            conv.Start()
-            Cad.CurLayLink(1)
-            Cad.CurObjLink(vlink)
-            Dim v As String = ""
-            Cad.GetAttVal(mnem, v)
-            Return v
-        End Using
-    End Function
-
-    ''' <summary>
     ''' The member's primitives as "plink:x,y x,y" for lines and "plink:text" for texts.
     ''' </summary>
     Private Shared Function Prims(vlink As Integer) As String()
@@ -55,37 +33,31 @@ Public Class ComposeTests
         Return found.ToArray()
     End Function
 
-    Private Shared Sub SetPicks(ParamArray picks As String())
-        Dim file = Path.GetTempFileName()
-        IO.File.WriteAllLines(file, picks)
-        Environment.SetEnvironmentVariable("CADSTUB_PICKS", file)
-    End Sub
-
     <Fact>
     Public Sub J42ComposesTheLintelWithTheStripsNearIt()
         Using s As New ProgramSession("compose.man")
-            FindMembers(s, "FS:C:50:01500mm:001")
+            s.SelectObjects("FS:C:50:01500mm:001")
             s.Click(s.Form.mnumagusa)
             Assert.Equal("FS:C:50:01500mm:001に合成するまぐさの胴縁は" & vbCrLf & vbCrLf & "FS:C:50:01500mm:002" & vbCrLf, s.Dialogs.Messages.Last())
-            Assert.Equal({"1,2,", "まぐさ", "12.18"}, {Att(1, "ROBJ"), Att(1, "RDPT"), Att(1, "RDSM")})
-            Assert.Equal({" 1", "C"}, {Att(2, "RDAI"), Att(2, "RDNU")})
-            Assert.Equal({" 3", "1"}, {Att(3, "RDAI"), Att(3, "RDNU")})
+            Assert.Equal({"1,2,", "まぐさ", "12.18"}, {Att(1, 1, "ROBJ"), Att(1, 1, "RDPT"), Att(1, 1, "RDSM")})
+            Assert.Equal({" 1", "C"}, {Att(1, 2, "RDAI"), Att(1, 2, "RDNU")})
+            Assert.Equal({" 3", "1"}, {Att(1, 3, "RDAI"), Att(1, 3, "RDNU")})
         End Using
     End Sub
 
     <Fact>
     Public Sub J43ComposesTheShutterBoxSnappingItsSidePieceToTheTopAndBottom()
         Using s As New ProgramSession("compose.man")
-            FindMembers(s, "FS:C:50:01500mm:004")
+            s.SelectObjects("FS:C:50:01500mm:004")
             s.Click(s.Form.mnushutter)
             Assert.Equal("FS:C:50:01500mm:004に合成するシャッターボックスの胴縁は" & vbCrLf & vbCrLf &
                          "FS:C:50:01500mm:005  A -  5*" & vbCrLf & "FS:C:50:00082mm:006  A -  6" & vbCrLf, s.Dialogs.Messages.Last())
-            Assert.Equal({"1,5,1,6,", "シャッターボックス", "12.51"}, {Att(4, "ROBJ"), Att(4, "RDPT"), Att(4, "RDSM")})
+            Assert.Equal({"1,5,1,6,", "シャッターボックス", "12.51"}, {Att(1, 4, "ROBJ"), Att(1, 4, "RDPT"), Att(1, 4, "RDSM")})
             ' The side piece's ends meet the top's lower line and the bottom's upper line, and the
             ' piece mark 30 under the top is gone.
             Assert.Equal({"1:10050,2300 10050,2400", "2:10000,2400 10000,2300", "3:^(DAI)"}, Prims(6))
-            Assert.Equal({"100.00", "C"}, {Att(6, "RDLG"), Att(6, "RDNU")})
-            Assert.Equal({"1500.00", "C"}, {Att(5, "RDLG"), Att(5, "RDNU")})
+            Assert.Equal({"100.00", "C"}, {Att(1, 6, "RDLG"), Att(1, 6, "RDNU")})
+            Assert.Equal({"1500.00", "C"}, {Att(1, 5, "RDLG"), Att(1, 5, "RDNU")})
             Assert.Equal(3, Prims(4).Length)
         End Using
     End Sub
@@ -94,13 +66,13 @@ Public Class ComposeTests
     Public Sub J44ComposesThePickedMemberOfTheSameLengthInto3Directions()
         SetPicks("500 4550")
         Using s As New ProgramSession("compose.man")
-            FindMembers(s, "FS:C:50:02000mm:010")
+            s.SelectObjects("FS:C:50:02000mm:010")
             s.Click(s.Form.mnuCompose)
             Assert.Equal("C- 11の左方向は、B- 10の奥方向の加工ですか？" & vbCrLf, s.Dialogs.Messages.Last())
-            Assert.Equal({" 10", "B", "C"}, {Att(11, "RDAI"), Att(11, "RDSN"), Att(11, "RDNU")})
+            Assert.Equal({" 10", "B", "C"}, {Att(1, 11, "RDAI"), Att(1, 11, "RDSN"), Att(1, 11, "RDNU")})
             Assert.Contains("3:^(DSN)-^(DAI)", Prims(11))
             Assert.Equal({" 2", " 1", " 1, 11,", "奥", "３方向の合成", "8.12"},
-                         {Att(10, "RDWI"), Att(10, "RDHI"), Att(10, "R3DN"), Att(10, "R3DL"), Att(10, "RDPT"), Att(10, "RDSM")})
+                         {Att(1, 10, "RDWI"), Att(1, 10, "RDHI"), Att(1, 10, "R3DN"), Att(1, 10, "R3DL"), Att(1, 10, "RDPT"), Att(1, 10, "RDSM")})
         End Using
     End Sub
 
@@ -108,28 +80,28 @@ Public Class ComposeTests
     Public Sub J44WritesNothingWhenThePickIsCancelledOrTheLengthsDiffer()
         SetPicks("Cancel", "900 5050")
         Using s As New ProgramSession("compose.man")
-            FindMembers(s, "FS:C:50:02000mm:010")
+            s.SelectObjects("FS:C:50:02000mm:010")
             s.Click(s.Form.mnuCompose)
             Assert.Equal("合成処理は中断しました", s.Dialogs.Messages.Last())
             s.Click(s.Form.mnuCompose)
             Assert.Equal("長さが違います。どちらかに合わせて下さい", s.Dialogs.Messages.Last())
-            Assert.Equal({"", " 12", "1"}, {Att(10, "R3DN"), Att(12, "RDAI"), Att(12, "RDNU")})
+            Assert.Equal({"", " 12", "1"}, {Att(1, 10, "R3DN"), Att(1, 12, "RDAI"), Att(1, 12, "RDNU")})
         End Using
     End Sub
 
     <Fact>
     Public Sub J45ComposesTheShortStripSnappingItsEndsWhicheverWayItsLinesRun()
         Using s As New ProgramSession("compose.man")
-            FindMembers(s, "FS:C:50:01500mm:007")
+            s.SelectObjects("FS:C:50:01500mm:007")
             s.Click(s.Form.mnushort)
             Assert.Equal("FS:C:50:01500mm:007に合成する短い胴縁は" & vbCrLf & vbCrLf &
                          "FS:C:50:01500mm:008" & vbCrLf & "FS:C:50:00184mm:009" & vbCrLf, s.Dialogs.Messages.Last())
-            Assert.Equal({"1,8,1,9,", "12.93"}, {Att(7, "ROBJ"), Att(7, "RDSM")})
+            Assert.Equal({"1,8,1,9,", "12.93"}, {Att(1, 7, "ROBJ"), Att(1, 7, "RDSM")})
             ' Line 1 runs down, line 2 up: each end meets the main strip's upper line or the long
             ' strip's lower line, and the piece mark 30 over the main strip is gone.
             Assert.Equal({"1:20750,1250 20750,1050", "2:20700,1050 20700,1250", "3:^(DAI)"}, Prims(9))
-            Assert.Equal({"200.00", " 7", "C", "胴縁合成"}, {Att(9, "RDLG"), Att(9, "RDAI"), Att(9, "RDNU"), Att(9, "RDPT")})
-            Assert.Equal({"1500.00", " 7", "C"}, {Att(8, "RDLG"), Att(8, "RDAI"), Att(8, "RDNU")})
+            Assert.Equal({"200.00", " 7", "C", "胴縁合成"}, {Att(1, 9, "RDLG"), Att(1, 9, "RDAI"), Att(1, 9, "RDNU"), Att(1, 9, "RDPT")})
+            Assert.Equal({"1500.00", " 7", "C"}, {Att(1, 8, "RDLG"), Att(1, 8, "RDAI"), Att(1, 8, "RDNU")})
             Assert.Equal(3, Prims(8).Length)
         End Using
     End Sub
@@ -137,7 +109,7 @@ Public Class ComposeTests
     <Fact>
     Public Sub J46SelectsTheMembersComposedIntoTheListedLintel()
         Using s As New ProgramSession("compose.man")
-            FindMembers(s, "FS:C:50:01000mm:013", toSelList:=False)
+            s.ListObjects("FS:C:50:01000mm:013")
             s.Click(s.Form.mnuFindMagusa)
             Assert.Equal({"FS-A,FS:C:50:01000mm:014, 1, 14", "FS-A,FS:C:50:01000mm:015, 1, 15"}, s.Form.SelList.Items.Cast(Of String)())
             Using conv As New Conversation
@@ -150,15 +122,10 @@ Public Class ComposeTests
     <Fact>
     Public Sub AMemberWhoseLinesCannotBeToldApartIsMarkedNLErrAndLeftUncomposed()
         Using s As New ProgramSession("compose.man")
-            FindMembers(s, "FS:C:50:01500mm:016")
+            s.SelectObjects("FS:C:50:01500mm:016")
             s.Click(s.Form.mnumagusa)
-            Using conv As New Conversation
-                conv.Start()
-                Cad.CurLayLink(1)
-                Cad.CurObjLink(16)
-                Assert.Equal("FS:C:50:01500mm:NLErr", HECad.GetCurObjName())
-            End Using
-            Assert.Equal("", Att(16, "ROBJ"))
+            Assert.Equal("FS:C:50:01500mm:NLErr", Att(1, 16, "name"))
+            Assert.Equal("", Att(1, 16, "ROBJ"))
         End Using
     End Sub
 

@@ -48,7 +48,9 @@ Public Class EditListsTests
     End Sub
 
     ''' <summary>
-    ''' Lists the objects matching pattern in the object list (F2, the pattern typed, Enter).
+    ''' Lists the objects matching pattern in the object list (F2, the pattern typed, Enter). Unlike
+    ''' ProgramSession.ListObjects it searches with Enter in the pattern box, not F3: the keys of
+    ''' the object list are what these tests try.
     ''' </summary>
     Private Shared Sub Search(s As ProgramSession, pattern As String)
         s.Click(s.Form.mnuReferSetup)
@@ -59,15 +61,6 @@ Public Class EditListsTests
     Private Shared Function Rows(list As ListBox) As String()
         Return list.Items.Cast(Of String)().ToArray()
     End Function
-
-    ''' <summary>
-    ''' The picks the user makes in the CAD window, one a line.
-    ''' </summary>
-    Private Shared Sub Picks(ParamArray lines As String())
-        Dim p = Path.GetTempFileName()
-        File.WriteAllLines(p, lines)
-        Environment.SetEnvironmentVariable("CADSTUB_PICKS", p)
-    End Sub
 
     ''' <summary>
     ''' The CAD selection: "llink,vlink" in object mode, "llink,vlink,plink" in line mode.
@@ -114,21 +107,17 @@ Public Class EditListsTests
     End Function
 
     ''' <summary>
-    ''' The drawing as the stand-in saves it.
+    ''' The drawing as the stand-in saves it, as one text.
     ''' </summary>
-    Private Shared Function Saved(s As ProgramSession) As String
-        Using conv As New Conversation
-            conv.Start()
-            Cad.DocSave()
-        End Using
-        Return File.ReadAllText(s.DrawingPath)
+    Private Shared Function Saved() As String
+        Return String.Join(vbLf, SavedDrawing())
     End Function
 
     ''' <summary>
-    ''' The saved records of one object, from its OBJECT line to the next object or layer.
+    ''' The saved records of one object, as one text.
     ''' </summary>
-    Private Shared Function Records(saved As String, vlink As Integer) As String
-        Return Regex.Match(saved, $"^OBJECT {vlink} .*?(?=^OBJECT |^LAYER |\z)", RegexOptions.Multiline Or RegexOptions.Singleline).Value
+    Private Shared Function Records(drawing As String(), vlink As Integer) As String
+        Return String.Join(vbLf, ObjectRecords(drawing, vlink))
     End Function
 
     <Fact>
@@ -145,21 +134,21 @@ Public Class EditListsTests
                 Cad.SelectPrim()
             End Using
             s.Click(s.Form.mnuPaste)
-            Assert.Equal(2, Regex.Matches(Saved(s), line2).Count)
+            Assert.Equal(2, Regex.Matches(Saved(), line2).Count)
             Assert.True(s.Form.OptPrim.Checked)
 
             s.Click(s.Form.mnuUndo)
-            Assert.Equal(1, Regex.Matches(Saved(s), line2).Count)
+            Assert.Equal(1, Regex.Matches(Saved(), line2).Count)
 
             s.Click(s.Form.mnuSelectObject)
             s.Click(s.Form.mnuSelin)
             s.Click(s.Form.mnuCut)
-            Assert.Empty(Records(Saved(s), 2))
+            Assert.Empty(Records(SavedDrawing(), 2))
 
             Highlight(s.Form.ObjList, Obj1)
             s.Click(s.Form.mnuSelin)
             s.Click(s.Form.mnuDelete)
-            Assert.Empty(Records(Saved(s), 1))
+            Assert.Empty(Records(SavedDrawing(), 1))
             Assert.Empty(s.Dialogs.Messages)
 
             s.Click(s.Form.mnuDelete)
@@ -169,7 +158,7 @@ Public Class EditListsTests
 
     <Fact>
     Public Sub DeselectingAClickedMemberDropsItsRowAndItsSelection()
-        Picks("4000 3500")
+        SetPicks("4000 3500")
         Using s As New ProgramSession("lists.man")
             Search(s, "FS:C:**")
             s.Click(s.Form.mnuSelectAllObject)
@@ -188,18 +177,18 @@ Public Class EditListsTests
 
     <Fact>
     Public Sub FenceSelectsTheObjectsInsideThePolygonClosedByADoubleClick()
-        Picks("2900 3400", "5100 3400", "5100 3700", "2900 3700", "DoubleClick")
+        SetPicks("2900 3400", "5100 3400", "5100 3700", "2900 3700", "DoubleClick")
         Using s As New ProgramSession("lists.man")
             s.Click(s.Form.mnuFence)
             Assert.Equal({"FS-A,FS:C:50:02000mm(B- 2), 1, 2"}, Rows(s.Form.SelList))
             Assert.Equal({"1,2"}, Selection())
-            Assert.DoesNotContain("SELECTER", Saved(s))
+            Assert.DoesNotContain("SELECTER", Saved())
         End Using
     End Sub
 
     <Fact>
     Public Sub FenceInLineModeListsTheLinesCrossingTheOutlineClosedByBackspace()
-        Picks("3900 3400", "4100 3400", "4100 3600", "3900 3600", "Backspace")
+        SetPicks("3900 3400", "4100 3400", "4100 3600", "3900 3600", "Backspace")
         Using s As New ProgramSession("lists.man")
             s.Click(s.Form.mnuSelectPrim)
             s.Click(s.Form.mnuFence)
@@ -434,7 +423,7 @@ Public Class EditListsTests
             s.Form.lstAtt.SelectedItem = "RDSN"
             s.Form.TxtAttVal.Text = "Z"
             PressEnter(s.Form.TxtAttVal)
-            Assert.Equal({"Z", "B", "Z"}, {1, 2, 3}.Select(Function(v) PartNumberTests.Att(1, v, "RDSN")))
+            Assert.Equal({"Z", "B", "Z"}, {1, 2, 3}.Select(Function(v) Att(1, v, "RDSN")))
             Assert.Equal(2, s.Dialogs.Messages.Count)
         End Using
     End Sub
@@ -448,7 +437,7 @@ Public Class EditListsTests
             s.Form.lstAtt.SelectedItem = "RDMN"
             s.Form.TxtAttVal.Text = "C-100*50*20*2.3"
             PressEnter(s.Form.TxtAttVal)
-            Assert.Equal({"C-100x50x20x2.3", "4.06", "4.06"}, {"RDMN", "RDUW", "RDSM"}.Select(Function(m) PartNumberTests.Att(1, 1, m)))
+            Assert.Equal({"C-100x50x20x2.3", "4.06", "4.06"}, {"RDMN", "RDUW", "RDSM"}.Select(Function(m) Att(1, 1, m)))
         End Using
     End Sub
 
@@ -460,13 +449,13 @@ Public Class EditListsTests
             s.Form.objna.Text = "FSX"
             PressEnter(s.Form.objna)
             Assert.Equal({"FS-A,FSX:, 1, 1", "FS-A,FSX:, 1, 2", "FS-A,FSX:, 1, 4"}, Rows(s.Form.SelList))
-            Assert.Equal({"FSX:", "FSX:", "FS:K:45:00600mm", "FSX:"}, {1, 2, 3, 4}.Select(Function(v) PartNumberTests.Att(1, v, "name")))
+            Assert.Equal({"FSX:", "FSX:", "FS:K:45:00600mm", "FSX:"}, {1, 2, 3, 4}.Select(Function(v) Att(1, v, "name")))
 
             ' A name the CAD refuses leaves the names as they were.
             s.Form.objna.Text = "FS*"
             PressEnter(s.Form.objna)
             Assert.Contains("InvalidObjName", s.Dialogs.Messages.Last())
-            Assert.Equal("FSX:", PartNumberTests.Att(1, 1, "name"))
+            Assert.Equal("FSX:", Att(1, 1, "name"))
         End Using
     End Sub
 
@@ -480,13 +469,9 @@ Public Class EditListsTests
             Assert.Equal({Obj1, "FS-A,FS:K:45:00600mm, 1, 3"}, Rows(s.Form.SelList))
             Assert.Equal({"1,1", "1,3"}, Selection())
             Assert.Equal({"FS:C:50:01000mm", " 1"}, {s.Form.objna.Text, s.Form.Txt_Aiban.Text})
-            Dim a(3) As Double
-            Using conv As New Conversation
-                conv.Start()
-                Cad.GetZoomArea(a(0), a(1), a(2), a(3))
-            End Using
+            Dim a = ZoomArea()
             Assert.Equal({1500.0, 1025.0}, {(a(0) + a(2)) / 2, (a(1) + a(3)) / 2})
-            Dim drawing = Saved(s)
+            Dim drawing = SavedDrawing()
             Assert.Equal(2, Regex.Matches(Records(drawing, 1), "^LINE \d 1 ", RegexOptions.Multiline).Count)
             Assert.Matches("(?m)^LINE 1 1 ", Records(drawing, 3))
             Assert.Matches("(?m)^LINE 1 4 ", Records(drawing, 2))

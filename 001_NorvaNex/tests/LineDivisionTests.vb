@@ -1,6 +1,5 @@
 Imports System.Globalization
 Imports System.Text.RegularExpressions
-Imports Dravarel.MGDS
 
 ''' <summary>
 ''' 線分割 (line division): dividing furring strips (J29), cutting a line (J30), the web direction
@@ -9,32 +8,13 @@ Imports Dravarel.MGDS
 Public Class LineDivisionTests
 
     ''' <summary>
-    ''' Lists the drawing's objects matching the pattern (F3), highlights the one named, if any,
-    ''' and selects the highlighted rows (F5), or all rows (F7), as a user does before a job.
+    ''' The saved records of each object of the drawing as the CAD holds it now, by object name;
+    ''' the OBJECT record comes first.
     ''' </summary>
-    Private Shared Sub SelectObjects(s As ProgramSession, pattern As String, Optional name As String = Nothing)
-        s.Form.Txtlook.Text = pattern
-        s.Click(s.Form.mnuShowObject)
-        If name Is Nothing Then
-            s.Click(s.Form.mnuSelectAllObject)
-        Else
-            s.Form.ObjList.SelectedIndex = s.Form.ObjList.Items.Cast(Of String)().ToList().FindIndex(Function(r) r.Split(","c)(1) = name)
-            s.Click(s.Form.mnuSelin)
-        End If
-    End Sub
-
-    ''' <summary>
-    ''' The records of each object of the drawing as the CAD holds it now (saved and read back in
-    ''' the stand-in's format), by object name; the OBJECT record comes first.
-    ''' </summary>
-    Private Shared Function Saved(s As ProgramSession) As Dictionary(Of String, List(Of String))
-        Using conv As New Conversation
-            conv.Start()
-            Cad.DocSave()
-        End Using
+    Private Shared Function Saved() As Dictionary(Of String, List(Of String))
         Dim objects As New Dictionary(Of String, List(Of String))
         Dim current As List(Of String) = Nothing
-        For Each line In File.ReadAllLines(s.DrawingPath)
+        For Each line In SavedDrawing()
             If line.StartsWith("OBJECT ") Then
                 current = New List(Of String)
                 objects(line.Split(""""c)(1)) = current
@@ -46,22 +26,15 @@ Public Class LineDivisionTests
         Return objects
     End Function
 
-    Private Shared Function PickFile(ParamArray picks As String()) As String
-        Dim picksPath = Path.GetTempFileName()
-        File.WriteAllLines(picksPath, picks)
-        Environment.SetEnvironmentVariable("CADSTUB_PICKS", picksPath)
-        Return picksPath
-    End Function
-
     <Fact>
     Public Sub DivideFsCutsEachAcceptedPairIntoANamedMemberWithItsAttributesLabelAndDirection()
         Using s As New ProgramSession("divide.man", Sub()
                                                         processStreetName = "A"
                                                         processProject = "試験工事"
                                                     End Sub)
-            SelectObjects(s, "**", "下地")
+            s.SelectObjects("**", "下地")
             s.Click(s.Form.mnuDivideFs)
-            Dim d = Saved(s)
+            Dim d = Saved()
 
             Assert.Empty(s.Dialogs.Messages)
             Assert.Equal({"LINE 3 4 ""DEFAULT"" 0,2000,0 2500,2000,0", "LINE 4 7 ""DEFAULT"" 0,2040,0 2500,2040,0",
@@ -72,7 +45,7 @@ Public Class LineDivisionTests
             Assert.Equal("OBJECT 14 ""FS:C:50:03000mm"" 1500,525,0 0,3.1415926535897931,0 1", c50(0))
             Assert.Equal({"LINE 1 7 ""DEFAULT"" 0,550,0 3000,550,0", "LINE 2 4 ""DEFAULT"" 0,500,0 3000,500,0"}, c50.Where(Function(r) r.StartsWith("LINE")))
             Assert.Single(c50, Function(r) r.StartsWith("TEXT 3 8 ""ゴシック50"" ""BC"" ") AndAlso r.EndsWith("""^(DAI)"""))
-            For Each att In {"RDWD"" ""上", "RDMN"" ""C-100x50x20x2.3", "RDLG"" ""3000.0", "RDSN"" ""A", "RCN4"" ""試験工事",
+            For Each att As String In {"RDWD"" ""上", "RDMN"" ""C-100x50x20x2.3", "RDLG"" ""3000.0", "RDSN"" ""A", "RCN4"" ""試験工事",
                              "RDLC"" ""縦", "RDUW"" ""4.06", "RDSM"" ""12.18", "RDPT"" ""通常", "RDWN"" "" 0", "RDHN"" "" 2", "RDYD"" ""左"}
                 Assert.Contains("ATT """ & att & """", c50)
             Next
@@ -93,9 +66,9 @@ Public Class LineDivisionTests
                                                         undetColor = 4
                                                         processAibanAdjust = 0
                                                     End Sub)
-            SelectObjects(s, "**", "下地2")
+            s.SelectObjects("**", "下地2")
             s.Click(s.Form.mnuDivideFs)
-            Dim d = Saved(s)
+            Dim d = Saved()
 
             Assert.Contains("ATT ""RDMN"" ""K-100x100x2.3""", d("FS:K:100:03000mm"))
             Assert.Contains("TEXT 3 8 ""ゴシック50"" ""BC"" 1300,5080,0 ""^(DAI)""", d("FS:K:100:03000mm"))
@@ -119,9 +92,9 @@ Public Class LineDivisionTests
                                                                                      s.Form.btn_Cancel.PerformClick()
                                                                                  End Sub)
                                                           End Sub
-            SelectObjects(s, "**", "下地")
+            s.SelectObjects("**", "下地")
             s.Click(s.Form.mnuDivideFs)
-            Dim d = Saved(s)
+            Dim d = Saved()
 
             Assert.Equal(8, maximum)
             Assert.False(s.Form.ProgressBar.Visible)
@@ -137,10 +110,10 @@ Public Class LineDivisionTests
     Public Sub DivideFsInLineModePutsTheSelectedLinesIntoOneDBObject()
         Using s As New ProgramSession("divide.man")
             s.Form.OptPrim.Checked = True
-            SelectObjects(s, "**", "切断")
+            s.SelectObjects("**", "切断")
             s.Form.objna.Text = "FS:C:50:03000mm"
             s.Click(s.Form.mnuDivideFs)
-            Dim d = Saved(s)
+            Dim d = Saved()
 
             Assert.Equal(5, d("DB:").Count)
             Assert.Single(d("切断"))
@@ -153,11 +126,11 @@ Public Class LineDivisionTests
     Public Sub DivideFsWantsExactlyOneObjectInTheSelectionList()
         Using s As New ProgramSession("divide.man")
             s.Click(s.Form.mnuDivideFs)
-            SelectObjects(s, "下地*")
+            s.SelectObjects("下地*")
             s.Click(s.Form.mnuDivideFs)
 
             Assert.Equal({"選択ボタンで選択リストに変換するオブジェクトを指定してください", "変換するオブジェクトは１つにしてください"}, s.Dialogs.Messages)
-            Assert.Equal(8, Saved(s)("下地").Count - 1)
+            Assert.Equal(8, Saved()("下地").Count - 1)
         End Using
     End Sub
 
@@ -170,7 +143,7 @@ Public Class LineDivisionTests
 
     <Fact>
     Public Sub CutLineLeavesTwiceTheClearanceOpenWhicheverWayTheLineRuns()
-        PickFile("1000 9000", "1200 9000", "1000 9500", "2000 9500", "1500 12000", "1500 12000")
+        SetPicks("1000 9000", "1200 9000", "1000 9500", "2000 9500", "1500 12000", "1500 12000")
         Using s As New ProgramSession("divide.man")
             For n = 1 To 3
                 s.Click(s.Form.mnuCutFs)
@@ -179,33 +152,29 @@ Public Class LineDivisionTests
             Assert.Equal({"LINE 1 4 ""DEFAULT"" 0,9000,0 1195,9000,0", "LINE 2 4 ""DEFAULT"" 3000,9500,0 2005,9500,0",
                           "LINE 3 4 ""DEFAULT"" 0,10000,0 1497,11996,0", "LINE 4 4 ""DEFAULT"" 5000,9000,0 6000,9000,0 6000,9500,0",
                           "LINE 5 4 ""DEFAULT"" 1205,9000,0 3000,9000,0", "LINE 6 4 ""DEFAULT"" 0,9500,0 1995,9500,0",
-                          "LINE 7 4 ""DEFAULT"" 1503,12004,0 3000,14000,0"}, Lines(Saved(s)("切断")))
+                          "LINE 7 4 ""DEFAULT"" 1503,12004,0 3000,14000,0"}, Lines(Saved()("切断")))
         End Using
     End Sub
 
     <Fact>
     Public Sub CutLineLeavesTheLineForAPointOffItANonNumericClearanceOrAThreePointLine()
-        PickFile("1000 9000", "3500 9000", "1000 9000", "1500 9000", "5500 9000")
+        SetPicks("1000 9000", "3500 9000", "1000 9000", "1500 9000", "5500 9000")
         Using s As New ProgramSession("divide.man")
-            s.Dialogs.Answer = Function(f)
-                                   Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-                                   If box IsNot Nothing Then box.Text = "x"
-                                   Return DialogAnswerer.AcceptButtonResult(f)
-                               End Function
+            s.Dialogs.Answer = DialogAnswerer.Typing("x")
             For n = 1 To 3
                 s.Click(s.Form.mnuCutFs)
             Next
 
-            Assert.Equal(5, Saved(s)("切断").Count)
+            Assert.Equal(5, Saved()("切断").Count)
         End Using
     End Sub
 
     <Fact>
     Public Sub ReverseWebFlipsRdwdTurnsTheMemberAndSwapsTheWebAndLipColours()
         Using s As New ProgramSession("divide.man")
-            SelectObjects(s, "FS:**")
+            s.SelectObjects("FS:**")
             s.Click(s.Form.mnuReverseWeb)
-            Dim d = Saved(s)
+            Dim d = Saved()
 
             Assert.Equal({"OBJECT 10 ""FS:C:50:02800mm"" 11400,525,0 3.1415926535897931,0,0 1", "ATT ""RDWD"" ""下""",
                           "LINE 1 7 ""DEFAULT"" 10000,500,0 12800,500,0", "LINE 2 4 ""DEFAULT"" 10000,550,0 12800,550,0",
@@ -225,12 +194,12 @@ Public Class LineDivisionTests
         Using s As New ProgramSession("divide.man")
             s.Click(s.Form.mnuReverseWeb)
             s.Click(s.Form.mnuGiveWebColor)
-            SelectObjects(s, "FS:**")
+            s.SelectObjects("FS:**")
             s.Dialogs.Answer = Function(f) DialogResult.Cancel
             s.Click(s.Form.mnuReverseWeb)
             s.Click(s.Form.mnuGiveWebColor)
             s.Form.OptPrim.Checked = True
-            SelectObjects(s, "FS:**", "FS:L:45:01800mm")
+            s.SelectObjects("FS:**", "FS:L:45:01800mm")
             s.Click(s.Form.mnuReverseWeb)
 
             Assert.Equal({"選択リストにウェブ方向を反転する胴縁を入れてください。", "選択リストに色を変更する胴縁を入れてください。",
@@ -238,16 +207,16 @@ Public Class LineDivisionTests
                          s.Dialogs.Messages)
             Assert.Equal(File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Drawings", "divide.man")).
                              SkipWhile(Function(l) Not l.StartsWith("OBJECT 10 ")).Where(Function(l) Not l.StartsWith("#")),
-                         Saved(s).Where(Function(o) o.Key.StartsWith("FS:")).SelectMany(Function(o) o.Value))
+                         Saved().Where(Function(o) o.Key.StartsWith("FS:")).SelectMany(Function(o) o.Value))
         End Using
     End Sub
 
     <Fact>
     Public Sub WebColourRecoloursTheWebAndLipFromRdwdAndFlagsAnUnknownDirection()
         Using s As New ProgramSession("divide.man")
-            SelectObjects(s, "FS:**")
+            s.SelectObjects("FS:**")
             s.Click(s.Form.mnuGiveWebColor)
-            Dim d = Saved(s)
+            Dim d = Saved()
 
             Assert.Equal({"LINE 1 4 ""DEFAULT"" 10000,500,0 12800,500,0", "LINE 2 7 ""DEFAULT"" 10000,550,0 12800,550,0",
                           "LINE 3 6 ""DEFAULT"" 10000,560,0 10050,560,0"}, Lines(d("FS:C:50:02800mm")))
@@ -261,7 +230,7 @@ Public Class LineDivisionTests
     <Fact>
     Public Sub AutoDivideRunsTheTickedStepsInOrderDivisionThenSave()
         Using s As New ProgramSession("divide.man", Sub() autoCheck = 1 Or 2048)
-            SelectObjects(s, "**", "下地")
+            s.SelectObjects("**", "下地")
             s.Click(s.Form.mnuAutoDivide)
 
             Dim onDisk = File.ReadAllLines(s.DrawingPath)
@@ -279,10 +248,10 @@ Public Class LineDivisionTests
             AddHandler s.Form.ProgressBar.VisibleChanged, Sub()
                                                               If s.Form.ProgressBar.Visible Then s.Form.BeginInvoke(Sub() s.Form.btn_Cancel.PerformClick())
                                                           End Sub
-            SelectObjects(s, "**", "下地")
+            s.SelectObjects("**", "下地")
             s.Click(s.Form.mnuAutoDivide)
             Assert.Equal(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Drawings", "divide.man")), File.ReadAllText(s.DrawingPath))
-            Assert.Contains("FS:C:50:03000mm", Saved(s).Keys)
+            Assert.Contains("FS:C:50:03000mm", Saved().Keys)
 
             autoCheck = 0
             s.Click(s.Form.mnuAutoDivide)

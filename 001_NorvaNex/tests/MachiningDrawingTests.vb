@@ -33,15 +33,12 @@ Public Class MachiningDrawingTests
         Function()
             File.Delete(DefaultPieceRecordFile)
             Using s As New ProgramSession("machining.man")
-                PartNumberTests.SelectAllMembers(s)
+                s.SelectObjects("FS:**")
                 s.Click(s.Form.mnuoutputSketch)
-                Dim r As New Run With {.Messages = s.Dialogs.Messages}
+                Dim r As New Run With {.Messages = s.Dialogs.Messages, .Rdpr = Att(1, 1, "RDPR")}
                 Using conv As New Conversation
                     conv.Start()
                     Cad.DocGetCurName(r.ActiveDocument)
-                    Cad.CurLayLink(1)
-                    Cad.CurObjLink(1)
-                    Cad.GetAttVal("RDPR", r.Rdpr)
                 End Using
                 r.Pages = ReadPages()
                 r.PieceRecords = File.ReadAllLines(Path.ChangeExtension(s.DrawingPath, ".pcs"))
@@ -155,7 +152,7 @@ Public Class MachiningDrawingTests
         File.WriteAllLines(DefaultPieceRecordFile,
                            Enumerable.Range(1, 99).Select(Function(i) "PL 9/W " & i & "/H 30/P 0").Append("PL 6/W 90/H 30/P 0"))
         Using s As New ProgramSession("machining.man")
-            PartNumberTests.SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             s.Click(s.Form.mnuoutputSketch)
             ' Member 1's left plate, member 2's angle piece and 5's lintel piece are new types.
             Assert.Equal({"合番A- 1", "合番A- 2", "合番A- 5"},
@@ -170,9 +167,7 @@ Public Class MachiningDrawingTests
     Public Sub UpToFourPagesGetNoPlateListAndNoPieceRecords()
         File.Delete(DefaultPieceRecordFile)
         Using s As New ProgramSession("machining.man")
-            s.Form.Txtlook.Text = "FS:C:45:**"
-            s.Click(s.Form.mnuShowObject)
-            s.Click(s.Form.mnuSelectAllObject)
+            s.SelectObjects("FS:C:45:**")
             s.Click(s.Form.mnuoutputSketch)
             Assert.Equal({"試験工事 A- 1 001page", "試験工事 A- 3 002page"}, ReadPages().Select(Function(p) p.Name))
             Assert.False(File.Exists(Path.ChangeExtension(s.DrawingPath, ".pcs")))

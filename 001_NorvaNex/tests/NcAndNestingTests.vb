@@ -1,5 +1,4 @@
 Imports System.Text.RegularExpressions
-Imports NorvaNex.Tests.PartNumberTests
 
 ''' <summary>
 ''' 加工: NC data (NCデータ), nesting from stock lengths (定尺からの取合い) and the text output of
@@ -17,28 +16,8 @@ Public Class NcAndNestingTests
         Dim s As New ProgramSession("nc.man")
         s.Click(s.Form.mnuAibanAll)
         s.Click(s.Form.mnuAiban)
-        SelectAllMembers(s)
+        s.SelectObjects("FS:**")
         Return s
-    End Function
-
-    ''' <summary>
-    ''' The text of the newest PDF written since start, once the print queue is empty; Nothing
-    ''' when nothing was printed.
-    ''' </summary>
-    Private Shared Function PrintedSince(start As DateTime) As String
-        While Run("lpstat", "-o") <> ""
-            Threading.Thread.Sleep(100)
-        End While
-        Dim pdf = New DirectoryInfo("/root/PDF").GetFiles("*.pdf").Where(Function(f) f.LastWriteTimeUtc >= start).OrderBy(Function(f) f.LastWriteTimeUtc).LastOrDefault()
-        Return If(pdf Is Nothing, Nothing, Regex.Replace(Run("pdftotext", "-layout """ & pdf.FullName & """ -"), "\s+", " "))
-    End Function
-
-    Private Shared Function Run(exe As String, args As String) As String
-        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
     End Function
 
     <Fact>
@@ -94,7 +73,7 @@ Public Class NcAndNestingTests
     <Fact>
     Public Sub NcDataWarnsOfMoreThanTwelvePackingKinds()
         Using s As New ProgramSession("packs.man")
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             Dim dir = Path.GetDirectoryName(s.DrawingPath)
             s.Dialogs.Files.Enqueue(Path.Combine(dir, "SITE.bzd"))
             s.Click(s.Form.mnuNCout)
@@ -106,7 +85,7 @@ Public Class NcAndNestingTests
     <Fact>
     Public Sub NestingCutsTheSelectedFromStockLengthsWritesTheMixFileAndPrintsTheList()
         Using s = Numbered()
-            Dim start = DateTime.UtcNow
+            Dim start = Date.Now
             s.Click(s.Form.mnuSorting)
             Assert.Equal({"C-100x50x20x2.3/定尺10m:001, 2300(A- 2)+ 2300(A- 4)+ 2300(A- 4)+ 2300(A- 4)  残 800, 2, 6",
                           "C-100x50x20x2.3/定尺10m:002, 2000(A- 1)+ 2000(A- 1)+ 1800(A- 5)  残 4200, 2, 8",
@@ -115,7 +94,7 @@ Public Class NcAndNestingTests
             Assert.Equal(" 2", Att(2, 8, "RDSt"))
             ' The object list keeps what the first pass left for the second.
             Assert.Equal({"K-50x50x2.3,01500 , 2, 7"}, s.Form.ObjList.Items.Cast(Of String)())
-            Dim printed = PrintedSince(start)
+            Dim printed = Regex.Replace(PdfText(PrintedPdf(start), "-layout"), "\s+", " ")
             Assert.Contains("NX2024-0815工区 A通り 納期=2024/05/31 塗装=錆止め 梱包=1 Page. 1", printed)
             Assert.Contains("ファイル名：" & s.DrawingPath & " C-100x50x20x2.3 実質総延長： 15,001mm K-50x50x2.3 実質総延長： 1,500mm", printed)
             Assert.Contains("C-100x50x20x2.3 定尺： 6m 1本 定尺：10m 1本 定尺総延長 = 16,000mm K-50x50x2.3 定尺： 2m 1本 定尺総延長 = 2,000mm", printed)

@@ -7,55 +7,11 @@ Imports Dravarel.MGDS
 ''' </summary>
 Public Class PartNumberTests
 
-    Friend Shared Function Att(llink As Integer, vlink As Integer, mnem As String) As String
-        Using conv As New Conversation
-            conv.Start()
-            Cad.CurLayLink(llink)
-            Cad.CurObjLink(vlink)
-            If mnem = "name" Then Return HECad.GetCurObjName()
-            Dim v As String = Nothing
-            Cad.GetAttVal(mnem, v)
-            Return v
-        End Using
-    End Function
-
-    Friend Shared Sub SetAtt(llink As Integer, vlink As Integer, mnem As String, value As String)
-        Using conv As New Conversation
-            conv.Start()
-            Cad.CurLayLink(llink)
-            Cad.CurObjLink(vlink)
-            If mnem = "name" Then Cad.CurObjName(value) Else Cad.AttVal(mnem, value)
-        End Using
-    End Sub
-
     ''' <summary>
-    ''' The records of the active drawing as the stand-in saves them.
+    ''' The saved records of one object's primitives (no OBJECT or ATT line).
     ''' </summary>
-    Private Shared Function Saved() As String()
-        Dim p = Path.GetTempFileName()
-        Using conv As New Conversation
-            conv.Start()
-            Cad.SaveAs(p)
-        End Using
-        Return File.ReadAllLines(p)
-    End Function
-
-    ''' <summary>
-    ''' Lists the FS: members in the object list and selects them all (F3, F7), as a user does.
-    ''' </summary>
-    Friend Shared Sub SelectAllMembers(s As ProgramSession)
-        s.Form.Txtlook.Text = "FS:**"
-        s.Click(s.Form.mnuShowObject)
-        s.Click(s.Form.mnuSelectAllObject)
-    End Sub
-
-    ''' <summary>
-    ''' The saved records of one object (its OBJECT line up to the next OBJECT or LAYER).
-    ''' </summary>
-    Private Shared Function Records(lines As String(), vlink As Integer) As String()
-        Return lines.SkipWhile(Function(l) Not l.StartsWith("OBJECT " & vlink & " ")).Skip(1) _
-                    .TakeWhile(Function(l) Not l.StartsWith("OBJECT ") AndAlso Not l.StartsWith("LAYER ")) _
-                    .Where(Function(l) Not l.StartsWith("ATT ")).ToArray()
+    Private Shared Function Records(drawing As String(), vlink As Integer) As String()
+        Return ObjectRecords(drawing, vlink).Skip(1).Where(Function(l) Not l.StartsWith("ATT ")).ToArray()
     End Function
 
     <Fact>
@@ -84,8 +40,7 @@ Public Class PartNumberTests
     <Fact>
     Public Sub SortingTheSelectedSortsOnlyTheMembersInTheSelectionList()
         Using s As New ProgramSession("sorting.man")
-            s.Form.Txtlook.Text = "FS:**"
-            s.Click(s.Form.mnuShowObject)
+            s.ListObjects("FS:**")
             ' The object list is sorted: B (1, 4) first, then A1..A3, then C.
             s.Form.ObjList.SetSelected(0, True)
             s.Form.ObjList.SetSelected(1, True)
@@ -145,13 +100,9 @@ Public Class PartNumberTests
     <Fact>
     Public Sub NumberingTheSelectedStartsAtTheEnteredNumber()
         Using s As New ProgramSession("sorting.man")
-            s.Dialogs.Answer = Function(f)
-                                   Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-                                   If box IsNot Nothing Then box.Text = "5"
-                                   Return DialogAnswerer.AcceptButtonResult(f)
-                               End Function
+            s.Dialogs.Answer = DialogAnswerer.Typing("5")
             s.Click(s.Form.mnuAibanAll)
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             s.Click(s.Form.mnuPutAibanSelect)
             Assert.Equal({" 5", " 6", " 6", " 6", " 7"}, {Att(2, 6, "RDAI"), Att(1, 1, "RDAI"), Att(1, 2, "RDAI"), Att(1, 3, "RDAI"), Att(1, 4, "RDAI")})
             Assert.Equal(" 3", Att(1, 3, "RDNU"))
@@ -165,7 +116,7 @@ Public Class PartNumberTests
         Using s As New ProgramSession("sorting.man")
             s.Click(s.Form.mnuAibanAll)
             s.Click(s.Form.mnuAiban)
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             s.Click(s.Form.mnuAibanClear)
             Assert.Equal(" ", Att(1, 4, "RDAI"))
             Assert.Matches("^旧番 3 .+,未$", Att(1, 4, "RDPR"))
@@ -180,9 +131,9 @@ Public Class PartNumberTests
             s.Click(s.Form.mnuAibanAll)
             s.Click(s.Form.mnuAiban)
             s.Click(s.Form.mnuSelectPrim)
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             s.Click(s.Form.mnuAibanleave)
-            Dim drawing = Saved()
+            Dim drawing = SavedDrawing()
             Assert.Single(drawing, Function(l) l.StartsWith("OBJECT "))
             Assert.Contains("OBJECT 1 ""aiban"" 0,0,0 0,0,0 50", drawing)
             Dim prims = Records(drawing, 1)
@@ -196,9 +147,9 @@ Public Class PartNumberTests
         Using s As New ProgramSession("sorting.man")
             s.Click(s.Form.mnuAibanAll)
             s.Click(s.Form.mnuAiban)
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             s.Click(s.Form.mnuAddmeasure)
-            Dim drawing = Saved()
+            Dim drawing = SavedDrawing()
             ' A1 and A2 count as "C" in their group of three: only the head A3 is marked.
             Assert.Equal(2, s.Dialogs.Messages.Where(Function(m) m.Contains("同じ物が複数あるうちの１本です")).Count())
             Assert.Equal(7, Records(drawing, 1).Length)
@@ -216,7 +167,7 @@ Public Class PartNumberTests
     <Fact>
     Public Sub DimensionMarksStopAtARotatedMember()
         Using s As New ProgramSession("sorting.man")
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             Using conv As New Conversation
                 conv.Start()
                 Cad.CurLayLink(2)
@@ -225,7 +176,7 @@ Public Class PartNumberTests
             End Using
             s.Click(s.Form.mnuAddmeasure)
             Assert.Contains("座標の回転角度が合っていない", Assert.Single(s.Dialogs.Messages))
-            Assert.Equal(7, Records(Saved(), 3).Length)
+            Assert.Equal(7, Records(SavedDrawing(), 3).Length)
         End Using
     End Sub
 

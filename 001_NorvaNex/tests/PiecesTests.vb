@@ -34,29 +34,13 @@ Public Class PiecesTests
         Return result.ToArray()
     End Function
 
-    Private Shared Function Attribute(llink As Integer, vlink As Integer, mnemonic As String) As String
-        Using conv As New Conversation
-            conv.Start()
-            Cad.CurObject(llink, vlink)
-            Return HECad.GetAttributeOrDefault(mnemonic, "")
-        End Using
-    End Function
-
-    Private Shared Function ObjectName(llink As Integer, vlink As Integer) As String
-        Using conv As New Conversation
-            conv.Start()
-            Cad.CurObject(llink, vlink)
-            Return HECad.GetCurObjName()
-        End Using
-    End Function
-
     ''' <summary>
-    ''' 対象リストの検索 with the given criteria, every row chosen, then 対象ﾘｽﾄの選択 (objects in
-    ''' object mode, their lines in line mode).
+    ''' Lists the objects matching criteria and selects every row highlighted (対象ﾘｽﾄの選択, F5),
+    ''' not with 全部を選択 (F7) as ProgramSession.SelectObjects does: in object mode F5 lists the
+    ''' objects by name alone, where F7 adds their "(RDSN-RDAI)", and the piece jobs read those rows.
     ''' </summary>
-    Private Shared Sub SelectObjects(s As ProgramSession, criteria As String)
-        s.Form.Txtlook.Text = criteria
-        s.Click(s.Form.mnuShowObject)
+    Private Shared Sub SelectEveryRow(s As ProgramSession, criteria As String)
+        s.ListObjects(criteria)
         For i = 0 To s.Form.ObjList.Items.Count - 1
             s.Form.ObjList.SetSelected(i, True)
         Next
@@ -76,19 +60,13 @@ Public Class PiecesTests
         End Using
     End Sub
 
-    Private Shared Sub SetPicks(ParamArray picks As String())
-        Dim file = Path.GetTempFileName()
-        IO.File.WriteAllLines(file, picks)
-        Environment.SetEnvironmentVariable("CADSTUB_PICKS", file)
-    End Sub
-
     Private Const Member = "FS:C:45:02300mm"
     Private Const MemberWithPieces = "FS:C:45:01000mm"
 
     <Fact>
     Public Sub AxisPiecesMoveTheMarkedLinesIntoTheMemberAndCopyThoseAcrossIt()
         Using s As New ProgramSession("pieces.man")
-            SelectObjects(s, Member)
+            SelectEveryRow(s, Member)
             s.Click(s.Form.mnujikuPiece)
 
             Assert.Equal({"7 3700,1245 6000,1245", "4 3700,1200 6000,1200",
@@ -105,7 +83,7 @@ Public Class PiecesTests
         SetPicks("4850 1245", "Cancel")
         Using s As New ProgramSession("pieces.man")
             s.Form.OptPrim.Checked = True
-            SelectObjects(s, "軸")
+            SelectEveryRow(s, "軸")
             s.Click(s.Form.mnujikuPiece)
             Assert.Equal(Lines(1, 2), Lines(1, 1).Skip(2))
             Assert.Equal(6, Lines(1, 2).Length)
@@ -119,7 +97,7 @@ Public Class PiecesTests
     <Fact>
     Public Sub NekoPiecesAreAnglesOfTheAngleThicknessOnTheNeighboursWithHolesInTheMember()
         Using s As New ProgramSession("pieces-neko.man")
-            SelectObjects(s, "FS:**")
+            SelectEveryRow(s, "FS:**")
             s.Click(s.Form.mnuNekoPiece)
 
             ' The member is cut back by its clearance (RDCR 5) at both ends, and the end lines
@@ -143,7 +121,7 @@ Public Class PiecesTests
                                        Return DialogAnswerer.AcceptButtonResult(f)
                                    End Function
                 s.Click(s.Form.PieceSettingsToolStripMenuItem)
-                SelectObjects(s, "FS:**")
+                SelectEveryRow(s, "FS:**")
                 s.Click(s.Form.mnuNekoPiece)
 
                 Assert.Equal("6 1000,1045 1050,1045 1050,1054 1000,1054 1000,1037.5 1009,1045 1030,1045 1030,1054", Lines(1, 2)(2))
@@ -156,11 +134,7 @@ Public Class PiecesTests
     <Fact>
     Public Sub PieceOffsetMovesTheSelectedPiecesToTheEnteredDepth()
         Using s As New ProgramSession("pieces.man")
-            s.Dialogs.Answer = Function(f)
-                                   Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-                                   If box IsNot Nothing Then box.Text = "80"
-                                   Return DialogAnswerer.AcceptButtonResult(f)
-                               End Function
+            s.Dialogs.Answer = DialogAnswerer.Typing("80")
             s.Form.OptPrim.Checked = True
             PickLines(2, 4, 5, 7)
             s.Click(s.Form.mnuOffset)
@@ -172,14 +146,14 @@ Public Class PiecesTests
                     Assert.Equal(If(p = 1, 0.0, 80.0), HECad.GetCurPriPt(1).z)
                 Next
             End Using
-            Assert.Equal("ピースオフセット", Attribute(2, 4, "RDPT"))
+            Assert.Equal("ピースオフセット", Att(2, 4, "RDPT"))
         End Using
     End Sub
 
     <Fact>
     Public Sub DeletePiecesCutsThePieceLinesOfTheListedMembersOnYes()
         Using s As New ProgramSession("pieces.man")
-            SelectObjects(s, MemberWithPieces)
+            SelectEveryRow(s, MemberWithPieces)
             s.Click(s.Form.mnuDelPiece)
 
             Assert.Equal({"選択のピースを削除しますか"}, s.Dialogs.Messages)
@@ -193,7 +167,7 @@ Public Class PiecesTests
         Using s As New ProgramSession("pieces.man")
             For Each answer In {DialogResult.No, DialogResult.Cancel}
                 s.Dialogs.Answer = Function(f) answer
-                SelectObjects(s, MemberWithPieces)
+                SelectEveryRow(s, MemberWithPieces)
                 s.Click(s.Form.mnuDelPiece)
                 Assert.Equal(7, Lines(2, 4).Length)
             Next
@@ -211,13 +185,13 @@ Public Class PiecesTests
                                    setup.CombOK.PerformClick()
                                    Return DialogResult.None
                                End Function
-            SelectObjects(s, "FS:**")
+            SelectEveryRow(s, "FS:**")
             s.Click(s.Form.mnuJikuDirect)
 
             For Each m In {(1, 1), (2, 4)}
-                Assert.Equal("GP:", ObjectName(m.Item1, m.Item2))
-                Assert.Equal("8", Attribute(m.Item1, m.Item2, "RDCR"))
-                Assert.Equal("12", Attribute(m.Item1, m.Item2, "RDC2"))
+                Assert.Equal("GP:", Att(m.Item1, m.Item2, "name"))
+                Assert.Equal("8", Att(m.Item1, m.Item2, "RDCR"))
+                Assert.Equal("12", Att(m.Item1, m.Item2, "RDC2"))
             Next
             ' The settings' L-line table, hidden in this dialog, is kept.
             Assert.Equal(12, maxLLine)
@@ -231,7 +205,7 @@ Public Class PiecesTests
         SetPicks("4850 1245")
         Using s As New ProgramSession("pieces.man")
             s.Form.OptPrim.Checked = True
-            SelectObjects(s, "溶接")
+            SelectEveryRow(s, "溶接")
             s.Click(s.Form.mnuWelding)
 
             Assert.Contains("3 4500,1150 4600,1150", Lines(1, 1))
@@ -251,7 +225,7 @@ Public Class PiecesTests
                                    draw.CmdOK.PerformClick()
                                    Return DialogResult.None
                                End Function
-            SelectObjects(s, Member)
+            SelectEveryRow(s, Member)
             s.Click(s.Form.mnuDrawCenterHole)
 
             ' One hole 18 across at each end, 25 (RDHH) in, on the row 54 % down the member; a

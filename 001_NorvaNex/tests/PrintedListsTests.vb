@@ -1,6 +1,4 @@
-Imports System.Diagnostics
 Imports Dravarel.MGDS
-Imports NorvaNex.Tests.PartNumberTests
 
 ''' <summary>
 ''' The printed lists (issue 12): J27 selection list, J51 member list and its .sum file, J53
@@ -36,7 +34,7 @@ Public Class PrintedListsTests
     <Fact>
     Public Sub SelectionListPrintsEachRowOnALineUnderTheHeader()
         Using s As New ProgramSession("printlists.man")
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             Dim pages = Print(s, s.Form.mnuWarning, s.DrawingPath)
 
             Assert.Single(pages)
@@ -55,7 +53,7 @@ Public Class PrintedListsTests
     <Fact>
     Public Sub MemberListPrintsAPageAPackingWithSubtotalsAndTotalsAndWritesTheSumFile()
         Using s As New ProgramSession("printlists.man")
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             Dim pages = Print(s, s.Form.mnuProcessList, s.DrawingPath)
 
             Assert.Equal(2, pages.Length)
@@ -93,7 +91,7 @@ Public Class PrintedListsTests
     <Fact>
     Public Sub CuttingListPrintsTheMembersWithoutPiecesWithHolesAndStampsThem()
         Using s As New ProgramSession("printlists.man")
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             Dim pages = Print(s, s.Form.mnuCutAndHolelist, "＊＊＊加工データ")
 
             Assert.Equal(2, pages.Length)
@@ -114,22 +112,14 @@ Public Class PrintedListsTests
             Assert.Matches("^全 2Page +出図：.+ +試験鉄工所$", p2(1))
 
             ' The printed group head has its cut stamped in its history; the rest keep theirs.
-            Using conv As New Conversation
-                conv.Start()
-                Cad.CurLayLink(1)
-                Assert.Equal({"切断", "未", "未", "切断", "切断"},
-                             Enumerable.Range(1, 5).Select(Function(v)
-                                                               Cad.CurObjLink(v)
-                                                               Return Strings.Left(Cad.GetAttVal("RDPR"), 2)
-                                                           End Function).ToArray())
-            End Using
+            Assert.Equal({"切断", "未", "未", "切断", "切断"}, Enumerable.Range(1, 5).Select(Function(v) Strings.Left(Att(1, v, "RDPR"), 2)).ToArray())
         End Using
     End Sub
 
     <Fact>
     Public Sub PackingListPrintsEachGroupWithItsCountUnderItsPacking()
         Using s As New ProgramSession("printlists.man")
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             Dim pages = Print(s, s.Form.mnuPackingList, s.DrawingPath)
 
             Assert.Single(pages)
@@ -153,7 +143,7 @@ Public Class PrintedListsTests
     <Fact>
     Public Sub ALongListGoesOnOnANewPageUnderItsHeaderAndPageNumber()
         Using s As New ProgramSession("printlists-long.man")
-            SelectAllMembers(s)
+            s.SelectObjects("FS:**")
             ' The selection list: 30 rows a page.
             Dim pages = Print(s, s.Form.mnuWarning, s.DrawingPath)
             Assert.Equal(2, pages.Length)
@@ -183,7 +173,7 @@ Public Class PrintedListsTests
             Next
             ' With rows in the selection list but nothing selected in the drawing.
             For Each item In {s.Form.mnuProcessList, s.Form.mnuCutAndHolelist, s.Form.mnuPackingList}
-                SelectAllMembers(s)
+                s.SelectObjects("FS:**")
                 Using conv As New Conversation
                     conv.Start()
                     Cad.DeselectAll()
@@ -196,39 +186,3 @@ Public Class PrintedListsTests
     End Sub
 
 End Class
-
-''' <summary>
-''' What a print job put on paper: cups-pdf writes each job as a PDF in /root/PDF.
-''' </summary>
-Public Module Printouts
-
-    ''' <summary>
-    ''' Waits until the print queue is empty, then returns the newest PDF written since the given
-    ''' time whose text holds mark, or Nothing.
-    ''' </summary>
-    Public Function PrintedPdf(since As Date, mark As String) As String
-        Dim deadline = Date.Now.AddSeconds(60)
-        Do While Run("lpstat", "-o") <> "" AndAlso Date.Now < deadline
-            Threading.Thread.Sleep(200)
-        Loop
-        Return New DirectoryInfo("/root/PDF").GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= since).
-            OrderByDescending(Function(f) f.LastWriteTime).Select(Function(f) f.FullName).
-            FirstOrDefault(Function(f) PdfText(f, "-layout").Contains(mark))
-    End Function
-
-    ''' <summary>
-    ''' The text of a PDF as pdftotext gives it with the options (-layout: pages end in a form feed).
-    ''' </summary>
-    Public Function PdfText(pdf As String, options As String) As String
-        Return Run("pdftotext", options & " """ & pdf & """ -")
-    End Function
-
-    Private Function Run(file As String, args As String) As String
-        Using p = Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = System.Text.Encoding.UTF8})
-            Dim output = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return output
-        End Using
-    End Function
-
-End Module

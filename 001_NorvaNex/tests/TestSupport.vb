@@ -62,6 +62,17 @@ Public NotInheritable Class DialogAnswerer
         Return If(buttons.Contains("Yes"), DialogResult.Yes, DialogResult.OK)
     End Function
 
+    ''' <summary>
+    ''' An answer that types text into a dialog's first text box (an input box's), then accepts it.
+    ''' </summary>
+    Public Shared Function Typing(text As String) As Func(Of Form, DialogResult)
+        Return Function(f)
+                   Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+                   If box IsNot Nothing Then box.Text = text
+                   Return AcceptButtonResult(f)
+               End Function
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _timer.Dispose()
     End Sub
@@ -100,6 +111,31 @@ Public NotInheritable Class ProgramSession
     Public Sub Click(item As ToolStripMenuItem)
         item.PerformClick()
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the drawing's objects matching pattern in the object list: 検索条件の設定 (F2), the
+    ''' pattern typed, 対象ﾘｽﾄの検索 (F3).
+    ''' </summary>
+    Public Sub ListObjects(pattern As String)
+        Click(Form.mnuReferSetup)
+        Form.Txtlook.Text = pattern
+        Click(Form.mnuShowObject)
+    End Sub
+
+    ''' <summary>
+    ''' Lists the objects matching pattern and selects all rows (対象ﾘｽﾄの全部を選択, F7) or, given a
+    ''' name, highlights the row of that name and selects it (対象ﾘｽﾄの選択, F5), as a user does
+    ''' before a job.
+    ''' </summary>
+    Public Sub SelectObjects(pattern As String, Optional name As String = Nothing)
+        ListObjects(pattern)
+        If name Is Nothing Then
+            Click(Form.mnuSelectAllObject)
+        Else
+            Form.ObjList.SelectedIndex = Form.ObjList.Items.Cast(Of String)().ToList().FindIndex(Function(r) r.Split(","c)(1) = name)
+            Click(Form.mnuSelin)
+        End If
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -181,5 +217,113 @@ Public Module TestFiles
         If configure IsNot Nothing Then configure()
         OpenInitFile(InitializationFileOperation.Write)
     End Sub
+
+End Module
+
+''' <summary>
+''' The drawing in the CAD as the tests read and set it behind the program's back.
+''' </summary>
+Public Module TestCad
+
+    ''' <summary>
+    ''' An attribute of an object, or its name for the mnemonic "name".
+    ''' </summary>
+    Public Function Att(llink As Integer, vlink As Integer, mnem As String) As String
+        Using conv As New Conversation
+            conv.Start()
+            Cad.CurObject(llink, vlink)
+            If mnem = "name" Then Return HECad.GetCurObjName()
+            Dim v As String = Nothing
+            Cad.GetAttVal(mnem, v)
+            Return v
+        End Using
+    End Function
+
+    Public Sub SetAtt(llink As Integer, vlink As Integer, mnem As String, value As String)
+        Using conv As New Conversation
+            conv.Start()
+            Cad.CurObject(llink, vlink)
+            If mnem = "name" Then Cad.CurObjName(value) Else Cad.AttVal(mnem, value)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The picks the user makes in the CAD window, one a line.
+    ''' </summary>
+    Public Sub SetPicks(ParamArray picks As String())
+        Dim file = Path.GetTempFileName()
+        IO.File.WriteAllLines(file, picks)
+        Environment.SetEnvironmentVariable("CADSTUB_PICKS", file)
+    End Sub
+
+    ''' <summary>
+    ''' The view the CAD window shows, as its zoom area.
+    ''' </summary>
+    Public Function ZoomArea() As Double()
+        Dim a(3) As Double
+        Using conv As New Conversation
+            conv.Start()
+            Cad.GetZoomArea(a(0), a(1), a(2), a(3))
+        End Using
+        Return a
+    End Function
+
+    ''' <summary>
+    ''' The records of the active drawing, saved and read back in the stand-in's format.
+    ''' </summary>
+    Public Function SavedDrawing() As String()
+        Dim name As String = Nothing
+        Using conv As New Conversation
+            conv.Start()
+            Cad.DocSave()
+            Cad.DocGetCurName(name)
+        End Using
+        Return File.ReadAllLines(name)
+    End Function
+
+    ''' <summary>
+    ''' The saved records of one object: its OBJECT line and the lines after it up to the next
+    ''' object or layer.
+    ''' </summary>
+    Public Function ObjectRecords(drawing As String(), vlink As Integer) As String()
+        Return drawing.SkipWhile(Function(l) Not l.StartsWith("OBJECT " & vlink & " ")).
+            TakeWhile(Function(l, i) i = 0 OrElse Not l.StartsWith("OBJECT ") AndAlso Not l.StartsWith("LAYER ")).ToArray()
+    End Function
+
+End Module
+
+''' <summary>
+''' What a print job put on paper: cups-pdf writes each job as a PDF in /root/PDF.
+''' </summary>
+Public Module Printouts
+
+    ''' <summary>
+    ''' Waits until the print queue is empty, then returns the newest PDF written since the given
+    ''' time whose text holds mark (any, without a mark), or Nothing.
+    ''' </summary>
+    Public Function PrintedPdf(since As Date, Optional mark As String = "") As String
+        Dim deadline = Date.Now.AddSeconds(60)
+        Do While Run("lpstat", "-o") <> "" AndAlso Date.Now < deadline
+            Threading.Thread.Sleep(200)
+        Loop
+        Return New DirectoryInfo("/root/PDF").GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= since).
+            OrderByDescending(Function(f) f.LastWriteTime).Select(Function(f) f.FullName).
+            FirstOrDefault(Function(f) PdfText(f, "-layout").Contains(mark))
+    End Function
+
+    ''' <summary>
+    ''' The text of a PDF as pdftotext gives it with the options (-layout: pages end in a form feed).
+    ''' </summary>
+    Public Function PdfText(pdf As String, options As String) As String
+        Return Run("pdftotext", options & " """ & pdf & """ -")
+    End Function
+
+    Private Function Run(file As String, args As String) As String
+        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
+            Dim output = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return output
+        End Using
+    End Function
 
 End Module

@@ -7,15 +7,6 @@ Imports Dravarel.MGDS
 ''' </summary>
 Public Class ViewTests
 
-    Private Shared Function ZoomArea() As Double()
-        Dim a(3) As Double
-        Using conv As New Conversation
-            conv.Start()
-            Cad.GetZoomArea(a(0), a(1), a(2), a(3))
-        End Using
-        Return a
-    End Function
-
     ''' <summary>
     ''' Makes a drawing object current, as a click on it in the CAD window does.
     ''' </summary>
@@ -29,9 +20,7 @@ Public Class ViewTests
 
     <Fact>
     Public Sub ViewCommandsShowTheDrawingTheCurrentMemberThePreviousViewAndThePickedCentre()
-        Dim picks = Path.GetTempFileName()
-        File.WriteAllText(picks, "1200 0" & vbLf)
-        Environment.SetEnvironmentVariable("CADSTUB_PICKS", picks)
+        SetPicks("1200 0")
         Using s As New ProgramSession("view.man")
             s.Click(s.Form.mnuFullPicture)
             Assert.Equal({0.0, 900, 2400, 0}, ZoomArea())
