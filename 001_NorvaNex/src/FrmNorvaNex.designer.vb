@@ -260,7 +260,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Dock = System.Windows.Forms.DockStyle.None
+        Me.MenuStrip1.Dock = System.Windows.Forms.DockStyle.Top
         Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイルToolStripMenuItem, Me.mnuEdit, Me.mnuDivideLine, Me.mnuPiece, Me.mnucomposition, Me.mnuProcess, Me.mnuZoom})
         Me.MenuStrip1.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
@@ -1093,10 +1093,6 @@ Partial Public NotInheritable Class FrmNorvaNex
         Me.ToolStripContainer1.TabIndex = 0
         Me.ToolStripContainer1.Text = "ToolStripContainer1"
         '
-        'ToolStripContainer1.TopToolStripPanel
-        '
-        Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.MenuStrip1)
-        '
         'ChkAlready
         '
         Me.ChkAlready.AutoSize = True
@@ -1119,6 +1115,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(469, 437)
         Me.Controls.Add(Me.ToolStripContainer1)
+        Me.Controls.Add(Me.MenuStrip1)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.KeyPreview = True
         Me.MainMenuStrip = Me.MenuStrip1

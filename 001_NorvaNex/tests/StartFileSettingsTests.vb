@@ -196,6 +196,15 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
+    Public Sub J05_EveryTopMenuIsPlacedAtTheFirstStartsWidthAndAtNarrowerSavedBounds()
+        For Each configure As Action In {Nothing, Sub() fsWindowRight = 300}
+            Using session As New ProgramSession("filemenu.man", configure)
+                Assert.All(session.Form.MenuStrip1.Items.Cast(Of ToolStripItem)(), Sub(item) Assert.Equal(ToolStripItemPlacement.Main, item.Placement))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub J06_SaveWritesTheDrawing()
         Using session As New ProgramSession("filemenu.man")
             Assert.DoesNotContain(File.ReadAllLines(session.DrawingPath), Function(l) l.StartsWith("MNEM"))
