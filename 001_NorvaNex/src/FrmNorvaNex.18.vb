@@ -604,9 +604,9 @@ lpend1:
                 Else
                     If ret = Dravarel.MGDS.Snapped.Cancel Then
                         ActiveMsgBox("合成処理は中断しました", "normebex", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
-                        ' Clearing the answer leaves the target unchanged.
-                        rst = DialogResult.None
                     End If
+                    ' Clearing the answer leaves the target unchanged, whatever ended the pick.
+                    rst = DialogResult.None
                 End If
 
                 ' The target stores the picked piece's RDWL and RDHL as RDWI and RDHI, and its

@@ -402,7 +402,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                         End If
                         ' This is the first pass over each listed strip. Each end of a short
                         ' line primitive that lies within 15 of the upper or lower level is
-                        ' moved onto that level, and s1 or s2 records which level was used.
+                        ' moved onto that level, and s1 or s2, cleared as each strip's pass
+                        ' starts, records which level this strip used.
                         ' VertexMove index 0 is the start point and 1 is the end point.
                         t1 = 0
                         Do
@@ -414,6 +415,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                             t1 = tmpint
                             Dravarel.MGDS.Cad.CurLayLink(t1ei)
                             Dravarel.MGDS.Cad.CurObjLink(t2ei)
+                            s1 = False
+                            s2 = False
                             Dravarel.MGDS.Cad.SelectPrim()
                             If Dravarel.MGDS.Cad.PrimScan("E") Then
                                 Do
@@ -504,6 +507,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 If t2ei <> l22 Then
                                     Dravarel.MGDS.Cad.CurLayLink(t1ei)
                                     Dravarel.MGDS.Cad.CurObjLink(t2ei)
+                                    s1 = False
+                                    s2 = False
                                     Dravarel.MGDS.Cad.SelectPrim()
                                     If Dravarel.MGDS.Cad.PrimScan("E") Then
                                         Do

@@ -241,6 +241,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Cad.AttVal("RDNU", "C")
                             Cad.AttVal("RDPT", "胴縁合成")
 
+                            updatemaxbohden = False
+                            updateminbohden = False
                             Cad.SelectPrim()
                             If Cad.PrimScan("E") = True Then
                                 Do
@@ -252,8 +254,9 @@ Partial Public NotInheritable Class FrmNorvaNex
                                             ' A short line end within 15 of a main strip end is
                                             ' moved exactly onto it. With an end at 2400, a point
                                             ' at 2390 becomes 2400 and one at 2380 is left alone.
-                                            ' The flags record which end received a snap, so the
-                                            ' nail mark pass below looks only near that end.
+                                            ' The flags, cleared as each piece's pass starts, record
+                                            ' which end of this piece received a snap, so the nail
+                                            ' mark pass below looks only near that end.
                                             If Math.Abs(v1.y - maxximax) < 15 Then
                                                 v1.y = maxximax
                                                 Cad.VertexMove(Cad.MoveType.e_Nearest, v1, False)
@@ -355,6 +358,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                                     Cad.CurLayLink(CInt(layLinkNum))
                                     Cad.CurObjLink(CInt(objLinkNum))
 
+                                    updatemaxbohden = False
+                                    updateminbohden = False
                                     Cad.SelectPrim()
                                     If Cad.PrimScan("E") = True Then
                                         Do

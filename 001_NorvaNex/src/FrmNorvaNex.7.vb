@@ -19,6 +19,7 @@ Partial Public Class FrmNorvaNex
         Dim curvertex As Integer
         Dim xs As Integer
         Dim curobj As Integer
+        Dim curlay As Integer
         Dim t As Integer, k As Integer
         Dim startdist As Single
         Dim enddist As Single
@@ -52,6 +53,7 @@ Partial Public Class FrmNorvaNex
         End If
 
         curobj = GetCurObjLink()
+        curlay = GetCurLayLink()
         'start point
         Call GetAttVal("RDSL", sval)
         If IsNumeric(sval) = True Then
@@ -237,7 +239,8 @@ Partial Public Class FrmNorvaNex
                 ' match.
                 If t = 0 Then
                     ' The selection loop moved the current layer, object and primitive, so the
-                    ' part object is made current again before drawing.
+                    ' part's layer and object are made current again before drawing.
+                    Call CurLayLink(curlay)
                     Call CurObjLink(curobj)
                     Call ResetObject()
                     Call SetColour(6)

@@ -63,6 +63,17 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
+    Public Sub J43DeletesNoPieceMarkOfASidePieceThatWasNotSnapped()
+        Using s As New ProgramSession("compose.man")
+            s.SelectObjects("FS:C:50:01500mm:021")
+            s.Click(s.Form.mnushutter)
+            ' Side piece 23 was snapped under the top, 24 was not, so only 24's mark stays.
+            Assert.Equal("1:60050,2300 60050,2400", Prims(23)(0))
+            Assert.Contains("4:61450,2375 61500,2375", Prims(24))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J44ComposesThePickedMemberOfTheSameLengthInto3Directions()
         SetPicks("500 4550")
         Using s As New ProgramSession("compose.man")
@@ -90,6 +101,16 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
+    Public Sub J44LeavesTheNextTargetUnchangedWhenItsPickEndsWithBackspace()
+        SetPicks("500 4550", "Backspace")
+        Using s As New ProgramSession("compose.man")
+            s.SelectObjects("FS:**", "FS:C:50:02000mm:010", "FS:C:50:02000mm:017")
+            s.Click(s.Form.mnuCompose)
+            Assert.Equal({" 1, 11,", "", "通常"}, {Att(1, 17, "R3DN"), Att(1, 10, "R3DN"), Att(1, 10, "RDPT")})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J45ComposesTheShortStripSnappingItsEndsWhicheverWayItsLinesRun()
         Using s As New ProgramSession("compose.man")
             s.SelectObjects("FS:C:50:01500mm:007")
@@ -103,6 +124,17 @@ Public Class ComposeTests
             Assert.Equal({"200.00", " 7", "C", "胴縁合成"}, {Att(1, 9, "RDLG"), Att(1, 9, "RDAI"), Att(1, 9, "RDNU"), Att(1, 9, "RDPT")})
             Assert.Equal({"1500.00", " 7", "C"}, {Att(1, 8, "RDLG"), Att(1, 8, "RDAI"), Att(1, 8, "RDNU")})
             Assert.Equal(3, Prims(8).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J45DeletesNoPieceMarkOfAShortStripThatWasNotSnapped()
+        Using s As New ProgramSession("compose.man")
+            s.SelectObjects("FS:C:50:01500mm:018")
+            s.Click(s.Form.mnushort)
+            ' Strip 19 was snapped onto the main strip, 20 was not, so 20's mark stays.
+            Assert.Equal("1:50250,1050 50250,1250", Prims(19)(0))
+            Assert.Contains("4:51200,1080 51250,1080", Prims(20))
         End Using
     End Sub
 

@@ -214,17 +214,25 @@ Public Class PiecesTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Answers the draw dialog with one hole at each end and a filler mark every filler.
+    ''' </summary>
+    Private Shared Function DrawDialog(filler As String) As Func(Of Form, DialogResult)
+        Return Function(f)
+                   Dim draw = TryCast(f, FrmVrsDraw)
+                   If draw Is Nothing Then Return DialogAnswerer.AcceptButtonResult(f)
+                   draw.Txttanbu0.Text = "1"
+                   draw.Txttanbu3.Text = filler
+                   draw.Optfr0.Checked = True
+                   draw.CmdOK.PerformClick()
+                   Return DialogResult.None
+               End Function
+    End Function
+
     <Fact>
     Public Sub BraceCentreHolesAreDrawnFromTheDialogsValues()
         Using s As New ProgramSession("pieces.man")
-            s.Dialogs.Answer = Function(f)
-                                   Dim draw = TryCast(f, FrmVrsDraw)
-                                   If draw Is Nothing Then Return DialogAnswerer.AcceptButtonResult(f)
-                                   draw.Txttanbu0.Text = "1"
-                                   draw.Optfr0.Checked = True
-                                   draw.CmdOK.PerformClick()
-                                   Return DialogResult.None
-                               End Function
+            s.Dialogs.Answer = DrawDialog("600")
             SelectEveryRow(s, Member)
             s.Click(s.Form.mnuDrawCenterHole)
 
@@ -235,6 +243,19 @@ Public Class PiecesTests
                           "6 5975,1233.3 5975,1208.1", "6 5987.6,1220.7 5962.4,1220.7", "6 5966,1220.7 5984,1220.7 5966,1220.7",
                           "6 3725,1233.3 3725,1208.1", "6 3737.6,1220.7 3712.4,1220.7", "6 3716,1220.7 3734,1220.7 3716,1220.7",
                           "6 4850,1208.1 4850,1233.3"}, Lines(1, 1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BraceCentreHoleMarksGoOnAfterALineOnAnotherLayerCrossesTheRow()
+        Using s As New ProgramSession("pieces.man")
+            s.Dialogs.Answer = DrawDialog("300")
+            SelectEveryRow(s, Member)
+            s.Click(s.Form.mnuDrawCenterHole)
+
+            ' Marks every 281.25 from the right, none where a piece line (5500, 4300) or the brace
+            ' on FS-B (5150) crosses the row, and on after the brace.
+            Assert.Equal({"6 4850,1208.1 4850,1233.3", "6 4568.8,1208.1 4568.8,1233.3", "6 4006.3,1208.1 4006.3,1233.3"}, Lines(1, 1).Skip(8))
         End Using
     End Sub
 

@@ -124,16 +124,19 @@ Public NotInheritable Class ProgramSession
     End Sub
 
     ''' <summary>
-    ''' Lists the objects matching pattern and selects all rows (対象ﾘｽﾄの全部を選択, F7) or, given a
-    ''' name, highlights the row of that name and selects it (対象ﾘｽﾄの選択, F5), as a user does
-    ''' before a job.
+    ''' Lists the objects matching pattern and selects all rows (対象ﾘｽﾄの全部を選択, F7) or, given
+    ''' names, highlights the rows of those names and selects them (対象ﾘｽﾄの選択, F5), as a user
+    ''' does before a job.
     ''' </summary>
-    Public Sub SelectObjects(pattern As String, Optional name As String = Nothing)
+    Public Sub SelectObjects(pattern As String, ParamArray names As String())
         ListObjects(pattern)
-        If name Is Nothing Then
+        If names.Length = 0 Then
             Click(Form.mnuSelectAllObject)
         Else
-            Form.ObjList.SelectedIndex = Form.ObjList.Items.Cast(Of String)().ToList().FindIndex(Function(r) r.Split(","c)(1) = name)
+            Form.ObjList.ClearSelected()
+            For Each name In names
+                Form.ObjList.SetSelected(Form.ObjList.Items.Cast(Of String)().ToList().FindIndex(Function(r) r.Split(","c)(1) = name), True)
+            Next
             Click(Form.mnuSelin)
         End If
     End Sub
