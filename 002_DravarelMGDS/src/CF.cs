@@ -62,7 +62,7 @@ namespace Dravarel.MGDS
             header.Inch = 1440;
             // The native call returns a raw metafile handle; wrapping it with a placeable header
             // gives System.Drawing the bounds and scale it needs to size the image.
-            hMeta = new Metafile(handle, header);
+            hMeta = new Metafile(handle, header, true);
         }
 
         public static void GetManFileMetaFile(string filename, string mfname, string layFilter, string objFilter, Rectangle mfRect, out Metafile hMeta)
@@ -79,7 +79,7 @@ namespace Dravarel.MGDS
             header.BboxRight = (short)mfRect.Right;
             header.BboxTop = (short)mfRect.Top;
             header.Inch = 1440;
-            hMeta = new Metafile(handle, header);
+            hMeta = new Metafile(handle, header, true);
         }
 
         public static void GetWndFileMetaFile(string prjdir, string filename, string mfname, string layFilter, string objFilter, Rectangle mfRect, out Metafile hMeta)
@@ -96,7 +96,7 @@ namespace Dravarel.MGDS
             header.BboxRight = (short)mfRect.Right;
             header.BboxTop = (short)mfRect.Top;
             header.Inch = 1440;
-            hMeta = new Metafile(handle, header);
+            hMeta = new Metafile(handle, header, true);
         }
 
         public static void GetLyrFileMetaFile(string prjdir, int layLink, string mfname, string objFilter, Rectangle mfRect, out Metafile hMeta)
@@ -113,7 +113,7 @@ namespace Dravarel.MGDS
             header.BboxRight = (short)mfRect.Right;
             header.BboxTop = (short)mfRect.Top;
             header.Inch = 1440;
-            hMeta = new Metafile(handle, header);
+            hMeta = new Metafile(handle, header, true);
         }
 
         public static void GetLyrFilenameMetaFile(string filename, string mfname, string objFilter, Rectangle mfRect, out Metafile hMeta)
@@ -130,7 +130,7 @@ namespace Dravarel.MGDS
             header.BboxRight = (short)mfRect.Right;
             header.BboxTop = (short)mfRect.Top;
             header.Inch = 1440;
-            hMeta = new Metafile(handle, header);
+            hMeta = new Metafile(handle, header, true);
         }
 
         public static void GetWindowMetaFile(string docname, string wndname, string mfname, Rectangle mfRect, out Metafile hMeta)
@@ -147,7 +147,7 @@ namespace Dravarel.MGDS
             header.BboxRight = (short)mfRect.Right;
             header.BboxTop = (short)mfRect.Top;
             header.Inch = 1440;
-            hMeta = new Metafile(handle, header);
+            hMeta = new Metafile(handle, header, true);
         }
 
         public static void Initialise()
