@@ -1133,10 +1133,10 @@ namespace Dravarel.MGDS {
         public static bool CurObjIsVirtual() {
             MCad.CadClearErrors();
             Int32 ret = MCad.CadCurObjIsVirtual();
-            // Failure is -1 here, so any other non-zero value counts as virtual and 0 as not
-            // virtual.
-            if (ret == -1)
-                ApiErrorException("Cad.CurObjIsVirtual");
+            // Failure is reported as 0, which is also the "not virtual" answer, so an exception is
+            // raised only if errors were recorded; any non-zero value counts as virtual.
+            if (ret == 0)
+                ApiErrorExceptionIfAny("Cad.CurObjIsVirtual");
             return ret != 0;
         }
         #endregion
