@@ -6,7 +6,7 @@ set -eo pipefail
 cd "$(dirname "$0")"
 ROOT=$PWD
 RUNNER=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
-APP=001_NorvaNex/src/bin/Debug/net48
+APP=NorvaNex/src/bin/Debug/net48
 
 install_missing() {
   local pkgs="mono-complete xvfb xauth x11-utils cups printer-driver-cups-pdf fonts-ipafont poppler-utils"
@@ -45,14 +45,14 @@ start_display() {
 
 build() {
   make -C stubs/cad
-  dotnet build 001_NorvaNex/src -nologo -v q
+  dotnet build NorvaNex/src -nologo -v q
   cp stubs/cad/libmgdslink14.so "$APP/"
 }
 
 build_tests() {
   build
-  dotnet build 002_DravarelMGDS/tests -nologo -v q
-  dotnet build 001_NorvaNex/tests -nologo -v q
+  dotnet build Dravarel.MGDS/tests -nologo -v q
+  dotnet build NorvaNex/tests -nologo -v q
 }
 
 run_tests() {
@@ -62,8 +62,8 @@ run_tests() {
   # The program keeps its init file and steel catalogue in the home folder: tests get their own.
   local home
   home=$(mktemp -d /tmp/norvanex-test-home.XXXXXX)
-  for t in 002_DravarelMGDS/tests/bin/Debug/net48/Dravarel.MGDS.Tests.dll \
-           001_NorvaNex/tests/bin/Debug/net48/NorvaNex.Tests.dll; do
+  for t in Dravarel.MGDS/tests/bin/Debug/net48/Dravarel.MGDS.Tests.dll \
+           NorvaNex/tests/bin/Debug/net48/NorvaNex.Tests.dll; do
     HOME="$home" mono "$RUNNER" "$t" -noshadow -parallel none 2>&1 | tee -a "$out" || status=1
   done
   return $status
