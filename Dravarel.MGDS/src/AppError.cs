@@ -958,34 +958,6 @@ namespace Dravarel.MGDS
         UnknownImport = 1214,
         ImageTooLarge = 1215,
         DxErrorNoCompatibleDevices = 1216,
-        /// <summary>
-        /// The program's name for GetAttDataFail: the attribute is not there.
-        /// </summary>
-        noExist = GetAttDataFail,
-        /// <summary>
-        /// The program's name for GetAttDataFail.
-        /// </summary>
-        AttributeNotFound = GetAttDataFail,
-        /// <summary>
-        /// The program's name for InvalidPriLink: the link no longer resolves.
-        /// </summary>
-        NoLink = InvalidPriLink,
-        /// <summary>
-        /// The program's name for InvalidObjName.
-        /// </summary>
-        InvalidObjectName = InvalidObjName,
-        /// <summary>
-        /// The program's name for RequiresDocument.
-        /// </summary>
-        NoDocuments = RequiresDocument,
-        /// <summary>
-        /// The program's name for CantFindDoc: the document is closed.
-        /// </summary>
-        e_DB_DocumentIsClosed = CantFindDoc,
-        /// <summary>
-        /// The program's name for PrintFailed.
-        /// </summary>
-        DOC_NOT_PRINT1 = PrintFailed,
     }
 
     /// <summary>
@@ -1003,26 +975,6 @@ namespace Dravarel.MGDS
         /// This is implicitly 1. Inserting a member before it would change its value.
         /// </summary>
         Win32,
-        /// <summary>
-        /// The program's name for MGDS.
-        /// </summary>
-        General = MGDS,
-        /// <summary>
-        /// The program's name for MGDS.
-        /// </summary>
-        MicroGDSError = MGDS,
-        /// <summary>
-        /// The program's name for MGDS.
-        /// </summary>
-        VectorError = MGDS,
-        /// <summary>
-        /// The program's name for MGDS.
-        /// </summary>
-        e_DB = MGDS,
-        /// <summary>
-        /// The program's name for MGDS.
-        /// </summary>
-        ERROR_FROM_APP = MGDS,
     }
 
 }

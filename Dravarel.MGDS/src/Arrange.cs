@@ -38,21 +38,5 @@ namespace Dravarel.MGDS
         /// Arrange the drawings vertically, full-height but slimmed to share the display area.
         /// </summary>
         TileVert = 1,
-        /// <summary>
-        /// The program's name for Cascade.
-        /// </summary>
-        CascadeWindows = Cascade,
-        /// <summary>
-        /// The program's name for Tile.
-        /// </summary>
-        TileWindows = Tile,
-        /// <summary>
-        /// The program's name for Icons.
-        /// </summary>
-        ArrangeIcons = Icons,
-        /// <summary>
-        /// The program's name for Minimise.
-        /// </summary>
-        MinimizeWindows = Minimise,
     }
 }

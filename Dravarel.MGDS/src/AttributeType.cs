@@ -26,9 +26,5 @@ namespace Dravarel.MGDS
         /// 64 bit Number.
         /// </summary>
         Number = 4,
-        /// <summary>
-        /// The program's name for Number.
-        /// </summary>
-        Numeric = Number,
     }
 }

@@ -18,9 +18,5 @@ namespace Dravarel.MGDS
         /// Axes handedness unchanged.
         /// </summary>
         NoNormalization = 0,
-        /// <summary>
-        /// The program's name for Right.
-        /// </summary>
-        kRHand = Right,
     }
 }

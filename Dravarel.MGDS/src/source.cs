@@ -1306,14 +1306,6 @@ namespace Dravarel.MGDS
         /// The obect is non-empty but not fully selected.
         /// </summary>
         Partly=2,
-        /// <summary>
-        /// The program's name for No.
-        /// </summary>
-        Unselected = No,
-        /// <summary>
-        /// The program's name for No.
-        /// </summary>
-        NotSelected = No,
     }
 
     /// <summary>
@@ -2209,10 +2201,6 @@ namespace Dravarel.MGDS
         /// Leaves the file unsaved but retains their ownership.
         /// </summary>
         DoNotDisown,
-        /// <summary>
-        /// The program's name for DoNotSave.
-        /// </summary>
-        No = DoNotSave,
     }
 
     /// <summary>
@@ -2266,23 +2254,6 @@ namespace Dravarel.MGDS
         /// Primitives necessary to fit the selection area to the outline of the polygon will be removed.
         /// </summary>
         On,
-        /// <summary>
-        /// The program's name for In: entirely inside.
-        /// </summary>
-        ENTIRE = In,
-        /// <summary>
-        /// The program's name for On as well (partly inside): the lintel and shutter-box jobs scan
-        /// the strips near a member with it.
-        /// </summary>
-        Outside = On,
-        /// <summary>
-        /// The program's name for On: partly inside.
-        /// </summary>
-        e_Partial = On,
-        /// <summary>
-        /// The program's name for On, used with a two-point outline.
-        /// </summary>
-        ESCANPOLY = On,
     }
 
     /// <summary>
@@ -2355,26 +2326,6 @@ namespace Dravarel.MGDS
         /// Selection should be done at the primitive level.
         /// </summary>
         Prim,
-        /// <summary>
-        /// The program's name for Obj.
-        /// </summary>
-        Object = Obj,
-        /// <summary>
-        /// The program's name for Obj.
-        /// </summary>
-        SELECTION_OBJECT = Obj,
-        /// <summary>
-        /// The program's name for Prim.
-        /// </summary>
-        Primitive = Prim,
-        /// <summary>
-        /// The program's name for Prim.
-        /// </summary>
-        SELECTION_PRIMITIVE = Prim,
-        /// <summary>
-        /// The program's name for Prim.
-        /// </summary>
-        e_Primitive = Prim,
     }
 
     /// <summary>
@@ -2443,22 +2394,6 @@ namespace Dravarel.MGDS
         /// Primitives necessary to fit the selection area to the outline of the polygon will be kept, the rest will be removed.
         /// </summary>
         KeepOn,
-        /// <summary>
-        /// The program's name for SelOn: primitives crossing the outline.
-        /// </summary>
-        Lasso = SelOn,
-        /// <summary>
-        /// The program's name for SelOn, used with a two-point outline.
-        /// </summary>
-        InRegion = SelOn,
-        /// <summary>
-        /// The program's name for SelIn: the complete pass.
-        /// </summary>
-        cadSELP_COMP = SelIn,
-        /// <summary>
-        /// The program's name for SelOn: the incomplete pass.
-        /// </summary>
-        cadSELP_INCOMP = SelOn,
     }
 
     /// <summary>
@@ -2633,18 +2568,6 @@ namespace Dravarel.MGDS
         /// Snap to solid.
         /// </summary>
         SESolid = Snap.SEClump + Snap.SEText,
-        /// <summary>
-        /// The program's name for Nothing.
-        /// </summary>
-        Free = Nothing,
-        /// <summary>
-        /// The program's name for SEVertex: end points.
-        /// </summary>
-        Entpt = SEVertex,
-        /// <summary>
-        /// The program's name for SEPrimitive: any primitive.
-        /// </summary>
-        SnapAny = SEPrimitive,
     }
 
     /// <summary>
@@ -2698,33 +2621,13 @@ namespace Dravarel.MGDS
         /// </summary>
         Backspace = 2,
         /// <summary>
-        /// The Return key ended the pick.
+        /// The Return key ended the pick, or it was cancelled.
         /// </summary>
-        Return = 3,
+        Cancel = 3,
         /// <summary>
         /// A double-click ended the pick.
         /// </summary>
-        DoubleClick = 4,
-        /// <summary>
-        /// A point was picked (another name for Point).
-        /// </summary>
-        Yes = Point,
-        /// <summary>
-        /// A point was snapped (another name for Point).
-        /// </summary>
-        pointSnapped = Point,
-        /// <summary>
-        /// An object was picked (another name for Point).
-        /// </summary>
-        Obj = Point,
-        /// <summary>
-        /// The pick was made (another name for Point).
-        /// </summary>
-        Done = Point,
-        /// <summary>
-        /// The pick was cancelled; it ends as Return does.
-        /// </summary>
-        Cancel = Return
+        DoubleClick = 4
     }
 
     /// <summary>

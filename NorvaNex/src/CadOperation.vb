@@ -5,7 +5,7 @@ Module CadOperation
 		Dim axes As Cad.Axes = HECad.GetObjectAxes()
 		' Only -1 handedness becomes right-handed; the axes are always written back.
 		If axes.handedness = -1 Then
-			axes.handedness = AxesHand.kRHand
+			axes.handedness = AxesHand.Right
 		End If
 		Cad.SetAxes(axes)
 	End Sub

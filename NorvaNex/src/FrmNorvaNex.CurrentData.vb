@@ -180,7 +180,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim plinesteely1 As Integer
         Dim plinesteely2 As Integer
         plinesteely1 = 0 : plinesteely2 = 0
-        If Dravarel.MGDS.Cad.PrimScanPoly(ScanPoly.ESCANPOLY, "E") Then
+        If Dravarel.MGDS.Cad.PrimScanPoly(ScanPoly.On, "E") Then
             Do
                 Dim p1link As Integer
                 p1link = GetCurPriLink

@@ -95,7 +95,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         polyPoint(5) = New Cad.Vector(left1, jy1, defVObjStartPos.z)
         polyPoint(6) = New Cad.Vector(left1, jym, defVObjStartPos.z)
         Cad.SetSelPoly(polyPoint.Length, polyPoint)
-        Cad.SelectPoly(SelectionPoly.cadSELP_COMP)
+        Cad.SelectPoly(SelectionPoly.SelIn)
         Dim MaebariPrimCount As Integer = Cad.GetNumSelPrim
         Dim accumLines(0 To MaebariPrimCount * 2) As Cad.Vector
         Dim MaebariProPrimCnt As Integer = 0
@@ -176,7 +176,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Cad.ResetObject()
         ' No new polygon is set, so this incomplete-mode pass reuses the outline given to
         ' SetSelPoly for the first pass. Changing that call changes both passes.
-        Cad.SelectPoly(SelectionPoly.cadSELP_INCOMP)
+        Cad.SelectPoly(SelectionPoly.SelOn)
         MaebariPrimCount = Cad.GetNumSelPrim
         Dim maeBariOkikae As Boolean = False
         Dim rightString As String = "軸ピース"

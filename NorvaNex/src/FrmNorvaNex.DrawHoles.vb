@@ -210,7 +210,7 @@ Partial Public Class FrmNorvaNex
 
                 'polyselect
                 Call SetSelPoly(2, {cutpt(1), cutpt(2)})
-                Call Cad.SelectPoly(SelectionPoly.InRegion)
+                Call Cad.SelectPoly(SelectionPoly.SelOn)
                 t = GetNumSelPrim()
                 If t > 0 Then
                     ' ReDim discards the previous contents, and the loop below reads indices t - 1

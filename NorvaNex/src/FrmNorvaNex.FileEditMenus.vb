@@ -254,7 +254,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             Using conv As New Conversation
                 conv.Start()
 
-                If Cad.GetArg(Ppoint, Wkey1, "解除する線をクリック", Snap.Free) = Snapped.Point Then
+                If Cad.GetArg(Ppoint, Wkey1, "解除する線をクリック", Snap.Nothing) = Snapped.Point Then
                     laylink = Cad.GetCurLayLink()
                     objlink = Cad.GetCurObjLink()
                     Dim Wlay As String = HECad.GetCurLayName()

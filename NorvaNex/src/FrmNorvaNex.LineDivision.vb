@@ -80,7 +80,7 @@ Partial Public Class FrmNorvaNex
                             CurPrimitive(ln, op, cline(i))
                             Exit Do
                         Catch ex As ApiException
-                            If ex.ErrorOccurred(AppErrorType.VectorError, AppError.NoLink) Then
+                            If ex.ErrorOccurred(AppErrorType.MGDS, AppError.InvalidPriLink) Then
                                 ' continue as command completed in error
                                 i = i + 1
                                 If i > selprmnum Then Exit While
@@ -226,7 +226,7 @@ LoopNext:
                     ywb(4).x = lb - 20
                     ywb(4).y = lc + 20
                     SetScanPoly(5, ywb)
-                    If ObjectScanPoly(ScanPoly.ENTIRE, "E", "FS:**") = True Then
+                    If ObjectScanPoly(ScanPoly.In, "E", "FS:**") = True Then
                         Do
                             web_value = web_value + 1
                         Loop While ObjectNext()
@@ -286,7 +286,7 @@ LoopNext:
             Dim ln As Integer = 0
             Dim op As Integer = 0
             s1 = """切断する線を選択"""
-            If GetArg(cp, sJig, s1, Snap.Entpt) = Snapped.Yes Then
+            If GetArg(cp, sJig, s1, Snap.SEVertex) = Snapped.Point Then
                 ln = GetCurLayLink()
                 op = GetCurObjLink()
                 If GetCurPriNP() = 2 Then
@@ -316,7 +316,7 @@ LoopNext:
                     GetCurPriPt(1, line(0))
                     GetCurPriPt(2, line(1))
                     s1 = """切断するポイントを選択"""
-                    If GetArg(cp, sJig, s1, Snap.Entpt) = Snapped.Yes Then
+                    If GetArg(cp, sJig, s1, Snap.SEVertex) = Snapped.Point Then
                         ' The picked point must lie strictly between the endpoints along x.
                         ' Picking exactly on an end does nothing.
                         If (cp.x > line(0).x And cp.x < line(1).x) Or _

@@ -118,7 +118,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     Dravarel.MGDS.Cad.SetScanPoly(7, pspace)
                     ' Only objects whose names match "FS:**" are visited. Each one is added to
                     ' the selection, which is cleared after the whole list is done.
-                    If Dravarel.MGDS.Cad.ObjectScanPoly(Dravarel.MGDS.ScanPoly.Outside, "E", "FS:**") Then
+                    If Dravarel.MGDS.Cad.ObjectScanPoly(Dravarel.MGDS.ScanPoly.On, "E", "FS:**") Then
                         Do
                             Dravarel.MGDS.Cad.SelectAdd()
                             ix1 = Dravarel.MGDS.Cad.GetCurLayLink()
@@ -343,7 +343,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     Dravarel.MGDS.Cad.GetAttVal("RDLG", PS2)
                     SumPLG = CSng(PS1) * CSng(PS2) / 1000
                     Dravarel.MGDS.Cad.SetScanPoly(7, pspace)
-                    If Dravarel.MGDS.Cad.ObjectScanPoly(Dravarel.MGDS.ScanPoly.Outside, "E", "FS:**") Then
+                    If Dravarel.MGDS.Cad.ObjectScanPoly(Dravarel.MGDS.ScanPoly.On, "E", "FS:**") Then
                         Do
                             Dravarel.MGDS.Cad.SelectAdd()
                             ix1 = Dravarel.MGDS.Cad.GetCurLayLink()

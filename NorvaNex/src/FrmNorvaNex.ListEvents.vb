@@ -134,11 +134,11 @@ Partial Public NotInheritable Class FrmNorvaNex
                     ' exception.
                     Select Case rb.Name
                         Case "OptMode"
-                            If GetMode <> Dravarel.MGDS.SelectionMode.Object Then
+                            If GetMode <> Dravarel.MGDS.SelectionMode.Obj Then
                                 SelectObject()
                             End If
                         Case "OptPrim"
-                            If GetMode <> Dravarel.MGDS.SelectionMode.Primitive Then
+                            If GetMode <> Dravarel.MGDS.SelectionMode.Prim Then
                                 SelectPrim()
                             End If
                         Case Else
@@ -184,10 +184,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                 Linkobj = CStr(SelList.Items(SelList.SelectedIndex))
                 If OptMode.Checked Then
                     If Not SetCurrentObject(Linkobj) Then Exit Sub
-                    If GetSelectMode() = Dravarel.MGDS.SelectionMode.Object Then
+                    If GetSelectMode() = Dravarel.MGDS.SelectionMode.Obj Then
                         ' Whatever the prior state, the object ends up selected. GetCurrentData
                         ' runs in the brief window where it is deselected.
-                        If IsCurObjSelected() = ObjectSelected.NotSelected Then SelectAdd()
+                        If IsCurObjSelected() = ObjectSelected.No Then SelectAdd()
                         SelectRemove()
                         GetCurrentData()
                         SelectAdd()
@@ -199,7 +199,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     End If
                 Else
                     If Not SetCurrentPrimitive(Linkobj) Then Exit Sub
-                    If GetSelectMode() = Dravarel.MGDS.SelectionMode.Primitive Then
+                    If GetSelectMode() = Dravarel.MGDS.SelectionMode.Prim Then
                         If IsCurPriSelected() = False Then SelectAdd()
                         SelectRemove()
                         GetCurrentData()
@@ -428,7 +428,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 Dim curval As String = Nothing
                 Try
                     GetAttVal(strFsname, curval)
-                Catch ex As Cad.CadException When ex.ErrorOccurred(AppErrorType.MicroGDSError, AppError.AttributeNotFound)
+                Catch ex As Cad.CadException When ex.ErrorOccurred(AppErrorType.MGDS, AppError.GetAttDataFail)
                     Dim message = $"{ex.Message}{vbCrLf}属性データがない場合やニーモニック定義のタイプと属性データの種類が異なる場合にこのエラーが発生することがあります。{vbCrLf}{vbCrLf}MicroGDSを操作し属性データの削除・追加をやり直すか、神線組から属性データの変更（上書き）することで修正できます。"
                     ActiveMsgBox(message, "神線組", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
                     curval = ""
@@ -463,7 +463,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         End Using
                 End Select
             End Using
-        Catch ex As Cad.CadException When ex.ErrorOccurred(AppErrorType.MicroGDSError, AppError.NoDocuments)
+        Catch ex As Cad.CadException When ex.ErrorOccurred(AppErrorType.MGDS, AppError.RequiresDocument)
             ActiveMsgBox(ex.Message, "神線組", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
         End Try
     End Sub
@@ -477,8 +477,8 @@ Partial Public NotInheritable Class FrmNorvaNex
 
     Private Sub SetRadioButtonsBySelectionMode(mode As Dravarel.MGDS.SelectionMode)
         Select Case mode
-            Case Dravarel.MGDS.SelectionMode.Object : OptMode.Checked = True
-            Case Dravarel.MGDS.SelectionMode.Primitive : OptPrim.Checked = True
+            Case Dravarel.MGDS.SelectionMode.Obj : OptMode.Checked = True
+            Case Dravarel.MGDS.SelectionMode.Prim : OptPrim.Checked = True
             Case Else : Throw New ArgumentOutOfRangeException("mode")
         End Select
     End Sub

@@ -607,7 +607,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                                 Try
                                     Cad.PlotViewEx("scale=0")
-                                Catch ex As ApiException When ex.ErrorOccurred(AppErrorType.ERROR_FROM_APP, AppError.DOC_NOT_PRINT1)
+                                Catch ex As ApiException When ex.ErrorOccurred(AppErrorType.MGDS, AppError.PrintFailed)
                                     Throw
                                 End Try
 
@@ -865,7 +865,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
             Using conversation As New Conversation
                 conversation.Start()
-                Cad.CloseFile(Save.No)
+                Cad.CloseFile(Save.DoNotSave)
                 Dim Docname As String = Nothing
                 ' When no document remains, the title is reset and Close File is disabled.
                 ' Otherwise the title shows the file name of the current document.

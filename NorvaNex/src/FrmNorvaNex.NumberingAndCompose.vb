@@ -40,7 +40,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 Cnv.Start()
 
                 ' The numbering scans objects, so it refuses to run in any other selection mode.
-                If Cad.GetSelectMode <> Dravarel.MGDS.SelectionMode.[Object] Then
+                If Cad.GetSelectMode <> Dravarel.MGDS.SelectionMode.Obj Then
                     MsgBox("オブジェクト（物体）モードにしてください。")
                     Cnv.Stop()
                     Exit Sub
@@ -553,7 +553,7 @@ lpend1:
                 End Using
                 Dim lrk As String = Nothing
 
-                If ret = (Dravarel.MGDS.Snapped.Obj) Then
+                If ret = (Dravarel.MGDS.Snapped.Point) Then
                     bl1 = Cad.GetCurLayLink()
                     bv1 = Cad.GetCurObjLink
 
@@ -570,7 +570,7 @@ lpend1:
                         Exit Sub
                     End If
 
-                    If Cad.IsCurObjSelected() = Dravarel.MGDS.ObjectSelected.Unselected Then
+                    If Cad.IsCurObjSelected() = Dravarel.MGDS.ObjectSelected.No Then
                         Cad.SelectAdd()
                     End If
                     rst = ActiveMsgBox(rdsn & "-" & rdai & "の左方向は、" & prgdsn0 & "-" & prgdai0 & "の奥方向の加工ですか？" & ControlChars.CrLf, "合成：加工方向の確認", MessageBoxButtons.YesNoCancel, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
@@ -633,7 +633,7 @@ lpend1:
             Cad.SetWndName(vw1)
             For i = 0 To SelList.Items.Count - 1
                 Call SetCurrentObject(CType(Me.SelList.Items(i), String))
-                If Cad.IsCurObjSelected() = Dravarel.MGDS.ObjectSelected.Unselected Then
+                If Cad.IsCurObjSelected() = Dravarel.MGDS.ObjectSelected.No Then
                     Cad.SelectAdd()
                 End If
             Next

@@ -72,7 +72,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 '選択されているオブジェクトがあるか
                 If Dravarel.MGDS.Cad.GetNumSelPrim() > 0 Then
                     ' A copy keeps the original lines; they are pasted again only when the pick
-                    ' ends with Snapped.Done.
+                    ' ends with Snapped.Point.
                     Dravarel.MGDS.Cad.CopySelection()
 
                     ' The CAD window is brought forward so the user can pick the rail there.
@@ -83,7 +83,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                     If Dravarel.MGDS.Cad.GetArg(piecepastep, piecepaste, _
                         "孔線の所属変更をする胴縁を選択してください。", _
-                        Dravarel.MGDS.Snap.SnapAny) = Dravarel.MGDS.Snapped.Done Then
+                        Dravarel.MGDS.Snap.SEPrimitive) = Dravarel.MGDS.Snapped.Point Then
                         Dravarel.MGDS.Cad.ResetLayer()
                         Dravarel.MGDS.Cad.ResetObject()
 
@@ -471,7 +471,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                     If Dravarel.MGDS.Cad.GetArg(piecepastep, piecepaste, _
                         "溶接物を取り付ける胴縁を選択してください。", _
-                        Dravarel.MGDS.Snap.SnapAny) = Dravarel.MGDS.Snapped.Done Then
+                        Dravarel.MGDS.Snap.SEPrimitive) = Dravarel.MGDS.Snapped.Point Then
                         Dravarel.MGDS.Cad.ResetLayer()
                         Dravarel.MGDS.Cad.ResetObject()
 

@@ -24,7 +24,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         s1(1).y = s1(0).y + 49.9 - plateThickness
         s1(0).x = xpos + plateThickness / 2 * leftflag
         s1(1).x = s1(0).x
-        s1.SelectPoly(SelectionPoly.Lasso)
+        s1.SelectPoly(SelectionPoly.SelOn)
         Dim selpri() As Cad.PriTriple = HECad.GetPriSelections()
         For i As Integer = 0 To selpri.Length - 1
             selpri(i).MakeCurrent()
@@ -50,7 +50,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         s(0).y = y3 + mwide / 2 + 10
         s(1).x = xpos + 10 * leftflag
         s(1).y = y3 + mwide / 2 + 100
-        s.SelectPoly(SelectionPoly.Lasso)
+        s.SelectPoly(SelectionPoly.SelOn)
         Dim numpri = GetNumSelPrim()
         If numpri > 0 Then
             ' ReDim gives numpri + 1 slots, but only 0 to numpri - 1 are filled. The loop reads
@@ -122,7 +122,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             s3(2).x = s3(1).x
             ' The last leg reaches a further half of processMinLength past the corner.
             s3(3).x = s3(1).x + processMinLength / 2 * leftflag
-            s3.SelectPoly(SelectionPoly.Lasso)
+            s3.SelectPoly(SelectionPoly.SelOn)
             Dim numpri = GetNumSelPrim()
             If numpri > 0 Then
                 ReDim selprmlist(numpri)
@@ -188,7 +188,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         s1(1).y = s1(0).y - 49.9 + plateThickness
         s1(0).x = xpos + plateThickness / 2 * leftflag
         s1(1).x = s1(0).x
-        s1.SelectPoly(SelectionPoly.Lasso)
+        s1.SelectPoly(SelectionPoly.SelOn)
         Dim selpri() As Cad.PriTriple = HECad.GetPriSelections()
         For i As Integer = 0 To selpri.Length - 1
             selpri(i).MakeCurrent()
@@ -209,7 +209,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         s(0).y = y3 - mwide / 2 - 10
         s(1).x = xpos + 10 * leftflag
         s(1).y = y3 - mwide / 2 - 100
-        s.SelectPoly(SelectionPoly.Lasso)
+        s.SelectPoly(SelectionPoly.SelOn)
         Dim numpri = GetNumSelPrim()
         If numpri > 0 Then
             ReDim selprmlist(numpri)
@@ -265,7 +265,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             s3(1).x = xpos + (clear2 + 25 + anapitch + 20) * leftflag
             s3(2).x = s3(1).x
             s3(3).x = s3(1).x + processMinLength / 2 * leftflag
-            s3.SelectPoly(SelectionPoly.Lasso)
+            s3.SelectPoly(SelectionPoly.SelOn)
             Dim numpri = GetNumSelPrim()
             If numpri > 0 Then
                 ReDim selprmlist(numpri)
@@ -301,7 +301,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         s4(1).x = s4(0).x
         s4(0).y = y3 + (mwide / 4)
         s4(1).y = y3 - (mwide / 4)
-        s4.SelectPoly(SelectionPoly.Lasso)
+        s4.SelectPoly(SelectionPoly.SelOn)
         Dim numpri = GetNumSelPrim()
         If numpri > 0 Then
             ReDim selprmlist(numpri)
@@ -357,7 +357,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             ' The tail here runs a full processMinLength past the corner, twice the reach used in
             ' the upper and lower checks.
             s3(5).x = s3(1).x + processMinLength * leftflag
-            s3.SelectPoly(SelectionPoly.Lasso)
+            s3.SelectPoly(SelectionPoly.SelOn)
             Dim numpri = GetNumSelPrim()
             If numpri > 0 Then
                 ReDim selprmlist(numpri)
@@ -392,7 +392,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         s3(2).y = s3(1).y
         s3(3).x = s3(2).x
         s3(3).y = y3 + mwide / 2 + 0.1
-        s3.SelectPoly(SelectionPoly.Lasso)
+        s3.SelectPoly(SelectionPoly.SelOn)
         Dim numpri = GetNumSelPrim()
         If numpri > 0 Then
             ReDim selprmlist(numpri)
@@ -426,7 +426,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         s3(2).y = s3(1).y
         s3(3).x = s3(2).x
         s3(3).y = s3(0).y
-        s3.SelectPoly(SelectionPoly.Lasso)
+        s3.SelectPoly(SelectionPoly.SelOn)
         Dim numpri = GetNumSelPrim()
         If numpri > 0 Then
             ReDim selprmlist(numpri)

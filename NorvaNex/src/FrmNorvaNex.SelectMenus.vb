@@ -82,7 +82,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 If OptMode.Checked Then
                     ' In the wrong mode the drawing is switched and the handler returns without
                     ' changes, so the user has to run it again.
-                    If Cad.GetSelectMode <> Dravarel.MGDS.SelectionMode.SELECTION_OBJECT Then
+                    If Cad.GetSelectMode <> Dravarel.MGDS.SelectionMode.Obj Then
                         MsgBox("MicroGDSを物モードにしてください")
                         Cad.SelectObject()
                         conv.Stop()
@@ -112,7 +112,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         i = i - 1
                     Loop
                 Else
-                    If Cad.GetSelectMode = Dravarel.MGDS.SelectionMode.SELECTION_OBJECT Then
+                    If Cad.GetSelectMode = Dravarel.MGDS.SelectionMode.Obj Then
                         MsgBox("MicroGDSを線モードにしてください")
                         Cad.SelectPrim()
                         conv.Stop()
@@ -329,11 +329,11 @@ Partial Public NotInheritable Class FrmNorvaNex
 
 
     Private Sub MnuSelectPrim_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSelectPrim.Click
-        SetRadioButtonsBySelectionMode(Dravarel.MGDS.SelectionMode.SELECTION_PRIMITIVE)
+        SetRadioButtonsBySelectionMode(Dravarel.MGDS.SelectionMode.Prim)
 	End Sub
 
     Private Sub MnuSelectObject_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSelectObject.Click
-        SetRadioButtonsBySelectionMode(Dravarel.MGDS.SelectionMode.SELECTION_OBJECT)
+        SetRadioButtonsBySelectionMode(Dravarel.MGDS.SelectionMode.Obj)
 	End Sub
 
     Private Sub MnuShowSelect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuShowSelect.Click
@@ -356,7 +356,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 SelList.Items.Clear()
                 If OptMode.Checked Then
                     '何故か物モードにするコードを追加
-                    If Cad.GetSelectMode <> Dravarel.MGDS.SelectionMode.SELECTION_OBJECT Then
+                    If Cad.GetSelectMode <> Dravarel.MGDS.SelectionMode.Obj Then
                         MsgBox("マイクロGDSをオブジェクト（物体）モードにしてください。")
                         Cad.SelectObject()
                         conv.Stop()
@@ -392,7 +392,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     End If
                 Else
                     '線モードにするコードを追加
-                    If Cad.GetSelectMode() = Dravarel.MGDS.SelectionMode.SELECTION_OBJECT Then
+                    If Cad.GetSelectMode() = Dravarel.MGDS.SelectionMode.Obj Then
                         MsgBox("マイクロGDSを線モードにしてください。")
                         Cad.SelectPrim()
                         conv.Stop()

@@ -154,7 +154,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     Cad.SetScanPoly(7, vWl)
                     ' e_Partial also finds pieces only partly inside the outline, limited to
                     ' object names matching "FS:**".
-                    If Cad.ObjectScanPoly(ScanPoly.e_Partial, "E", "FS:**") = True Then
+                    If Cad.ObjectScanPoly(ScanPoly.On, "E", "FS:**") = True Then
                         Do
                             Cad.SelectAdd()
                             scanLayLink = Cad.GetCurLayLink()
@@ -471,7 +471,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 selnum = Cad.GetNumSelPrim()
 
                 ' Offsetting works on primitives, so object mode or an empty selection is refused.
-                If Not (Cad.GetSelectMode() = Dravarel.MGDS.SelectionMode.e_Primitive) OrElse selnum <= 0 Then
+                If Not (Cad.GetSelectMode() = Dravarel.MGDS.SelectionMode.Prim) OrElse selnum <= 0 Then
                     Throw New NorvaNexException("プリミティブモードで対象のピースを選択してください")
                 End If
 
@@ -556,7 +556,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             Try
                 ' If the document has been closed, the search ends without a message.
                 Cad.DocFind(False, myDocId)
-            Catch ex As Cad.CadException When ex.ErrorOccurred(AppErrorType.e_DB, AppError.e_DB_DocumentIsClosed)
+            Catch ex As Cad.CadException When ex.ErrorOccurred(AppErrorType.MGDS, AppError.CantFindDoc)
                 Exit Sub
             End Try
 

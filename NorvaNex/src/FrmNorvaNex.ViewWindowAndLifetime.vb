@@ -219,7 +219,7 @@ err_:
             ' The CAD window is brought forward so the click lands there; Focus below returns to
             ' this form.
             AppActivate(HECad.GetTitle)
-            If GetArg(point, tstr, "移動する中心をクリック", SnapPoint) = Snapped.pointSnapped Then
+            If GetArg(point, tstr, "移動する中心をクリック", SnapPoint) = Snapped.Point Then
                 GetZoomArea(lux, luy, rlx, rly)
                 ' Moves the view so the clicked point becomes its centre without changing its
                 ' size. E.g. area (0,0)-(100,50), click at (80,30): centre (50,25), shift (30,5),
@@ -243,7 +243,7 @@ err_:
     Private Sub MnuWindowCascade_Click(sender As Object, e As EventArgs) Handles mnuWindowCascade.Click
         Using cv As New Conversation
             cv.Start()
-            WindowArrange(Arrange.CascadeWindows)
+            WindowArrange(Arrange.Cascade)
         End Using
     End Sub
     '==========================================================
@@ -252,7 +252,7 @@ err_:
     Private Sub MnuWindowTile_Click(sender As Object, e As EventArgs) Handles mnuWindowTile.Click
         Using cv As New Conversation
             cv.Start()
-            WindowArrange(Arrange.TileWindows)
+            WindowArrange(Arrange.Tile)
         End Using
     End Sub
     '==========================================================
@@ -261,7 +261,7 @@ err_:
     Private Sub MnuWindowIcons_Click(sender As Object, e As EventArgs) Handles mnuWindowIcons.Click
         Using cv As New Conversation
             cv.Start()
-            WindowArrange(Arrange.ArrangeIcons)
+            WindowArrange(Arrange.Icons)
         End Using
     End Sub
     '==========================================================
@@ -270,7 +270,7 @@ err_:
     Private Sub MnuWindowMInimize_Click(sender As Object, e As EventArgs) Handles mnuWindowMInimize.Click
         Using cv As New Conversation
             cv.Start()
-            WindowArrange(Arrange.MinimizeWindows)
+            WindowArrange(Arrange.Minimise)
         End Using
     End Sub
 
@@ -543,7 +543,7 @@ err_:
                 Next i
 
             End Using
-        Catch ex As CadException When ex.ErrorOccurred(AppErrorType.MGDS, AppError.InvalidObjectName)
+        Catch ex As CadException When ex.ErrorOccurred(AppErrorType.MGDS, AppError.InvalidObjName)
             ' An invalid object name is logged and swallowed; every other exception is rethrown
             ' after logging.
             Dump(ex)

@@ -39,7 +39,7 @@ Public NotInheritable Class HECad
             Cad.GetAttVal(mnemonic, tmpValue)
             Dim v As Double
             Return If(Double.TryParse(tmpValue, v), v, defaultValue)
-        Catch ex As ApiException When ex.ErrorOccurred(AppErrorType.General, AppError.noExist)
+        Catch ex As ApiException When ex.ErrorOccurred(AppErrorType.MGDS, AppError.GetAttDataFail)
             Return defaultValue
         End Try
     End Function
