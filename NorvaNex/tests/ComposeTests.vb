@@ -1,8 +1,8 @@
 Imports Dravarel.MGDS
 
 ''' <summary>
-''' Composition (合成): lintels (J42), shutter boxes (J43), 3-direction composition (J44), short
-''' strips (J45) and lintels picked from the object list (J46), on Drawings/compose.man, whose
+''' Composition (合成): lintels, shutter boxes, 3-direction composition, short
+''' strips and lintels picked from the object list, on Drawings/compose.man, whose
 ''' FS members are as line division and numbering leave them (all on layer 1).
 ''' </summary>
 Public Class ComposeTests
@@ -34,7 +34,7 @@ Public Class ComposeTests
     End Function
 
     <Fact>
-    Public Sub J42ComposesTheLintelWithTheStripsNearIt()
+    Public Sub ComposesTheLintelWithTheStripsNearIt()
         Using s As New ProgramSession("compose.man")
             s.SelectObjects("FS:C:50:01500mm:001")
             s.Click(s.Form.mnumagusa)
@@ -46,7 +46,7 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
-    Public Sub J43ComposesTheShutterBoxSnappingItsSidePieceToTheTopAndBottom()
+    Public Sub ComposesTheShutterBoxSnappingItsSidePieceToTheTopAndBottom()
         Using s As New ProgramSession("compose.man")
             s.SelectObjects("FS:C:50:01500mm:004")
             s.Click(s.Form.mnushutter)
@@ -63,7 +63,7 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
-    Public Sub J43DeletesNoPieceMarkOfASidePieceThatWasNotSnapped()
+    Public Sub DeletesNoPieceMarkOfASidePieceThatWasNotSnapped()
         Using s As New ProgramSession("compose.man")
             s.SelectObjects("FS:C:50:01500mm:021")
             s.Click(s.Form.mnushutter)
@@ -74,7 +74,7 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
-    Public Sub J44ComposesThePickedMemberOfTheSameLengthInto3Directions()
+    Public Sub ComposesThePickedMemberOfTheSameLengthInto3Directions()
         SetPicks("500 4550")
         Using s As New ProgramSession("compose.man")
             s.SelectObjects("FS:C:50:02000mm:010")
@@ -88,7 +88,7 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
-    Public Sub J44WritesNothingWhenThePickIsCancelledOrTheLengthsDiffer()
+    Public Sub WritesNothingWhenThePickIsCancelledOrTheLengthsDiffer()
         SetPicks("Cancel", "900 5050")
         Using s As New ProgramSession("compose.man")
             s.SelectObjects("FS:C:50:02000mm:010")
@@ -101,7 +101,7 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
-    Public Sub J44LeavesTheNextTargetUnchangedWhenItsPickEndsWithBackspace()
+    Public Sub LeavesTheNextTargetUnchangedWhenItsPickEndsWithBackspace()
         SetPicks("500 4550", "Backspace")
         Using s As New ProgramSession("compose.man")
             s.SelectObjects("FS:**", "FS:C:50:02000mm:010", "FS:C:50:02000mm:017")
@@ -111,7 +111,7 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
-    Public Sub J45ComposesTheShortStripSnappingItsEndsWhicheverWayItsLinesRun()
+    Public Sub ComposesTheShortStripSnappingItsEndsWhicheverWayItsLinesRun()
         Using s As New ProgramSession("compose.man")
             s.SelectObjects("FS:C:50:01500mm:007")
             s.Click(s.Form.mnushort)
@@ -128,7 +128,7 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
-    Public Sub J45DeletesNoPieceMarkOfAShortStripThatWasNotSnapped()
+    Public Sub DeletesNoPieceMarkOfAShortStripThatWasNotSnapped()
         Using s As New ProgramSession("compose.man")
             s.SelectObjects("FS:C:50:01500mm:018")
             s.Click(s.Form.mnushort)
@@ -139,7 +139,7 @@ Public Class ComposeTests
     End Sub
 
     <Fact>
-    Public Sub J46SelectsTheMembersComposedIntoTheListedLintel()
+    Public Sub SelectsTheMembersComposedIntoTheListedLintel()
         Using s As New ProgramSession("compose.man")
             s.ListObjects("FS:C:50:01000mm:013")
             s.Click(s.Form.mnuFindMagusa)

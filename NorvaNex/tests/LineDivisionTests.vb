@@ -2,8 +2,8 @@ Imports System.Globalization
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' 線分割 (line division): dividing furring strips (J29), cutting a line (J30), the web direction
-''' and colours of members (J31, J32) and the automatic run (J33), on Drawings/divide.man.
+''' 線分割 (line division): dividing furring strips, cutting a line, the web direction
+''' and colours of members and the automatic run, on Drawings/divide.man.
 ''' </summary>
 Public Class LineDivisionTests
 

@@ -1,7 +1,7 @@
 Imports Dravarel.MGDS
 
 ''' <summary>
-''' 加工 ▸ CADデータに加工図出力 (J52): each member of the selection list is drawn into a column of
+''' 加工 ▸ CADデータに加工図出力: each member of the selection list is drawn into a column of
 ''' a page drawing (a new document), past four pages a plate list follows, the piece record files
 ''' are written and the pages plotted. machining.man holds numbered members; its head says which.
 ''' </summary>

@@ -1,9 +1,9 @@
 Imports Dravarel.MGDS
 
 ''' <summary>
-''' The piece jobs (ピース): axis pieces (J34), joint (neko) pieces (J35), piece offset (J37),
-''' piece deletion (J38), direct mounting on the axis (J39), welded parts (J40) and brace centre
-''' holes (J41), on FS members as line division leaves them (Drawings/pieces.man, pieces-neko.man).
+''' The piece jobs (ピース): axis pieces, joint (neko) pieces, piece offset,
+''' piece deletion, direct mounting on the axis, welded parts and brace centre
+''' holes, on FS members as line division leaves them (Drawings/pieces.man, pieces-neko.man).
 ''' </summary>
 Public Class PiecesTests
 

@@ -1,8 +1,8 @@
 Imports Dravarel.MGDS
 
 ''' <summary>
-''' The printed lists (issue 12): J27 selection list, J51 member list and its .sum file, J53
-''' cutting and hole detail list, J54 packing list, each read back from the PDF it printed.
+''' The printed lists: the selection list, the member list and its .sum file, the cutting and
+''' hole detail list and the packing list, each read back from the PDF it printed.
 ''' printlists.man holds FS members as sorting and numbering leave them.
 ''' </summary>
 Public Class PrintedListsTests

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports Dravarel.MGDS
 
 ''' <summary>
-''' Issue 6: start and exit, the File menu and the settings dialogs, through FrmNorvaNex.
+''' Start and exit, the File menu and the settings dialogs, through FrmNorvaNex.
 ''' </summary>
 Public Class StartFileSettingsTests
 
@@ -58,7 +58,7 @@ Public Class StartFileSettingsTests
     End Function
 
     <Fact>
-    Public Sub J01_FirstStartCreatesTheInitFileAndAsksForTheNameAndThePin()
+    Public Sub FirstStartCreatesTheInitFileAndAsksForTheNameAndThePin()
         ' A first start: no init file, and no user name in the fresh process.
         WriteSteelCatalogue()
         DeleteReadOnly(InitFilePath)
@@ -122,7 +122,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J02_J03_TheSteelCatalogueIsLoadedOnShownAndSavedOnClosing()
+    Public Sub TheSteelCatalogueIsLoadedOnShownAndSavedOnClosing()
         Dim csv = Path.Combine(Home, "materials.csv")
         File.WriteAllLines(csv, {"型鋼名,単位重量(kg/m)", "C-99x45x15x2.3,4.5", "L-40x40x3,1.83"})
         Dim beamTypes As String() = Nothing
@@ -141,7 +141,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J04_ExitSavesTheWindowBoundsAndTheCadWindowIntoTheInitFile()
+    Public Sub ExitSavesTheWindowBoundsAndTheCadWindowIntoTheInitFile()
         Using session As New ProgramSession("filemenu.man")
             session.Form.Bounds = New Rectangle(30, 40, 640, 480)
         End Using
@@ -160,7 +160,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J01_SavedBoundsTooSmallAreRefused()
+    Public Sub SavedBoundsTooSmallAreRefused()
         Using session As New ProgramSession(configure:=Sub() fsWindowRight = 150)
             Assert.Equal({"以前の画面の設定が間違っています。"}, session.Dialogs.Messages)
             Assert.Equal(Point.Empty, session.Form.Location)
@@ -168,7 +168,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J05_OpenBindsTheFormToTheDrawingAndDefinesTheMnemonics()
+    Public Sub OpenBindsTheFormToTheDrawingAndDefinesTheMnemonics()
         Using session As New ProgramSession("filemenu.man")
             Dim form = session.Form
             Assert.Empty(session.Dialogs.Messages)
@@ -196,7 +196,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J05_EveryTopMenuIsPlacedAtTheFirstStartsWidthAndAtNarrowerSavedBounds()
+    Public Sub EveryTopMenuIsPlacedAtTheFirstStartsWidthAndAtNarrowerSavedBounds()
         For Each configure As Action In {Nothing, Sub() fsWindowRight = 300}
             Using session As New ProgramSession("filemenu.man", configure)
                 Assert.All(session.Form.MenuStrip1.Items.Cast(Of ToolStripItem)(), Sub(item) Assert.Equal(ToolStripItemPlacement.Main, item.Placement))
@@ -205,7 +205,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J06_SaveWritesTheDrawing()
+    Public Sub SaveWritesTheDrawing()
         Using session As New ProgramSession("filemenu.man")
             Assert.DoesNotContain(File.ReadAllLines(session.DrawingPath), Function(l) l.StartsWith("MNEM"))
             session.Click(session.Form.mnuSave)
@@ -216,7 +216,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J07_SaveAsWritesTheDrawingUnderTheNewName()
+    Public Sub SaveAsWritesTheDrawingUnderTheNewName()
         Using session As New ProgramSession("filemenu.man")
             Dim target = Path.Combine(Path.GetDirectoryName(session.DrawingPath), "copy.man")
             session.Dialogs.Files.Enqueue(target)
@@ -229,7 +229,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J08_NewOpensABlankDrawingAtScale50()
+    Public Sub NewOpensABlankDrawingAtScale50()
         Using session As New ProgramSession("filemenu.man")
             session.Click(session.Form.mnuCreateFile)
             Assert.Empty(session.Dialogs.Messages)
@@ -245,7 +245,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J09_PrintScreenPlotsTheCadWindow()
+    Public Sub PrintScreenPlotsTheCadWindow()
         Using session As New ProgramSession("filemenu.man")
             session.Click(session.Form.mnuPrint)
             Assert.Empty(session.Dialogs.Messages)
@@ -253,7 +253,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J10_WindowSearchOffersTheOpenDrawingsAndBindsThePickedOne()
+    Public Sub WindowSearchOffersTheOpenDrawingsAndBindsThePickedOne()
         Using session As New ProgramSession("filemenu.man")
             Dim second = CopyDrawing("filemenu.man")
             session.Dialogs.Files.Enqueue(second)
@@ -280,7 +280,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J10_WindowSearchBindsTheOnlyDrawingAndSaysWhenThereIsNone()
+    Public Sub WindowSearchBindsTheOnlyDrawingAndSaysWhenThereIsNone()
         Using session As New ProgramSession()
             session.Click(session.Form.mnuWinScan)
             Assert.Equal({"同期するためのドキュメントが一つも開かれていません。"}, session.Dialogs.Messages)
@@ -299,7 +299,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J11_FontSettingsKeepTheChosenFontAndSizesInTheInitFile()
+    Public Sub FontSettingsKeepTheChosenFontAndSizesInTheInitFile()
         Dim shown As String = Nothing, defaults As String = Nothing, chosen As String = Nothing
         Using session As New ProgramSession(configure:=Sub()
                                                            printerFontName = "IPAGothic"
@@ -328,7 +328,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J12_CloseClosesTheDrawingWithoutSaving()
+    Public Sub CloseClosesTheDrawingWithoutSaving()
         Using session As New ProgramSession("filemenu.man")
             Dim second = CopyDrawing("filemenu.man")
             File.Move(second, Path.Combine(Path.GetDirectoryName(second), "other.man"))
@@ -350,7 +350,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J63_VersionInformationShowsTheTitle()
+    Public Sub VersionInformationShowsTheTitle()
         Using session As New ProgramSession("filemenu.man")
             session.Click(session.Form.バージョン情報ToolStripMenuItem)
             Assert.Single(session.Dialogs.Messages)
@@ -403,7 +403,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J28_SettingsDialogShowsEverySettingAndOkKeepsThem()
+    Public Sub SettingsDialogShowsEverySettingAndOkKeepsThem()
         Using session As New ProgramSession("filemenu.man", AddressOf OtherSettings)
             Dim before = ProcessSettings()
             session.Dialogs.Answer = OnDialog(Sub(d As FrmFSSetup) d.CombOK.PerformClick())
@@ -414,7 +414,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J28_TheLLineTableTakesRowsWithinTheWidthLimitsAndLosesDeletedOnes()
+    Public Sub TheLLineTableTakesRowsWithinTheWidthLimitsAndLosesDeletedOnes()
         Using session As New ProgramSession("filemenu.man", AddressOf OtherSettings)
             session.Dialogs.Answer = OnDialog(Sub(d As FrmFSSetup)
                                                   d.TabControl1.SelectedTab = d.TabPage2
@@ -440,7 +440,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J28_OkAsksForWhatIsMissingOrWrong()
+    Public Sub OkAsksForWhatIsMissingOrWrong()
         Dim results As New List(Of DialogResult)
         Using session As New ProgramSession("filemenu.man", AddressOf OtherSettings)
             session.Dialogs.Answer = OnDialog(Sub(d As FrmFSSetup)
@@ -465,7 +465,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J39_TheReducedSettingsFormPassesItsOwnValuesAndKeepsTheLLineTable()
+    Public Sub TheReducedSettingsFormPassesItsOwnValuesAndKeepsTheLLineTable()
         Dim shown As String = Nothing
         Dim result As DialogResult
         Using session As New ProgramSession("filemenu.man")
@@ -484,7 +484,7 @@ Public Class StartFileSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J36_PieceSettingsRoundTripThePieceKind()
+    Public Sub PieceSettingsRoundTripThePieceKind()
         Dim shown As New List(Of Boolean)
         Using session As New ProgramSession("filemenu.man")
             ProcessPieceKind = PieceKind.AngleOrPlate
