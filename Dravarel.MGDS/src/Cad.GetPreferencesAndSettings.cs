@@ -24,10 +24,10 @@ namespace Dravarel.MGDS
             StringBuilder menuStr = new StringBuilder(WIN_MAX_PATH);
             // The flag is true when the read is complete; setting it false sends the loop round
             // for another native call with the larger buffer.
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 // Pending native errors are cleared before every attempt, including repeats.
                 // Otherwise an error left by an earlier call could be reported against this one.
                 MCad.CadClearErrors();
@@ -47,9 +47,9 @@ namespace Dravarel.MGDS
                     // starting from 260 needs buffers of 520, 1040 and 2080, so four native calls
                     // in all.
                     menuStr.Capacity = menuStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             // The string is taken from the last pass only, which is the first pass whose result
             // was short enough not to count as truncated.
             fileName = menuStr.ToString();
@@ -67,10 +67,10 @@ namespace Dravarel.MGDS
             // on its own schedule.
             StringBuilder nameStr = new StringBuilder(1024), fileStr = new StringBuilder(WIN_MAX_PATH);
             int iret;
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 // Both buffers are refilled on every pass, so the name and the file always come
                 // from the same native call.
@@ -87,14 +87,14 @@ namespace Dravarel.MGDS
                 if (nameStr.Length >= nameStr.Capacity - 1)
                 {
                     nameStr.Capacity = nameStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
                 if (fileStr.Length >= fileStr.Capacity - 1)
                 {
                     fileStr.Capacity = fileStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             name = nameStr.ToString();
             file = fileStr.ToString();
             // The return value is false when the native call found no next template. In that case
@@ -203,10 +203,10 @@ namespace Dravarel.MGDS
         {
             // The same doubling read is used as for the menu configuration file.
             StringBuilder assistStr = new StringBuilder(WIN_MAX_PATH);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetPrefObjAssistCfgWF(assistStr, assistStr.Capacity) == 0)
                 {
@@ -215,9 +215,9 @@ namespace Dravarel.MGDS
                 if (assistStr.Length >= assistStr.Capacity - 1)
                 {
                     assistStr.Capacity = assistStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             fileName = assistStr.ToString();
         }
 
@@ -291,10 +291,10 @@ namespace Dravarel.MGDS
         public static void GetPrefProjectDefault(out string directory)
         {
             StringBuilder projectDefault = new StringBuilder(WIN_MAX_PATH);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetPrefProjectDefaultWF(projectDefault, projectDefault.Capacity) == 0)
                 {
@@ -303,9 +303,9 @@ namespace Dravarel.MGDS
                 if (projectDefault.Length >= projectDefault.Capacity - 1)
                 {
                     projectDefault.Capacity = projectDefault.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             directory = projectDefault.ToString();
         }
 
@@ -550,10 +550,10 @@ namespace Dravarel.MGDS
         public static void GetPrefTemplates(out string directory)
         {
             StringBuilder directoryStr = new StringBuilder(WIN_MAX_PATH);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetPrefTemplatesWF(directoryStr, directoryStr.Capacity) == 0)
                 {
@@ -563,9 +563,9 @@ namespace Dravarel.MGDS
                 if (directoryStr.Length >= directoryStr.Capacity - 1)
                 {
                     directoryStr.Capacity = directoryStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             directory = directoryStr.ToString();
         }
 
@@ -577,10 +577,10 @@ namespace Dravarel.MGDS
         {
             // The direction text starts at WIN_MAX_PATH characters and doubles when it fills.
             StringBuilder txtDirStr = new StringBuilder(WIN_MAX_PATH);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetPrefTextDirWF(txtDirStr, txtDirStr.Capacity) == 0)
                 {
@@ -589,9 +589,9 @@ namespace Dravarel.MGDS
                 if (txtDirStr.Length >= txtDirStr.Capacity - 1)
                 {
                     txtDirStr.Capacity = txtDirStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             txtDir = txtDirStr.ToString();
         }
 
@@ -602,10 +602,10 @@ namespace Dravarel.MGDS
         public static void GetPrefTiffEditor(out string fileName)
         {
             StringBuilder editorStr = new StringBuilder(WIN_MAX_PATH);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetPrefTiffEditorWF(editorStr, editorStr.Capacity) == 0)
                 {
@@ -614,9 +614,9 @@ namespace Dravarel.MGDS
                 if (editorStr.Length >= editorStr.Capacity - 1)
                 {
                     editorStr.Capacity = editorStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             fileName = editorStr.ToString();
         }
 
@@ -964,10 +964,10 @@ namespace Dravarel.MGDS
         {
             // The same doubling read is used as for the menu configuration file.
             StringBuilder wndNameStr = new StringBuilder(WIN_MAX_PATH);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetPrincipalWndNameWF(wndNameStr, wndNameStr.Capacity) == 0)
                 {
@@ -976,9 +976,9 @@ namespace Dravarel.MGDS
                 if (wndNameStr.Length >= wndNameStr.Capacity - 1)
                 {
                     wndNameStr.Capacity = wndNameStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             wndName = wndNameStr.ToString();
         }
 
@@ -992,10 +992,10 @@ namespace Dravarel.MGDS
             // The driver value starts at 1024 characters. printOption is passed unchanged on every
             // pass, so each repeat asks for the same option.
             StringBuilder driverStr = new StringBuilder(1024);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetPrinterSetupWF(printOption, driverStr, driverStr.Capacity) == 0)
                 {
@@ -1004,9 +1004,9 @@ namespace Dravarel.MGDS
                 if (driverStr.Length >= driverStr.Capacity - 1)
                 {
                     driverStr.Capacity = driverStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             value = driverStr.ToString();
         }
 
@@ -1244,10 +1244,10 @@ namespace Dravarel.MGDS
         public static void GetSetAlias(AliasName aliasType, out string nameOfAlias)
         {
             StringBuilder aliasStr = new StringBuilder(WIN_MAX_PATH);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 // aliasType is passed on every pass, so repeats re-read the same alias.
                 if (MCad.CadGetSetAliasWF(aliasType, aliasStr, aliasStr.Capacity) == 0)
@@ -1257,9 +1257,9 @@ namespace Dravarel.MGDS
                 if (aliasStr.Length >= aliasStr.Capacity - 1)
                 {
                     aliasStr.Capacity = aliasStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             nameOfAlias = aliasStr.ToString();
         }
 
@@ -1273,10 +1273,10 @@ namespace Dravarel.MGDS
             // Units text starts at 128 characters and doubles when it fills.
             StringBuilder unitsStr = new StringBuilder(128);
             int iret;
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 // Here -1, not 0, is the failure value, because the integer result is the angular
                 // mode itself. The returned mode is the one from the last pass.
@@ -1288,9 +1288,9 @@ namespace Dravarel.MGDS
                 if (unitsStr.Length >= unitsStr.Capacity - 1)
                 {
                     unitsStr.Capacity = unitsStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             units = unitsStr.ToString();
 
             return iret;
@@ -1375,10 +1375,10 @@ namespace Dravarel.MGDS
         {
             // Style names start at 256 characters and double when they fill.
             StringBuilder styleStr = new StringBuilder(256);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetCharStyleWF(styleStr, styleStr.Capacity) == 0)
                 {
@@ -1387,9 +1387,9 @@ namespace Dravarel.MGDS
                 if (styleStr.Length >= styleStr.Capacity - 1)
                 {
                     styleStr.Capacity = styleStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             cstyle = styleStr.ToString();
         }
 
@@ -1437,10 +1437,10 @@ namespace Dravarel.MGDS
         {
             // The project name starts at WIN_MAX_PATH characters and doubles when it fills.
             StringBuilder projectStr = new StringBuilder(WIN_MAX_PATH);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetDataWF(projectStr, projectStr.Capacity) == 0)
                 {
@@ -1449,9 +1449,9 @@ namespace Dravarel.MGDS
                 if (projectStr.Length >= projectStr.Capacity - 1)
                 {
                     projectStr.Capacity = projectStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             project = projectStr.ToString();
         }
 
@@ -1462,10 +1462,10 @@ namespace Dravarel.MGDS
         public static void GetSetEditLineStyle(out string lstyle)
         {
             StringBuilder styleStr = new StringBuilder(256);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetEditLineStyleWF(styleStr, styleStr.Capacity) == 0)
                 {
@@ -1474,9 +1474,9 @@ namespace Dravarel.MGDS
                 if (styleStr.Length >= styleStr.Capacity - 1)
                 {
                     styleStr.Capacity = styleStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             lstyle = styleStr.ToString();
         }
 
@@ -1488,10 +1488,10 @@ namespace Dravarel.MGDS
         {
             // The same 256-character doubling read is used as for the style names.
             StringBuilder mtrlStr = new StringBuilder(256);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetEditMaterialWF(mtrlStr, mtrlStr.Capacity) == 0)
                 {
@@ -1500,9 +1500,9 @@ namespace Dravarel.MGDS
                 if (mtrlStr.Length >= mtrlStr.Capacity - 1)
                 {
                     mtrlStr.Capacity = mtrlStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             material = mtrlStr.ToString();
         }
 
@@ -1515,10 +1515,10 @@ namespace Dravarel.MGDS
             // The viewable colour state is returned as text and read with the same 256-character
             // doubling buffer.
             StringBuilder colrStr = new StringBuilder(256);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetEditColourWF(colrStr, colrStr.Capacity) == 0)
                 {
@@ -1527,9 +1527,9 @@ namespace Dravarel.MGDS
                 if (colrStr.Length >= colrStr.Capacity - 1)
                 {
                     colrStr.Capacity = colrStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             colour = colrStr.ToString();
         }
 
@@ -1541,10 +1541,10 @@ namespace Dravarel.MGDS
         {
             // The object state text is read with the same 256-character doubling buffer.
             StringBuilder objStr = new StringBuilder(256);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetEditObjWF(objStr, objStr.Capacity) == 0)
                 {
@@ -1553,9 +1553,9 @@ namespace Dravarel.MGDS
                 if (objStr.Length >= objStr.Capacity - 1)
                 {
                     objStr.Capacity = objStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             objName = objStr.ToString();
         }
 
@@ -1566,10 +1566,10 @@ namespace Dravarel.MGDS
         public static void GetSetEditText(out string cstyle)
         {
             StringBuilder styleStr = new StringBuilder(256);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetEditTextWF(styleStr, styleStr.Capacity) == 0)
                 {
@@ -1578,9 +1578,9 @@ namespace Dravarel.MGDS
                 if (styleStr.Length >= styleStr.Capacity - 1)
                 {
                     styleStr.Capacity = styleStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             cstyle = styleStr.ToString();
         }
 
@@ -1630,10 +1630,10 @@ namespace Dravarel.MGDS
             // The options text starts at 1024 characters. xgrid and ygrid are rewritten on every
             // pass, so their final values come from the same call as the final options text.
             StringBuilder optsStr = new StringBuilder(1024);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetGridExWF(out xgrid, out ygrid, optsStr, optsStr.Capacity) == 0)
                 {
@@ -1642,9 +1642,9 @@ namespace Dravarel.MGDS
                 if (optsStr.Length >= optsStr.Capacity - 1)
                 {
                     optsStr.Capacity = optsStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             options = optsStr.ToString();
         }
 
@@ -1656,10 +1656,10 @@ namespace Dravarel.MGDS
         {
             // The justification text starts at 128 characters and doubles when it fills.
             StringBuilder justStr = new StringBuilder(128);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetJustWF(justStr, justStr.Capacity) == 0)
                 {
@@ -1668,9 +1668,9 @@ namespace Dravarel.MGDS
                 if (justStr.Length >= justStr.Capacity - 1)
                 {
                     justStr.Capacity = justStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             just = justStr.ToString();
         }
 
@@ -1699,10 +1699,10 @@ namespace Dravarel.MGDS
         {
             // The light source name is read with the same 256-character doubling buffer.
             StringBuilder lightStr = new StringBuilder(256);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetLightWF(lightStr, lightStr.Capacity) == 0)
                 {
@@ -1711,9 +1711,9 @@ namespace Dravarel.MGDS
                 if (lightStr.Length >= lightStr.Capacity - 1)
                 {
                     lightStr.Capacity = lightStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             light = lightStr.ToString();
         }
 
@@ -1724,10 +1724,10 @@ namespace Dravarel.MGDS
         public static void GetSetLineStyle(out string lstyle)
         {
             StringBuilder styleStr = new StringBuilder(256);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetLineStyleWF(styleStr, styleStr.Capacity) == 0)
                 {
@@ -1736,9 +1736,9 @@ namespace Dravarel.MGDS
                 if (styleStr.Length >= styleStr.Capacity - 1)
                 {
                     styleStr.Capacity = styleStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             lstyle = styleStr.ToString();
         }
 
@@ -1750,10 +1750,10 @@ namespace Dravarel.MGDS
         {
             // The material name is read with the same 256-character doubling buffer.
             StringBuilder mtrlStr = new StringBuilder(256);
-            bool retry;
+            bool done;
             do
             {
-                retry = true;
+                done = true;
                 MCad.CadClearErrors();
                 if (MCad.CadGetSetMaterialWF(mtrlStr, mtrlStr.Capacity) == 0)
                 {
@@ -1762,9 +1762,9 @@ namespace Dravarel.MGDS
                 if (mtrlStr.Length >= mtrlStr.Capacity - 1)
                 {
                     mtrlStr.Capacity = mtrlStr.Capacity * 2;
-                    retry = false;
+                    done = false;
                 }
-            } while (!retry);
+            } while (!done);
             material = mtrlStr.ToString();
         }
 

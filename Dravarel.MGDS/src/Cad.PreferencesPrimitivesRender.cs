@@ -55,14 +55,14 @@ namespace Dravarel.MGDS
 			// The result is written into a caller-supplied buffer, so the buffer starts at 1024
 			// characters and grows if the answer does not fit.
 			System.Text.StringBuilder result_sb = new System.Text.StringBuilder(1024);
-			bool loop;
+			bool done;
 			// The engine gives no sign of truncation. A result that fills the buffer to within one
 			// character is therefore treated as possibly cut off, and the whole query is run again
 			// with twice the capacity. For example, 1023 or more characters in a 1024 buffer
 			// triggers a retry at 2048, then 4096, and so on. The loop ends on the first pass that
 			// leaves at least two characters free.
 			do {
-				loop = true;
+				done = true;
 				// Errors are cleared on every pass, because each retry is a fresh engine call with
 				// its own error state.
 				MCad.CadClearErrors();
@@ -72,9 +72,9 @@ namespace Dravarel.MGDS
 				// the engine was told it may fill, so raising it changes the next call's limit.
 				if (result_sb.Length >= result_sb.Capacity - 1) {
 					result_sb.Capacity = result_sb.Capacity * 2;
-					loop = false;
+					done = false;
 				}	
-			} while (!loop);
+			} while (!done);
 
 			// Only a result from the last, non-full pass reaches the caller.
 			setback = result_sb.ToString();

@@ -1772,23 +1772,23 @@ namespace Dravarel.MGDS
     public static void GetCurLayLabel(out string layLabel)
     {
       // 128 characters to start; doubled if the label fills the buffer.
-      StringBuilder viewLabel_sb = new StringBuilder(128);
+      StringBuilder layLabel_sb = new StringBuilder(128);
       bool ok;
       do
       {
         ok = true;
         MCad.CadClearErrors();
-        if (MCad.CadGetCurLayLabelWF(viewLabel_sb, viewLabel_sb.Capacity) == 0)
+        if (MCad.CadGetCurLayLabelWF(layLabel_sb, layLabel_sb.Capacity) == 0)
         {
           ApiErrorException("Cad.GetCurLayLabel");
         }
-        if (viewLabel_sb.Length >= viewLabel_sb.Capacity - 1)
+        if (layLabel_sb.Length >= layLabel_sb.Capacity - 1)
         {
-          viewLabel_sb.Capacity *= 2;
+          layLabel_sb.Capacity *= 2;
           ok = false;
         }
       } while (!ok);
-      layLabel = viewLabel_sb.ToString();
+      layLabel = layLabel_sb.ToString();
     }
     //---------------------------------------------------------------------------
     /// <summary>

@@ -35,7 +35,7 @@ internal class FN {
 			case -7	: return System.Windows.Forms.DialogResult.No;
 			// Any code outside -1 to -7 is reported as error 215 against cadName.
 			// ApiErrorException always throws on this path.
-			default	: ApiErrorException(cadName, 215u);
+			default	: ApiErrorException(cadName, IsiMessage.IDS_ISI_CADLINK_APP_ERROR);
 					  // This value only satisfies the compiler, since the call above throws.
 					  return System.Windows.Forms.DialogResult.Ignore;	// Unreachable code
 		}

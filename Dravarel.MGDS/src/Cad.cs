@@ -99,7 +99,7 @@ namespace Dravarel.MGDS {
                 message = sb.ToString();
             } else {
                 // Should never get here, but just in case.
-                message = IsiMessage.isiMsg(215);
+                message = IsiMessage.isiMsg(IsiMessage.IDS_ISI_CADLINK_APP_ERROR);
             }
             // The caller's specific internal message is used only when the native side supplied no
             // text of its own. Native text always takes precedence over isiErrNum.
@@ -135,7 +135,7 @@ namespace Dravarel.MGDS {
                 if (message.Length == 0) {
                     // Cad dll couldn't retrieve descriptive error text.
                     // This should really never happen!
-                    message = IsiMessage.isiMsg(215);
+                    message = IsiMessage.isiMsg(IsiMessage.IDS_ISI_CADLINK_APP_ERROR);
                 }
                 throw new Cad.CadException(message, fn, errorCodes);
             }
@@ -150,7 +150,7 @@ namespace Dravarel.MGDS {
             // Raised before any native call, so the error state is not cleared and the exception
             // carries no native error codes.
             throw new Cad.CadException(
-                String.Format(IsiMessage.isiMsg(216), arrayParam),
+                String.Format(IsiMessage.isiMsg(IsiMessage.IDS_ISI_CADLINK_ARRAY_ERROR), arrayParam),
                 fn, new int[0]);
         }
 
