@@ -41,7 +41,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         prilen = HECad.GetCurPriLen
         ' The selection must be a two-point primitive whose length lies between processMinDBLength
         ' and 12000.
-        If Dravarel.MGDS.Cad.GetCurPriNP <> 2 Or prilen < processMinDBLength Or prilen > 12000 Then
+        If Dravarel.MGDS.Cad.GetCurPriNP <> 2 Or prilen < processMinDBLength Or prilen > MAX_STRINGS_LENGTH Then
             Return False
         End If
         Dravarel.MGDS.Cad.SelectPrim()
@@ -155,9 +155,9 @@ Partial Public NotInheritable Class FrmNorvaNex
         '-  5.	出力データの設定
         '        5.1.	中心ラインの座標設定
         popx1 = orgpt.x : popx2 = aftpt.x : popy1 = orgpt.y : popy2 = aftpt.y
-        pline(0).x = CDbl(popx1 + popx2) / 2
-        pline(1).x = CDbl(popx1 + popx2) / 2
-        midx = CDbl(popx1 + popx2) / 2  'オブジェクト中央のx座標取得
+        pline(0).x = (popx1 + popx2) / 2
+        pline(1).x = (popx1 + popx2) / 2
+        midx = (popx1 + popx2) / 2  'オブジェクト中央のx座標取得
         midy1 = orgpt.y
         midy2 = orgpt.y
         '        5.2.	出力データの要素の設定
@@ -229,7 +229,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 hiplink = p1link
                             End If
                             ' A gap of 50, 60, 65 or 75 from the current outer line sets chanflag.
-                            If CInt(cy1 - midy1) = 50 Or CInt(midy2 - cy1) = 50 Or CInt(cy1 - midy1) = STRINGS_C_WIDE4 Or CInt(midy2 - cy1) = STRINGS_C_WIDE4 Or CInt(cy1 - midy1) = STRINGS_C_WIDE5 Or CInt(midy2 - cy1) = STRINGS_C_WIDE5 Or CInt(cy1 - midy1) = STRINGS_C_WIDE6 Or CInt(midy2 - cy1) = STRINGS_C_WIDE6 Then
+                            If CInt(cy1 - midy1) = STRINGS_C_WIDE Or CInt(midy2 - cy1) = STRINGS_C_WIDE Or CInt(cy1 - midy1) = STRINGS_C_WIDE4 Or CInt(midy2 - cy1) = STRINGS_C_WIDE4 Or CInt(cy1 - midy1) = STRINGS_C_WIDE5 Or CInt(midy2 - cy1) = STRINGS_C_WIDE5 Or CInt(cy1 - midy1) = STRINGS_C_WIDE6 Or CInt(midy2 - cy1) = STRINGS_C_WIDE6 Then
                                 chanflag = True
                             End If
                         End If

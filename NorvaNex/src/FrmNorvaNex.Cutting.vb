@@ -137,7 +137,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                             ' CInt rounds, so an x difference of up to 0.5 counts as vertical.
                             If CInt(onex1 - onex2) = 0 Then
                                 Call Cad.ResetPrim()
-                                If (includeOnlyPieceColor = False OrElse Cad.GetSetColour() = 6) AndAlso (onex1 <= cxp2 + margin And onex1 >= cxp1 - margin And pethole1 > ProcessPlateThickness.Value) Then
+                                If (includeOnlyPieceColor = False OrElse Cad.GetSetColour() = CadColor.Piece) AndAlso (onex1 <= cxp2 + margin And onex1 >= cxp1 - margin And pethole1 > ProcessPlateThickness.Value) Then
                                     If ((Math.Abs(oney1 - yp2) <= margin Or Math.Abs(oney2 - yp2) <= margin Or Math.Abs(oney1 - yp1) <= margin Or Math.Abs(oney2 - yp1) <= margin) And pethole1 >= jikuPieceLength.Min) Then
                                         Cad.SelectAdd()
                                     ElseIf Math.Abs((oney1 + oney2) / 2) <= ProcessPlateThickness.Value * 4 AndAlso jikuPieceLength.InRange(pethole1) Then
@@ -426,7 +426,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Call Cad.AttVal("RDC2", Str(slantClear + process2HoleClearance))
         ' CInt rounds lx first, so for example 100.4 becomes 100 and must still exceed
         ' processMinLength. Otherwise the pitch is stored as "0".
-        If (processPieceHole = 0) AndAlso (CInt(lx) > processMinLength) Then
+        If (processPieceHole = HoleType.TwoHole) AndAlso (CInt(lx) > processMinLength) Then
             Call Cad.AttVal("RDHP", process2HolePitch)
         Else
             Call Cad.AttVal("RDHP", "0")

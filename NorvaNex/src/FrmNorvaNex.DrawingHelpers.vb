@@ -15,7 +15,7 @@ Partial Public Class FrmNorvaNex
 
 
         Public Shared Function PlatesOverErrorMessage(ByVal thruName As String, ByVal aiban As String) As String
-            Return String.Format("合番{0}-{1}のプレートの種類が{2}種類を越えたため、登録できません。{3}{4} を削除してください。", thruName, aiban, 100, vbCrLf, defaultPieceRecordFileName)
+            Return String.Format("合番{0}-{1}のプレートの種類が{2}種類を越えたため、登録できません。{3}{4} を削除してください。", thruName, aiban, limitOfPlateCount, vbCrLf, defaultPieceRecordFileName)
         End Function
 
         Private Shared Sub DrawSunpou2(ByRef cv As Vector, ByVal options As String, ByVal xorg As Single, ByVal xpos As Single, ByVal tmppos As String, ByVal tmpprc As String, ByVal objname As String, ByRef textStr As String, ByVal flange As Double)
@@ -27,7 +27,7 @@ Partial Public Class FrmNorvaNex
                 End If
                 cv.y = xpos - 850
                 MoveTo(cv)
-                cv.x = xorg + flange + 1814
+                cv.x = xorg + flange + C1400
                 LineTo(cv)
 
                 cv.x = xorg + C900p5
@@ -37,7 +37,7 @@ Partial Public Class FrmNorvaNex
                 cv.x = xorg + flange
                 cv.y = xpos - 850
                 MoveTo(cv)
-                cv.x += 1814
+                cv.x += C1400
                 LineTo(cv)
                 cv.x = xorg + C900p5
                 textStr = tmppos
@@ -60,7 +60,7 @@ Partial Public Class FrmNorvaNex
                 End If
                 cv.y = xpos - 850
                 MoveTo(cv)
-                cv.x = xorg - flange - 1814
+                cv.x = xorg - flange - C1400
                 LineTo(cv)
 
                 cv.x = xorg - C900p5
@@ -70,7 +70,7 @@ Partial Public Class FrmNorvaNex
                 cv.x = xorg - flange
                 cv.y = xpos - 850
                 MoveTo(cv)
-                cv.x -= 1814
+                cv.x -= C1400
                 LineTo(cv)
                 cv.x = xorg - C900p5
                 textStr = tmppos
@@ -83,19 +83,19 @@ Partial Public Class FrmNorvaNex
         ''' </summary>
         Private Shared Sub DrawNige4(ByVal holep As Integer, ByRef cv As Vector, ByVal xorg As Single, ByVal xpos As Single, ByRef movept As Integer, ByVal flange As Double)
             If holep > 0 Then movept = 737
-            cv.x = xorg - flange - 847 - movept
+            cv.x = xorg - flange - C350 - movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x -= 70
             cv.y += 140
             LineTo(cv)
-            cv.x = xorg - flange - 927 - movept
+            cv.x = xorg - flange - C430 - movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x -= 70
             cv.y += 140
             LineTo(cv)
-            cv.x = xorg - flange - 1007 - movept
+            cv.x = xorg - flange - C510 - movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x -= 70
@@ -108,19 +108,19 @@ Partial Public Class FrmNorvaNex
         ''' </summary>
         Private Shared Sub DrawNige3(ByVal holep As Integer, ByRef cv As Vector, ByVal xorg As Single, ByVal xpos As Single, ByRef movept As Integer, ByVal flange As Double)
             If holep > 0 Then movept = 737
-            cv.x = xorg - flange - 847 - movept
+            cv.x = xorg - flange - C350 - movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x -= 70
             cv.y -= 140
             LineTo(cv)
-            cv.x = xorg - flange - 927 - movept
+            cv.x = xorg - flange - C430 - movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x -= 70
             cv.y -= 140
             LineTo(cv)
-            cv.x = xorg - flange - 1007 - movept
+            cv.x = xorg - flange - C510 - movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x -= 70
@@ -134,19 +134,19 @@ Partial Public Class FrmNorvaNex
         ''' </summary>
         Private Shared Sub DrawNige2(ByVal holep As Integer, ByRef cv As Vector, ByVal xorg As Single, ByVal xpos As Single, ByRef movept As Integer, ByVal flange As Double)
             If holep > 0 Then movept = 737
-            cv.x = xorg + flange + 847 + movept
+            cv.x = xorg + flange + C350 + movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x += 70
             cv.y += 140
             LineTo(cv)
-            cv.x = xorg + flange + 927 + movept
+            cv.x = xorg + flange + C430 + movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x += 70
             cv.y += 140
             LineTo(cv)
-            cv.x = xorg + flange + 1007 + movept
+            cv.x = xorg + flange + C510 + movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x += 70
@@ -161,19 +161,19 @@ Partial Public Class FrmNorvaNex
             ' Three parallel strokes on the right side, 80 apart, each 70 across and 140 down.
             ' With flange 0 and movept 0 the first runs from (xorg+847, xpos-850) to (xorg+917,
             ' xpos-990).
-            cv.x = xorg + flange + 847 + movept
+            cv.x = xorg + flange + C350 + movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x += 70
             cv.y -= 140
             LineTo(cv)
-            cv.x = xorg + flange + 927 + movept
+            cv.x = xorg + flange + C430 + movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x += 70
             cv.y -= 140
             LineTo(cv)
-            cv.x = xorg + flange + 1007 + movept
+            cv.x = xorg + flange + C510 + movept
             cv.y = xpos - 850
             MoveTo(cv)
             cv.x += 70
@@ -194,7 +194,7 @@ Partial Public Class FrmNorvaNex
             SetCharStyle("Header2")
             options = "JUSTIFICATION=BL"
             ' 567 / 10 gives a left margin of 56.7.
-            cv.x = -yhi + 567 / 10
+            cv.x = -yhi + Cm / 10
             cv.y = xhi - 300
             CreateTextEx("合番", cv, options)
             ' Every position below adds to the one before it, so changing one offset shifts every
@@ -265,7 +265,7 @@ Partial Public Class FrmNorvaNex
             ' before the next page's header.
             If linenum = 0 Then
                 DeselectAll()
-                SetColour(39)
+                SetColour(CadColor.Black)
                 NameSetWnd(GetSetWndName(constructionName, thruName, aiban, pagecnt))
 
                 Pwhdot = prt.ScaleWidth / 5100

@@ -460,7 +460,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                             Dim Wptype As String = HECad.GetCurPriType()
                             Dim Wlen As Double = HECad.GetCurPriLen()
                             SelList.Items.Add(Wlay & "," & Wobj & "/" & Wptype & Str$(Wlen) & Wsanni & "," & Str$(selprmlist(tmp1).llink) & "," & Str$(selprmlist(tmp1).vlink) & "," & Str$(selprmlist(tmp1).plink))
-                            If tmp1 > 65535 Then
+                            If tmp1 > MAX_SELLIST Then
                                 MsgBox("メモリ保護のため選択リストにはこれ以上入れられません")
                                 Exit For
                             End If

@@ -33,7 +33,7 @@ Partial Public Class FrmNorvaNex
                 Dim selprmnum As Integer = GetNumSelPrim()
                 ' More than 65535 selected primitives is refused outright, and the user is told
                 ' how to split the selection.
-                If selprmnum > 65535 Then
+                If selprmnum > MAX_PRIMITIVIES Then
                     MsgBox("選択された物の線の数が６００００本を越えているため、一度に分割できません。" + Chr(13) + Chr(10) _
                          + "次の手順で分割したい線だけを分けてください。" + Chr(13) + Chr(10) _
                          + "１．線モード（プリミティブモード）にする。" + Chr(13) + Chr(10) _
@@ -127,7 +127,7 @@ Partial Public Class FrmNorvaNex
                                 Thissid.y = Point.y + 30
                                 Thissid.z = Point.z
                                 CreateText(sted, Thissid)
-                                SetColour(8)
+                                SetColour(CadColor.Aiban)
                                 SetJust("BC")
                                 SetCharStyle("ゴシック50")
                             End If
@@ -449,16 +449,16 @@ LoopNext:
                             ' colour.
                             If tmp.y > tmd2.y And tmd3 >= processMinDBLength Then
                                 If revMode = True Then
-                                    Dravarel.MGDS.Cad.SetColour(7)
+                                    Dravarel.MGDS.Cad.SetColour(CadColor.Web)
                                 Else
-                                    Dravarel.MGDS.Cad.SetColour(4)
+                                    Dravarel.MGDS.Cad.SetColour(CadColor.Lip)
                                 End If
                             Else
                                 If tmd3 >= processMinDBLength Then
                                     If revMode = True Then
-                                        Dravarel.MGDS.Cad.SetColour(4)
+                                        Dravarel.MGDS.Cad.SetColour(CadColor.Lip)
                                     Else
-                                        Dravarel.MGDS.Cad.SetColour(7)
+                                        Dravarel.MGDS.Cad.SetColour(CadColor.Web)
                                     End If
                                 End If
                             End If
@@ -536,16 +536,16 @@ LoopNext:
                             Dravarel.MGDS.Cad.SelectAdd()
                             If yaxis.y > Ywax.y And cval >= processMinDBLength Then
                                 If RevMode = True Then
-                                    Dravarel.MGDS.Cad.SetColour(7)
+                                    Dravarel.MGDS.Cad.SetColour(CadColor.Web)
                                 Else
-                                    Dravarel.MGDS.Cad.SetColour(4)
+                                    Dravarel.MGDS.Cad.SetColour(CadColor.Lip)
                                 End If
                             Else
                                 If cval >= processMinDBLength Then
                                     If RevMode = True Then
-                                        Dravarel.MGDS.Cad.SetColour(4)
+                                        Dravarel.MGDS.Cad.SetColour(CadColor.Lip)
                                     Else
-                                        Dravarel.MGDS.Cad.SetColour(7)
+                                        Dravarel.MGDS.Cad.SetColour(CadColor.Web)
                                     End If
                                 End If
                             End If
@@ -572,16 +572,16 @@ LoopNext:
                             Dravarel.MGDS.Cad.SelectAdd()
                             If Math.Abs(yaxis.y - Ywax.y) > 50 And cval >= processMinDBLength Then
                                 If RevMode = True Then
-                                    Dravarel.MGDS.Cad.SetColour(7)
+                                    Dravarel.MGDS.Cad.SetColour(CadColor.Web)
                                 Else
-                                    Dravarel.MGDS.Cad.SetColour(4)
+                                    Dravarel.MGDS.Cad.SetColour(CadColor.Lip)
                                 End If
                             Else
                                 If cval >= processMinDBLength Then
                                     If RevMode = True Then
-                                        Dravarel.MGDS.Cad.SetColour(4)
+                                        Dravarel.MGDS.Cad.SetColour(CadColor.Lip)
                                     Else
-                                        Dravarel.MGDS.Cad.SetColour(7)
+                                        Dravarel.MGDS.Cad.SetColour(CadColor.Web)
                                     End If
                                 End If
                             End If

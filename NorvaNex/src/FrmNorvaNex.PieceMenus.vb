@@ -218,7 +218,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                             color = Dravarel.MGDS.Cad.GetSetColour()
                             ' A two-point line is picked only in colour 6; a line of three or more
                             ' points is picked in any colour.
-                            If mode = 2 And color = 6 Then
+                            If mode = 2 And color = CadColor.Piece Then
                                 Dravarel.MGDS.Cad.SelectAdd()
                             Else
                                 If mode >= 3 Then

@@ -32,7 +32,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             If HECad.IsCurPriTypeLine() Then
                 ' Whenever processUndetFSColor is non-zero, every line passes this test and OrElse
                 ' skips reading the colour.
-                If processUndetFSColor <> 0 OrElse GetSetColour() = 6 Then
+                If processUndetFSColor <> 0 OrElse GetSetColour() = CadColor.Piece Then
                     mode = mode Or JointMode.NoAngleUp
                     ' Exit For rather than Exit Sub, so DeselectAll below still clears the lasso
                     ' selection.
@@ -74,7 +74,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         ' Objects whose name starts with "FS" are skipped. Colour 6 counts, or any
                         ' colour when processGetWindowColor is -1, and the length must be over 100
                         ' and at most 12000.
-                        If ((pricolor = 6) Or (processGetWindowColor = -1)) And ((length <= 12000) And (length > 100)) Then
+                        If ((pricolor = CadColor.Opening) Or (processGetWindowColor = -1)) And ((length <= MAX_WINDOWSIZE) And (length > MIN_WIMDOW_SIZE)) Then
                             Dim p1 = HECad.GetCurPriPt(1)
                             Dim p2 = HECad.GetCurPriPt(2)
                             ' Vertical lines are skipped here because their slope would divide by
@@ -136,7 +136,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     Dim pricolor = GetSetColour()
                     If HECad.IsCurPriTypeLine() Then
                         If selprmlist(numpri - 1).vlink <> myvlink Then ' 自身以外で それが色６なら・・・
-                            If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
+                            If ((pricolor = CadColor.Piece) Or (processUndetFSColor = 0)) Then
                                 mode = mode Or JointMode.NoLongPieceUp
                                 Exit Sub
                             End If
@@ -194,7 +194,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             selpri(i).MakeCurrent()
             ResetPrim()
             If HECad.IsCurPriTypeLine() Then
-                If processUndetFSColor <> 0 OrElse GetSetColour() = 6 Then
+                If processUndetFSColor <> 0 OrElse GetSetColour() = CadColor.Piece Then
                     mode = mode Or JointMode.NoAngleDown
                     Exit For
                 End If
@@ -225,7 +225,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 If HECad.IsCurPriTypeLine() Then
                     Dim length = HECad.GetCurPriLen()
                     If Strings.Left(objname, 2) <> "FS" Then
-                        If ((pricolor = 6) Or (processGetWindowColor = -1)) And ((length <= 12000) And (length > 100)) Then
+                        If ((pricolor = CadColor.Opening) Or (processGetWindowColor = -1)) And ((length <= MAX_WINDOWSIZE) And (length > MIN_WIMDOW_SIZE)) Then
                             Dim p1 = HECad.GetCurPriPt(1)
                             Dim p2 = HECad.GetCurPriPt(2)
                             If p1.x <> p2.x Then
@@ -279,7 +279,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     Dim pricolor = GetSetColour()
                     If HECad.IsCurPriTypeLine() Then
                         If selprmlist(numpri - 1).vlink <> myvlink Then ' 自身以外で それが色６なら・・・
-                            If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
+                            If ((pricolor = CadColor.Piece) Or (processUndetFSColor = 0)) Then
                                 mode = mode Or JointMode.NoLongPieceDown
                                 Exit Sub
                             End If
@@ -316,7 +316,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     ResetPrim()
                     Dim pricolor = GetSetColour()
                     If HECad.IsCurPriTypeLine() Then
-                        If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
+                        If ((pricolor = CadColor.Piece) Or (processUndetFSColor = 0)) Then
                             mode = mode Or JointMode.NoPieceCenter
                             Exit Sub
                         End If
@@ -370,7 +370,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     ResetPrim()
                     Dim pricolor = GetSetColour()
                     If HECad.IsCurPriTypeLine() Then
-                        If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
+                        If ((pricolor = CadColor.Piece) Or (processUndetFSColor = 0)) Then
                             mode = mode Or JointMode.NoLongPieceCenter
                             Exit Sub
                         End If
@@ -407,7 +407,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 If HECad.IsCurPriTypeLine() Then
                     Dim length = HECad.GetCurPriLen()
                     ' Only lines from 50 to 300 long, inclusive, count.
-                    If ((pricolor = 6) Or (processUndetFSColor = 0)) And ((length >= 50) And (length <= 300)) Then
+                    If ((pricolor = CadColor.Piece) Or (processUndetFSColor = 0)) And ((length >= MIN_PIECE_LENGTH) And (length <= MAX_PIECE_LENGTH)) Then
                         mode = mode Or JointMode.NoNormalPieceUp
                         Exit Sub
                     End If
@@ -440,7 +440,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 Dim pricolor = GetSetColour()
                 If HECad.IsCurPriTypeLine() Then
                     ' Unlike the upper check, any line length qualifies here.
-                    If ((pricolor = 6) Or (processUndetFSColor = 0)) Then
+                    If ((pricolor = CadColor.Piece) Or (processUndetFSColor = 0)) Then
                         mode = mode Or JointMode.NoNormalPieceDown
                         Exit Sub
                     End If

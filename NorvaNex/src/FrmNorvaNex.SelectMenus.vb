@@ -433,7 +433,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 type = laynam & "," & bltnam & pritype & "," & llay & "," & lobj & "," & lpri
                             End If
                             SelList.Items.Add(type)
-                            If i > 65535 Then
+                            If i > MAX_SELLIST Then
                                 MsgBox("メモリ保護のため選択リストにはこれ以上入れられません")
                                 Exit For
                             End If

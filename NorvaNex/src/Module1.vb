@@ -56,8 +56,7 @@ Friend Module Module1
     Public cadLinkUseFlag As Boolean
 
     ''' <summary>
-    ''' Each Default constant pairs with the process field after it, but the field is not set from
-    ''' the constant.
+    ''' Each Default constant pairs with the process field after it.
     ''' </summary>
     Friend Const DefaultIsPieceReversed As Boolean = False
     Friend processIsPieceReversed As Boolean

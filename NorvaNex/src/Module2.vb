@@ -147,15 +147,15 @@ Err_proc:
                 ' CDbl, CInt or Val, which accept it.
                 Print(filenumber, Str$(processClearance) & vbCrLf)
                 Print(filenumber, Str$(process2HoleClearance) & vbCrLf)
-                Print(filenumber, CStr(process2HolePitch) & vbCrLf)
-                Print(filenumber, CStr(processAnataka) & vbCrLf)
-                Print(filenumber, CStr(processAnataka2) & vbCrLf)
+                Print(filenumber, process2HolePitch & vbCrLf)
+                Print(filenumber, processAnataka & vbCrLf)
+                Print(filenumber, processAnataka2 & vbCrLf)
                 ' This is a placeholder line that Read always discards. It must stay so the later
                 ' lines keep their positions.
                 PrintLine(filenumber, "0")
                 Print(filenumber, Str$(processMinLength) & vbCrLf)
                 PrintLine(filenumber, CStr(processBackPlatePosition))
-                Print(filenumber, CStr(processThickness) & vbCrLf)
+                Print(filenumber, processThickness & vbCrLf)
                 Print(filenumber, String.Format("{0}{1}", ProcessPlateThickness, vbCrLf))
 
                 Print(filenumber, Str$(processUndetFSColor) & vbCrLf)
@@ -165,10 +165,10 @@ Err_proc:
                 PrintLine(filenumber, SafeConvert.CStrAsInt(processWinClear))
 
                 Print(filenumber, $"{ProcessAngleThickness}{vbCrLf}")
-                Print(filenumber, CStr(processProject) & vbCrLf)
-                Print(filenumber, CStr(processStreetName) & vbCrLf)
-                Print(filenumber, CStr(processLimitDate) & vbCrLf)
-                Print(filenumber, CStr(processPaint) & vbCrLf)
+                Print(filenumber, processProject & vbCrLf)
+                Print(filenumber, processStreetName & vbCrLf)
+                Print(filenumber, processLimitDate & vbCrLf)
+                Print(filenumber, processPaint & vbCrLf)
                 Print(filenumber, CStr(userName) & vbCrLf)
                 Print(filenumber, CStr(installDate) & vbCrLf)
                 Print(filenumber, CStr(userSerialNumber) & vbCrLf)
@@ -181,9 +181,9 @@ Err_proc:
                 For ii = 0 To maxLLine - 1
                     Print(filenumber, (processLLine(ii) & vbCrLf))
                 Next ii
-                Print(filenumber, CStr(processLengthErr) & vbCrLf)
+                Print(filenumber, processLengthErr & vbCrLf)
 
-                Print(filenumber, CStr(processHd) & vbCrLf)
+                Print(filenumber, processHd & vbCrLf)
 
                 PrintLine(filenumber, CStr(processMinJikuPieceLength))
                 PrintLine(filenumber, CStr(processMaxJikuPieceLength))
@@ -193,10 +193,10 @@ Err_proc:
                 Print(filenumber, Str$(autoCheck) & vbCrLf)
 
 
-                Print(filenumber, CStr(processShutterTB) & vbCrLf)
-                Print(filenumber, CStr(processShutterRL) & vbCrLf)
-                Print(filenumber, CStr(processMagusaTB) & vbCrLf)
-                Print(filenumber, CStr(processMagusaRL) & vbCrLf)
+                Print(filenumber, processShutterTB & vbCrLf)
+                Print(filenumber, processShutterRL & vbCrLf)
+                Print(filenumber, processMagusaTB & vbCrLf)
+                Print(filenumber, processMagusaRL & vbCrLf)
 
                 PrintLine(filenumber, SafeConvert.CStrAsInt(processIsWindowSingleHole))
                 PrintLine(filenumber, SafeConvert.CStrAsInt(processIsPieceReversed))
@@ -216,11 +216,11 @@ Err_proc:
                 Print(filenumber, Str$(mdFontSize3) & vbCrLf)
 
 
-                Print(filenumber, CStr(printerFontName) & vbCrLf)
+                Print(filenumber, printerFontName & vbCrLf)
 
-                Print(filenumber, CStr(ncPath) & vbCrLf)
-                Print(filenumber, CStr(workPath) & vbCrLf)
-                Print(filenumber, CStr(projectPath) & vbCrLf)
+                Print(filenumber, ncPath & vbCrLf)
+                Print(filenumber, workPath & vbCrLf)
+                Print(filenumber, projectPath & vbCrLf)
                 Print(filenumber, Str$(fsWindowLeft) & vbCrLf)
                 Print(filenumber, Str$(fsWindowTop) & vbCrLf)
                 Print(filenumber, Str$(fsWindowRight) & vbCrLf)
@@ -319,7 +319,7 @@ Err_proc:
                 processUseDualPieceClearance = SafeConvert.CBoolAsIntOrDefault(myvalue, True)
 
                 myvalue = LineInput(filenumber)
-                processDualPieceClearance = SafeConvert.CDblOrDefault(myvalue, 2)
+                processDualPieceClearance = SafeConvert.CDblOrDefault(myvalue, DefaultDualPieceClearance)
 
                 myvalue = LineInput(filenumber)
                 processWinClear = SafeConvert.CBoolAsIntOrDefault(myvalue, False)
@@ -351,8 +351,8 @@ Err_proc:
                 processLengthErr = LineInput(filenumber)
                 processHd = (LineInput(filenumber))
 
-                processMinJikuPieceLength = SafeConvert.CDblOrDefault(LineInput(filenumber), 7)
-                processMaxJikuPieceLength = SafeConvert.CDblOrDefault(LineInput(filenumber), 60)
+                processMinJikuPieceLength = SafeConvert.CDblOrDefault(LineInput(filenumber), DefaultMinJikuPieceLength)
+                processMaxJikuPieceLength = SafeConvert.CDblOrDefault(LineInput(filenumber), DefaultMaxJikuPieceLength)
                 myvalue = LineInput(filenumber)
                 processIncludeOtherLayers = SafeConvert.CBoolAsIntOrDefault(myvalue, False)
 
@@ -510,7 +510,7 @@ Err_proc:
                 processBackPlatePosition = Module1.BackPlatePosition.Inside
                 processThickness = CStr(3)
                 processUseDualPieceClearance = True
-                processDualPieceClearance = 2
+                processDualPieceClearance = DefaultDualPieceClearance
                 processWinClear = True
 
                 processProject = ""
@@ -536,8 +536,8 @@ Err_proc:
 
                 processLengthErr = CStr(20)
                 processHd = CStr(15)
-                processMinJikuPieceLength = 7
-                processMaxJikuPieceLength = 60
+                processMinJikuPieceLength = DefaultMinJikuPieceLength
+                processMaxJikuPieceLength = DefaultMaxJikuPieceLength
                 processIncludeOtherLayers = False
 
                 autoCheck = 0
