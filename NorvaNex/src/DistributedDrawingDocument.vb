@@ -62,11 +62,11 @@ Friend Class DistributedDrawingDocument
                 For Each magusaFS In Attributes.ListToObjPairs(HECad.GetAttributeOrDefault("ROBJ"))
                     Cad.CurObject(magusaFS.llink, magusaFS.vlink)
                     Dim magusaMnem = HECad.GetAttributeOrDefault("RDMN")
-                    Dim beamType = HECad.GetAttributeOrDefault("RDWD")
+                    Dim webDirection = HECad.GetAttributeOrDefault("RDWD")
                     Dim distance = GetDistanceMagusa(mainFS, magusaFS)
                     ' The RDMN value goes into BeamType and the RDWD value into WebDirection.
                     ' Entries keep the order of the ROBJ list.
-                    magusaInfo.AddMagusaMain(magusaMnem, beamType, distance)
+                    magusaInfo.AddMagusaMain(magusaMnem, webDirection, distance)
                 Next
 
                 ' The loop left the last cross member current, and R3DN has to be read from the
@@ -80,9 +80,9 @@ Friend Class DistributedDrawingDocument
                     For Each magusaFS3D In Attributes.ListToObjPairs(HECad.GetAttributeOrDefault("ROBJ"))
                         Cad.CurObject(magusaFS3D.llink, magusaFS3D.vlink)
                         Dim magusaMnem = HECad.GetAttributeOrDefault("RDMN")
-                        Dim beamType = HECad.GetAttributeOrDefault("RDWD")
+                        Dim webDirection = HECad.GetAttributeOrDefault("RDWD")
                         Dim distance = GetDistanceMagusa(mainFS3DOP, magusaFS3D)
-                        magusaInfo.AddMagusa3D(magusaMnem, beamType, distance)
+                        magusaInfo.AddMagusa3D(magusaMnem, webDirection, distance)
                     Next
                 Catch ex As InvalidCastException
 

@@ -214,9 +214,7 @@ Partial Public Class FrmNorvaNex
         Cad.CurPriLink(1)
         Cad.GetAttVal("RDMN", s)
 
-        Dim obsolete As Double
-        obsolete = HECad.GetCurPriLen()
-        AttValRduwRdsm(s, obsolete)
+        AttValRduwRdsm(s, HECad.GetCurPriLen())
     End Sub
 
     Private Sub AttValRduwRdsm(beamType As String, length As Double)
@@ -224,8 +222,7 @@ Partial Public Class FrmNorvaNex
         Cad.AttVal("RDUW", Format(unitWeight, "#0.00"))
         ' RDSM = length × unit weight / 1000. For example, 6000 and 5.00 give 30.00. An unknown
         ' beam type falls back to the default unit weight.
-        Dim totalWeight As Double = length * unitWeight / 1000.0
-        Cad.AttVal("RDSM", Format(totalWeight, "#0.00"))
+        Cad.AttVal("RDSM", Format(length * unitWeight / 1000.0, "#0.00"))
     End Sub
 
     '分割した後の重量計算は、分割後のオブジェクトが複数なので、今までと処理を変える
@@ -288,8 +285,7 @@ Partial Public Class FrmNorvaNex
 
         ' This line's own weight is added to the weights of its divided pieces. For example,
         ' length 6000 and unit weight 5.00 give 30.00.
-        Dim myLineLen As Double = oldLineLen * uw / 1000.0#
-        totalWeight = totalWeight + myLineLen
+        totalWeight = totalWeight + oldLineLen * uw / 1000.0#
 
         ' The loop moved the current layer and object. They are restored here so the summed RDSM
         ' lands on the original line and not on the last listed object.
@@ -469,7 +465,7 @@ Partial Public Class FrmNorvaNex
                 ' All seven colours checked gives &H7F = 127. Exit Sub keeps the settings already
                 ' assigned above and skips the ones below, but undetColor and autoCheck have
                 ' already been overwritten.
-                If undetColor = CInt(&H7F) Then
+                If undetColor = &H7F Then
                     MsgBox("すべての色を非検出にすることはできません")
                     Exit Sub
                 End If

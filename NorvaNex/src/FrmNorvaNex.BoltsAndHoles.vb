@@ -105,8 +105,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 Dim fsList = SortByListBox(CountPiece()).ToList
                 ListTest(fsList, SelList.Items)
                 SelList.Items.Clear()
-                Dim rBlts = GetSelfBolts(fsList.Where(Function(fs) useBoltTypes.Contains(fs.Process.Type)).Distinct.ToList)
-                _sumBolts += rBlts
+                _sumBolts += GetSelfBolts(fsList.Where(Function(fs) useBoltTypes.Contains(fs.Process.Type)).Distinct.ToList)
             Next
             Return _sumBolts
         End Using

@@ -14,7 +14,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             Dim ix1 As Integer, ix2 As Integer
             Dim xmin As Double, xmax As Double
             Dim ymin As Double, ymax As Double
-            Dim Set_Global_Integer As Integer
+            Dim t1ei As Integer
 
             Dim t As Integer
 
@@ -167,10 +167,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                             t2 = InStr(t1 + 1, Sketch1, ",")
                             tmpint = InStr(t2 + 1, Sketch1, ",")
                             If t2 = 0 Then Exit Do
-                            Set_Global_Integer = Val(Trim(Mid(Sketch1, t1 + 1, t2 - t1)))
+                            t1ei = Val(Trim(Mid(Sketch1, t1 + 1, t2 - t1)))
                             Dim t2ei As Integer = Val(Trim(Mid(Sketch1, t2 + 1, tmpint - t2)))
                             t1 = tmpint
-                            Dravarel.MGDS.Cad.CurLayLink(Set_Global_Integer)
+                            Dravarel.MGDS.Cad.CurLayLink(t1ei)
                             Dravarel.MGDS.Cad.CurObjLink(t2ei)
                             ' Each merged strip takes the main strip's RDAI and is marked with
                             ' RDNU "C".

@@ -59,8 +59,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 End Select
                             Next i
                             tempattval = buf
-                            Dim attpuname As String = CStr(CmbAttP.Items.Item(CmbAttP.SelectedIndex))
-                            If MsgBox("オブジェクトリストから" & attpuname & "が[" & tempattval & "]の胴縁を検索しますか", vbQuestion + vbOKCancel, "属性データ ( " & DirectCast(CmbAttP.Items.Item(CmbAttP.SelectedIndex), String) & " ) の検索") = MsgBoxResult.Ok Then
+                            If MsgBox("オブジェクトリストから" & CStr(CmbAttP.Items.Item(CmbAttP.SelectedIndex)) & "が[" & tempattval & "]の胴縁を検索しますか", vbQuestion + vbOKCancel, "属性データ ( " & DirectCast(CmbAttP.Items.Item(CmbAttP.SelectedIndex), String) & " ) の検索") = MsgBoxResult.Ok Then
                                 Dim fsname As String = DirectCast(lstAtt.Items.Item(lstAtt.SelectedIndex), String)
                                 cnv.Start()
 
@@ -429,8 +428,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 Try
                     GetAttVal(strFsname, curval)
                 Catch ex As Cad.CadException When ex.ErrorOccurred(AppErrorType.MGDS, AppError.GetAttDataFail)
-                    Dim message = $"{ex.Message}{vbCrLf}属性データがない場合やニーモニック定義のタイプと属性データの種類が異なる場合にこのエラーが発生することがあります。{vbCrLf}{vbCrLf}MicroGDSを操作し属性データの削除・追加をやり直すか、神線組から属性データの変更（上書き）することで修正できます。"
-                    ActiveMsgBox(message, "神線組", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
+                    ActiveMsgBox($"{ex.Message}{vbCrLf}属性データがない場合やニーモニック定義のタイプと属性データの種類が異なる場合にこのエラーが発生することがあります。{vbCrLf}{vbCrLf}MicroGDSを操作し属性データの削除・追加をやり直すか、神線組から属性データの変更（上書き）することで修正できます。", "神線組", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, 0)
                     curval = ""
                 End Try
                 TxtAttVal.Text = curval

@@ -35,8 +35,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim objLink As Integer = Cad.GetCurObjLink()
         Dim layName As String = HECad.GetCurLayName()
         Dim objName As String = HECad.GetCurObjName()
-        Dim item As String = ItemString(layLink, objLink, layName, objName)
-        AddListItem(ObjList, item, lblobjno)
+        AddListItem(ObjList, ItemString(layLink, objLink, layName, objName), lblobjno)
         ' The new entry is selected here. The selection list below does not move its selection.
         ObjList.SelectedIndex = ObjList.Items.Count - 1
     End Sub
@@ -46,8 +45,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim objLink As Integer = Cad.GetCurObjLink()
         Dim layName As String = HECad.GetCurLayName()
         Dim objName As String = HECad.GetCurObjName()
-        Dim item As String = ItemString(layLink, objLink, layName, objName)
-        AddListItem(SelList, item, lblselno)
+        AddListItem(SelList, ItemString(layLink, objLink, layName, objName), lblselno)
     End Sub
 
     Private Function CheckCurrentObjectName(ByVal selnum As Integer) As Boolean

@@ -23,7 +23,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim myline, myFS As Integer
 
         Dim myxlo, myxhi, myylo, myyhi As Double
-        Dim targetColorKKT As Integer
+        Dim mmPos As Integer
 
         Dim mydp As Integer
         Dim x1, y1 As Double
@@ -44,8 +44,8 @@ Partial Public NotInheritable Class FrmNorvaNex
             ' Keeps the name up to and including the first "mm", e.g. "FS:12:300mm.dwg" becomes
             ' "FS:12:300mm" before ":NLErr" is added. With no "mm", InStr gives 0 and only the
             ' first character is kept.
-            targetColorKKT = InStr(myObjName, "mm")
-            myObjName = Strings.Left(myObjName, targetColorKKT + 1)  '   D:\や拡張子を削限
+            mmPos = InStr(myObjName, "mm")
+            myObjName = Strings.Left(myObjName, mmPos + 1)  '   D:\や拡張子を削限
             myObjName = myObjName + ":NLErr"
 
             Cad.CurObjName(myObjName)
@@ -219,9 +219,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         Else
                             us = $"/{Format(u, " 00000.00;-00000.00")}"
                         End If
-                        Dim msg As String = $"{myObjName} {myObjLink}({w}/{h}{us})Pt= {mydp},{process}, {myLayLink}, {myObjLink}"
-
-                        SelList.Items.Add(msg)
+                        SelList.Items.Add($"{myObjName} {myObjLink}({w}/{h}{us})Pt= {mydp},{process}, {myLayLink}, {myObjLink}")
                         accumedPieces.Add(New Assorting.AssortingFS(myLayLink, myObjLink, myObjName, width, height, x1x2y1y2, mydp, ap))
                     End If
                 End If

@@ -481,7 +481,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Exit Function
 ErrorHandler:
         ' After the message the function returns False, so the caller marks the object NLErr.
-        MsgBox(Err.Description, MsgBoxStyle.Critical, CStr(Str(orgObjLink)) & ":" & "MyProcessLine")
+        MsgBox(Err.Description, MsgBoxStyle.Critical, Str(orgObjLink) & ":" & "MyProcessLine")
     End Function
 
 End Class

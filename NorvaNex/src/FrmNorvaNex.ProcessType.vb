@@ -116,22 +116,22 @@ Partial Public NotInheritable Class FrmNorvaNex
         ' on, so each later probe sees the bits set by ModeLineUp, ModeLineDown, ModeNoPieceUp and
         ' ModeNoPieceDown before it. Reordering these lines changes the input each probe receives.
         ' SelectPrim before the probes and DeselectAll after them bracket this whole sequence.
-        ModeNoAngleUp(mode, plateThickness, CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
-        ModeWindowUp(mode, CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
+        ModeNoAngleUp(mode, plateThickness, myg, dan, mybasex, myasym)
+        ModeWindowUp(mode, myg, dan, mybasex, myasym)
         ModeNoLongPieceUp(myvlink, mode, anapitch,
-                          clear2, plateThickness, CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
+                          clear2, plateThickness, myg, dan, mybasex, myasym)
         mode = ModeLineUp(mode, P1Y, P2Y, dan)
         mode = ModeLineDown(mode, P1Y, P2Y, dan)
-        mode = ModeNoPieceUp(mode, plateThickness, P1Y, P2Y, CInt(myg), CDbl(dan))
-        ModeNoAngleDown(mode, plateThickness, CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
-        ModeWindowDown(mode, CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
+        mode = ModeNoPieceUp(mode, plateThickness, P1Y, P2Y, myg, dan)
+        ModeNoAngleDown(mode, plateThickness, myg, dan, mybasex, myasym)
+        ModeWindowDown(mode, myg, dan, mybasex, myasym)
         ModeNoLongPieceDown(myvlink, mode, anapitch, clear2, plateThickness,
-                            CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
-        ModeNoPieceCenter(myvlink, mode, clear1, anataka, heriaki, CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
-        mode = ModeNoPieceDown(mode, plateThickness, P1Y, P2Y, CInt(myg), CDbl(dan))
-        ModeNoLongPieceCenter(mode, anapitch, clear2, objname, CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
-        ModeNoNormalPieceUp(mode, plateThickness, CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
-        ModeNoNormalPieceDown(mode, plateThickness, CInt(myg), CDbl(dan), CDbl(mybasex), myasym)
+                            myg, dan, mybasex, myasym)
+        ModeNoPieceCenter(myvlink, mode, clear1, anataka, heriaki, myg, dan, mybasex, myasym)
+        mode = ModeNoPieceDown(mode, plateThickness, P1Y, P2Y, myg, dan)
+        ModeNoLongPieceCenter(mode, anapitch, clear2, objname, myg, dan, mybasex, myasym)
+        ModeNoNormalPieceUp(mode, plateThickness, myg, dan, mybasex, myasym)
+        ModeNoNormalPieceDown(mode, plateThickness, myg, dan, mybasex, myasym)
         Dravarel.MGDS.Cad.DeselectAll()
         Dim message As String = ""
         Dim myupdw As Boolean

@@ -466,7 +466,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         'テキストを旨に応じて書く
 
         CreateText(aiban, mypos)
-        SetColour(8)
+        SetColour(CadColor.Aiban)
         SetJust("BC")
         SetCharStyle("ゴシック50")
     End Sub
@@ -646,20 +646,20 @@ ErrHandler:
                 If PrimScan("E") Then
                     Do
                         If HECad.IsCurPriTypeLine() Then
-                            Dim ratio As Double
+                            Dim lineLength As Double
 
                             GetCurPriPt(1, AngleSetting)
-                            ratio = HECad.GetCurPriLen()
+                            lineLength = HECad.GetCurPriLen()
                             SelectAdd()
                             ' Lines shorter than processMinDBLength keep their colour. Longer ones
                             ' get 7 or 4 by whether point 1 lies above the hook and by direction.
-                            If AngleSetting.y > vAxes.y And ratio >= processMinDBLength Then
+                            If AngleSetting.y > vAxes.y And lineLength >= processMinDBLength Then
                                 If isRightOriented Then
                                     SetColour(7)
                                 Else
                                     SetColour(4)
                                 End If
-                            ElseIf ratio >= processMinDBLength Then
+                            ElseIf lineLength >= processMinDBLength Then
                                 If isRightOriented Then
                                     SetColour(4)
                                 Else

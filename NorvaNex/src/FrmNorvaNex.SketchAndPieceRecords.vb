@@ -148,8 +148,7 @@ Partial Class FrmNorvaNex
                 Cad.SetCharStyle(styleName(0))
                 cv.x = -inip.y + Cm
                 cv.y = inip.x - 113.4 '0.2 * Cm
-                Dim textp As String = "P:" & Trim(Str(p))
-                Cad.CreateTextEx(textp, cv, options)
+                Cad.CreateTextEx("P:" & Trim(Str(p)), cv, options)
 
                 ''****タイトル書く 個数
 
@@ -158,8 +157,7 @@ Partial Class FrmNorvaNex
                 options = "JUSTIFICATION=TL"
                 cv.x = -inip.y + 2742 + 113.4
                 cv.y = inip.x - 425.25 - 56.7
-                Dim textppcs As String = Str(platecount(p)) & "個"
-                Cad.CreateTextEx(textppcs, cv, options)
+                Cad.CreateTextEx(Str(platecount(p)) & "個", cv, options)
 
                 cv.x = -inip.y + 4113
                 cv.y = inip.x - 425.25 ' 0.75*Cm
@@ -541,9 +539,7 @@ Partial Class FrmNorvaNex
                 pcsFileNum = FreeFile()
                 FileOpen(pcsFileNum, pieceRecordFileName, OpenMode.Output)
                 For p As Integer = 1 To maxplate
-                    Dim s As String
-                    s = platetype(p) & "," & Str(platecount(p)) & vbCrLf
-                    Print(pcsFileNum, s)
+                    Print(pcsFileNum, platetype(p) & "," & Str(platecount(p)) & vbCrLf)
                 Next
             Finally
                 ' pcsFileNum stays 0 until FreeFile returns a number, so the file is closed only
@@ -565,9 +561,7 @@ Partial Class FrmNorvaNex
                 pcsFileNum = FreeFile()
                 FileOpen(pcsFileNum, defaultPieceRecordFileName, OpenMode.Output)
                 For p As Integer = 1 To maxplate
-                    Dim s As String
-                    s = platetype(p) & vbCrLf
-                    Print(pcsFileNum, s)
+                    Print(pcsFileNum, platetype(p) & vbCrLf)
                 Next
             Finally
                 If pcsFileNum <> 0 Then

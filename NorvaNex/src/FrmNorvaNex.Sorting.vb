@@ -70,7 +70,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim wrk_area As Integer = 0
         Dim endcase As Boolean
 
-        Dim Jqid As Integer
+        Dim fnum As Integer
         Dim filename As String
 
         Dim fsbnm As String
@@ -100,10 +100,10 @@ Partial Public NotInheritable Class FrmNorvaNex
 
             Me.Text = "定尺からの取合い 実行中"
 
-            Jqid = FreeFile()
+            fnum = FreeFile()
             ' The cutting list goes beside the data file with extension .mix. OpenMode.Output
             ' replaces any existing file of that name.
-            FileOpen(Jqid, Path.ChangeExtension(filename, ".mix"), OpenMode.Output)
+            FileOpen(fnum, Path.ChangeExtension(filename, ".mix"), OpenMode.Output)
 
             ' ReDim gives selcnt + 1 slots, but only 0 to selcnt - 1 are filled and read.
             ReDim selobjlist(selcnt)
@@ -545,7 +545,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     If rstlnt > slenmt Then
                         expstr = expstr & "  残" & Str(mtlhgt - rstlnt) & "," & Str(mxpos) & "," & Str(mlpos)
                         SelList.Items.Add(expstr)
-                        Print(Jqid, expstr & vbCrLf)
+                        Print(fnum, expstr & vbCrLf)
                         Cad.CurLayLink(mxpos)
                         Cad.CurObjLink(mlpos)
                         If selpdrct = "ｲ" Then
@@ -786,7 +786,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         ' partner was added.
                         expstr = expstr & "  残*" & Str(mtlhgt - rstlnt) & "," & Str(mxpos) & "," & Str(mlpos)
                         SelList.Items.Add(expstr)
-                        Print(Jqid, expstr & vbCrLf)
+                        Print(fnum, expstr & vbCrLf)
                         Cad.CurLayLink(mxpos)
                         Cad.CurObjLink(mlpos)
                         If selpdrct = "ｲ" Then
@@ -839,38 +839,38 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim numb As Integer() = New Integer(12) {}
         Dim TotalLnt As Long
 
-        Dim Jqprt As Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer = New Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer()
+        Dim prt As Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer = New Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer()
 
         ' The cutting file is written whether or not the summary is printed.
         If MsgBox("集計結果を印刷しますか", MsgBoxStyle.OkCancel + MsgBoxStyle.Question) = MsgBoxResult.Ok Then
 
-            Jqprt.EndDoc()
+            prt.EndDoc()
 
-            Jqprt.FontName = printerFontName
-            Jqprt.FontSize = printerFontSize(0)
+            prt.FontName = printerFontName
+            prt.FontSize = printerFontSize(0)
 
-            Jqprt.Print("  " & Rcn4 & "  " & rdsn1 & "通り")
-            Jqprt.Print("納期=" & rdld1)
-            Jqprt.Print("塗装=" & rdpi1)
-            Jqprt.Print("梱包=" & rdpa1)
-            Jqprt.Print("Page." & Str(Jqprt.Page))
+            prt.Print("  " & Rcn4 & "  " & rdsn1 & "通り")
+            prt.Print("納期=" & rdld1)
+            prt.Print("塗装=" & rdpi1)
+            prt.Print("梱包=" & rdpa1)
+            prt.Print("Page." & Str(prt.Page))
 
-            Jqprt.Print("    ＊＊＊定尺取り合い結果＊＊＊", userName)
+            prt.Print("    ＊＊＊定尺取り合い結果＊＊＊", userName)
 
-            Jqprt.Print()
+            prt.Print()
 
-            Jqprt.Print("    ファイル名：" & filename)
-            Jqprt.Print()
+            prt.Print("    ファイル名：" & filename)
+            prt.Print()
 
             For j = 1 To i
                 If maxno(j) > 0 Then
                     ' The average times the count restores the section's total length, within
                     ' the rounding from averaging.
-                    Jqprt.Print("    " & Rds(j), "実質総延長：" & String.Format("{0,10:#,##0}mm", tlhgt(j) * maxno(j)))
+                    prt.Print("    " & Rds(j), "実質総延長：" & String.Format("{0,10:#,##0}mm", tlhgt(j) * maxno(j)))
                 End If
             Next
-            Jqprt.Print()
-            Jqprt.Print()
+            prt.Print()
+            prt.Print()
 
             For j = 1 To 12
                 numb(j) = 0
@@ -888,18 +888,18 @@ Partial Public NotInheritable Class FrmNorvaNex
                     fsbnm = Strings.Left(str_def, slice1 - 1)
                 Else
                     If Strings.Left(str_def, slice1 - 1) <> fsbnm Then
-                        Jqprt.Print("    " & fsbnm)
+                        prt.Print("    " & fsbnm)
                         TotalLnt = 0
                         For k = 1 To 12
                             If numb(k) > 0 Then
-                                Jqprt.Print("      定尺：" & String.Format("{0,2}m        ", k) & String.Format("{0,5}", numb(k)) & "本")
+                                prt.Print("      定尺：" & String.Format("{0,2}m        ", k) & String.Format("{0,5}", numb(k)) & "本")
                                 TotalLnt = TotalLnt + k * numb(k)
                             End If
                         Next
                         ' Metres times count, printed in mm: three 6 m pieces and one 12 m
                         ' piece give 30,000mm.
-                        Jqprt.Print("      定尺総延長 = " & String.Format("{0,9:#,##0}mm", TotalLnt * 1000))
-                        Jqprt.Print()
+                        prt.Print("      定尺総延長 = " & String.Format("{0,9:#,##0}mm", TotalLnt * 1000))
+                        prt.Print()
                         For k = 1 To 12
                             numb(k) = 0
                         Next
@@ -927,25 +927,25 @@ Partial Public NotInheritable Class FrmNorvaNex
                 slenmt = (slenmt + 999) \ 1000
                 numb(slenmt) = numb(slenmt) + 1
             Next
-            Jqprt.Print("    " & fsbnm)
+            prt.Print("    " & fsbnm)
             TotalLnt = 0
             For k = 1 To 12
                 If numb(k) > 0 Then
-                    Jqprt.Print("      定尺：" & String.Format("{0,2}m        ", k) & String.Format("{0,5}", numb(k)) & "本")
+                    prt.Print("      定尺：" & String.Format("{0,2}m        ", k) & String.Format("{0,5}", numb(k)) & "本")
                     TotalLnt = TotalLnt + k * numb(k)
                 End If
             Next
-            Jqprt.Print("      定尺総延長 = " & String.Format("{0,9:#,##0}mm", TotalLnt * 1000))
-            Jqprt.EndDoc()
+            prt.Print("      定尺総延長 = " & String.Format("{0,9:#,##0}mm", TotalLnt * 1000))
+            prt.EndDoc()
         End If
         ' Closes the cutting file on the normal path. errexit closes it on the error path.
-        FileClose(Jqid)
+        FileClose(fnum)
         Me.Text = editFilename
         Exit Sub
 
 errexit:
         MsgBox(Err().Description, , "通知")
-        FileClose(Jqid)
+        FileClose(fnum)
         Exit Sub
 
     End Sub
