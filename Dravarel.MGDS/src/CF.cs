@@ -35,7 +35,7 @@ namespace Dravarel.MGDS
         /// </summary>
         private static void ApiErrorException(string fn)
         {
-            throw new CFException(IsiMessage.isiMsg(214u), fn);
+            throw new CFException(IsiMessage.isiMsg(IsiMessage.IDS_ISI_CADFILER_APP_ERROR), fn);
         }
 
         public static void GetObjectMetaFile(int fileID, int layLink, int objLink, string mfname, Rectangle mfRect, out Metafile hMeta)

@@ -42,7 +42,7 @@ namespace Dravarel.MGDS
 		/// </summary>
 		public static void GetCurObjName(out string objName)
 		{
-			StringBuilder sb = new StringBuilder(256);
+			StringBuilder sb = new StringBuilder(OBJECT_NAME_BUFSIZE);
 
 			bool bufferSuccess;
 			do {
@@ -281,7 +281,7 @@ namespace Dravarel.MGDS
 		/// </summary>
 		public static void GetCurPhaseCStyle(out string cstyleName)
 		{
-			StringBuilder sb = new StringBuilder(256);
+			StringBuilder sb = new StringBuilder(STYLE_NAME_BUFSIZE);
 
 			bool bufferSuccess;
 			do {
@@ -335,7 +335,7 @@ namespace Dravarel.MGDS
 		/// </summary>
 		public static void GetCurPhaseLabel(out string phaseLabel)
 		{
-			StringBuilder sb = new StringBuilder(128);
+			StringBuilder sb = new StringBuilder(MAX_LABEL_LENGTH);
 
 			bool bufferSuccess;
 			do {
@@ -375,7 +375,7 @@ namespace Dravarel.MGDS
 		/// </summary>
 		public static void GetCurPhaseLStyle(out string lstyleName)
 		{
-			StringBuilder sb = new StringBuilder(256);
+			StringBuilder sb = new StringBuilder(STYLE_NAME_BUFSIZE);
 
 			bool bufferSuccess;
 			do {
@@ -588,7 +588,7 @@ namespace Dravarel.MGDS
 		/// </summary>
 		public static void GetCurPriLinestyle(out string style)
 		{
-			StringBuilder sb = new StringBuilder(256);
+			StringBuilder sb = new StringBuilder(STYLE_NAME_BUFSIZE);
 
 			bool bufferSuccess;
 			do {
@@ -717,7 +717,7 @@ namespace Dravarel.MGDS
 		/// </summary>
 		public static void GetCurPriStyle(out string style)
 		{
-			StringBuilder sb = new StringBuilder(256);
+			StringBuilder sb = new StringBuilder(STYLE_NAME_BUFSIZE);
 
 			bool bufferSuccess;
 			do {
@@ -871,7 +871,7 @@ namespace Dravarel.MGDS
 		/// </summary>
 		public static void GetCurPrjLabel(out string prjLabel)
 		{
-			StringBuilder sb = new StringBuilder(128);
+			StringBuilder sb = new StringBuilder(MAX_LABEL_LENGTH);
 
 			bool bufferSuccess;
 			do {

@@ -965,7 +965,7 @@ namespace Dravarel.MGDS
         {
             // Layer names start with a 256-character buffer. Longer names are picked up by the
             // doubling loop.
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(LAYER_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1017,7 +1017,7 @@ namespace Dravarel.MGDS
         {
             // Object names start with a 256-character buffer and grow on the same rule as layer
             // names.
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(OBJECT_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1046,7 +1046,7 @@ namespace Dravarel.MGDS
         {
             // All the dimension style getters start at 256 characters and retry with double the
             // capacity when the result fills the buffer.
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1073,7 +1073,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimAngleLstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1100,7 +1100,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimArcLenCstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1127,7 +1127,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimArcLenLstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1154,7 +1154,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimChainCstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1181,7 +1181,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimChainLstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1208,7 +1208,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimDatumCstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1235,7 +1235,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimDatumLstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1262,7 +1262,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimDistCstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1289,7 +1289,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimDistLstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1379,7 +1379,7 @@ namespace Dravarel.MGDS
 		 
 		public static void GetPrefDimRadiusCstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1406,7 +1406,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimRadiusLstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1433,7 +1433,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimRunCstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1460,7 +1460,7 @@ namespace Dravarel.MGDS
 		/// </param>
 		public static void GetPrefDimRunLstyle(out string style)
         {
-            StringBuilder stringBuilder = new StringBuilder(256);
+            StringBuilder stringBuilder = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {

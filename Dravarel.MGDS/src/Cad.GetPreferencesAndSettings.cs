@@ -1374,7 +1374,7 @@ namespace Dravarel.MGDS
         public static void GetSetCharStyle(out string cstyle)
         {
             // Style names start at 256 characters and double when they fill.
-            StringBuilder styleStr = new StringBuilder(256);
+            StringBuilder styleStr = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1461,7 +1461,7 @@ namespace Dravarel.MGDS
         /// <param name="lstyle">Contains the name of the current edit line style.</param>
         public static void GetSetEditLineStyle(out string lstyle)
         {
-            StringBuilder styleStr = new StringBuilder(256);
+            StringBuilder styleStr = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {
@@ -1723,7 +1723,7 @@ namespace Dravarel.MGDS
         /// <param name="lstyle">Contains the name of the current line style.</param>
         public static void GetSetLineStyle(out string lstyle)
         {
-            StringBuilder styleStr = new StringBuilder(256);
+            StringBuilder styleStr = new StringBuilder(STYLE_NAME_BUFSIZE);
             bool done;
             do
             {

@@ -1703,8 +1703,8 @@ namespace Dravarel.MGDS
       // Three separate buffers, each sized for its own field: a path for the file name, 256
       // characters for each of the names.
       StringBuilder filename_sb = new StringBuilder(WIN_MAX_PATH);
-      StringBuilder lname_sb = new StringBuilder(256);
-      StringBuilder oname_sb = new StringBuilder(256);
+      StringBuilder lname_sb = new StringBuilder(LAYER_NAME_BUFSIZE);
+      StringBuilder oname_sb = new StringBuilder(OBJECT_NAME_BUFSIZE);
       bool ok;
       do
       {
@@ -1772,7 +1772,7 @@ namespace Dravarel.MGDS
     public static void GetCurLayLabel(out string layLabel)
     {
       // 128 characters to start; doubled if the label fills the buffer.
-      StringBuilder layLabel_sb = new StringBuilder(128);
+      StringBuilder layLabel_sb = new StringBuilder(MAX_LABEL_LENGTH);
       bool ok;
       do
       {
@@ -1815,7 +1815,7 @@ namespace Dravarel.MGDS
     public static void GetCurLayName(out string layName)
     {
       // 256 characters to start; doubled if the layer name fills the buffer.
-      StringBuilder layName_sb = new StringBuilder(256);
+      StringBuilder layName_sb = new StringBuilder(LAYER_NAME_BUFSIZE);
       bool ok;
       do
       {

@@ -481,7 +481,7 @@ public struct Hit {
 	public static bool StyleScan(Style styleType, out String sName) {
 	// The buffer starts at 256 characters and doubles whenever the returned name fills it, so a
 	// long name is fetched again in full rather than cut short.
-	StringBuilder buffer = new StringBuilder(256);
+	StringBuilder buffer = new StringBuilder(STYLE_NAME_BUFSIZE);
 	int rV;
 	bool done;
 		do {
@@ -515,7 +515,7 @@ public struct Hit {
 /// qualify.  Hidden XMLMatstyle definitions in the style file are skipped over.
 /// </summary>
 	public static bool StyleScanNext(Style styleType, out String sName) {
-	StringBuilder buffer = new StringBuilder(256);
+	StringBuilder buffer = new StringBuilder(STYLE_NAME_BUFSIZE);
 	int rV;
 	bool done;
 		do {

@@ -160,7 +160,7 @@ namespace Dravarel.MGDS
         ///	<para>See MGDS.Link help for syntax details</para></summary>
         public static void GetSetWndLabel(out string wndLabel)
         {
-            StringBuilder result = new StringBuilder(128);
+            StringBuilder result = new StringBuilder(MAX_LABEL_LENGTH);
 
             bool done_get_string;
             do
@@ -933,7 +933,7 @@ namespace Dravarel.MGDS
         ///	<para>See MGDS.Link help for syntax details</para></summary>
         public static bool LayerNext(out string layername, out int llink)
         {
-            StringBuilder result = new StringBuilder(256);
+            StringBuilder result = new StringBuilder(LAYER_NAME_BUFSIZE);
             int returnValue;
 
             bool done_get_string;
@@ -967,7 +967,7 @@ namespace Dravarel.MGDS
         ///	<para>See MGDS.Link help for syntax details</para></summary>
         public static bool LayerScanStart(string scanWild, out string layername, out int llink)
         {
-            StringBuilder result = new StringBuilder(256);
+            StringBuilder result = new StringBuilder(LAYER_NAME_BUFSIZE);
             int returnValue;
 
             bool done_get_string;
