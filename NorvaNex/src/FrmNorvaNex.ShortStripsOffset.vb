@@ -694,7 +694,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btn_Cancel.Click
+    Private Sub btn_Cancel_Click(sender As Object, e As EventArgs) Handles btn_Cancel.Click
         ' Yes leaves the flag as it is; No sets it, and the merge stops before its next entry.
         If MsgBox("一時停止：処理を続けますか？", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then
             loopfinish = True
