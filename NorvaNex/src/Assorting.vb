@@ -145,6 +145,9 @@ Module Assorting
             ' Two lines are equal exactly when their texts match ordinally. Values that format
             ' alike therefore compare equal, such as lengths 123.401 and 123.404, which both print
             ' " 00123.40".
+            If other Is Nothing Then
+                Return False
+            End If
             Return String.Equals(Me.ToString(), other.ToString(), StringComparison.Ordinal)
         End Function
 
