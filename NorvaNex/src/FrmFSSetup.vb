@@ -68,7 +68,7 @@ Public Class FrmFSSetup
             Case Else
                 Throw New InvalidEnumArgumentException(NameOf(holeType),
                 holeType,
-                GetType(DrawingType))
+                GetType(HoleType))
         End Select
     End Function
 
@@ -260,7 +260,7 @@ Public Class FrmFSSetup
 
             ' IsNumeric accepts fractions, and the conversion rounds them. For example, "6.4"
             ' becomes 6 and passes the range check.
-            Dim iw As Integer = CType(TxtLWidth.Text, Integer)
+            Dim iw As Double = Math.Round(CDbl(TxtLWidth.Text))
 
             ' Accepted widths are 6 to 300 inclusive. Out-of-range widths show a message and add
             ' nothing to the list.

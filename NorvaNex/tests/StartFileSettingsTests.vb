@@ -420,7 +420,7 @@ Public Class StartFileSettingsTests
                                                   d.TabControl1.SelectedTab = d.TabPage2
                                                   d.CmbLDirection.SelectedIndex = 0
                                                   d.cmbwidth.Text = "C-100x50x20x2.3"
-                                                  For Each width In {"5", "301", "80"}
+                                                  For Each width In {"5", "301", "1e10", "80"}
                                                       d.TxtLWidth.Text = width
                                                       d.btnLineAtt.PerformClick()
                                                   Next
@@ -429,7 +429,7 @@ Public Class StartFileSettingsTests
                                                   d.CombOK.PerformClick()
                                               End Sub)
             session.Click(session.Form.mnuDivideFsSU)
-            Assert.Equal({"幅の数値が6未満です。", "幅の数値が300を超えています。"}, session.Dialogs.Messages)
+            Assert.Equal({"幅の数値が6未満です。", "幅の数値が300を超えています。", "幅の数値が300を超えています。"}, session.Dialogs.Messages)
             Assert.Equal(12, maxLLine)
             Assert.Equal(" 80_縦_C-100x50x20x2.3", processLLine(5))
             Assert.Equal({45, 50, 60, 65, 75, 80, 96}, processLWidth.Take(7).ToArray())
