@@ -78,6 +78,9 @@ Partial Public NotInheritable Class FrmNorvaNex
         Else
             MsgBox(objname & ":オブジェクト名が正しくありません")
             MyProcessType = ProcessType.None
+            Dravarel.MGDS.Cad.CurLayLink(curLayLink)
+            Dravarel.MGDS.Cad.CurObjLink(curVLink)
+            Dravarel.MGDS.Cad.CurPriLink(curPLink)
             Exit Function
         End If
 
@@ -483,10 +486,10 @@ Partial Public NotInheritable Class FrmNorvaNex
                 Case JointMode.WindowDown Or JointMode.NoLongPieceUp, JointMode.WindowDown Or JointMode.NoLongPieceUp Or JointMode.NoLongPieceDown
                     kousakuline_y = myg / 2
                     kousakuline_y2 = myg / 2
-                    Select Case (mode And JointMode.NoAngleDown)
+                    Select Case (mode And (JointMode.NoAngleUp Or JointMode.NoAngleDown))
                         Case JointMode.None
                             MyProcessType = ProcessType.T5
-                        Case JointMode.NoAngleDown
+                        Case JointMode.NoAngleUp, JointMode.NoAngleDown, JointMode.NoAngleUp Or JointMode.NoAngleDown
                             MyProcessType = ProcessType.T16
                     End Select
                     If myupdw Then
@@ -1028,6 +1031,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                 ' myver selects which RDYD character decides the side: the first character when
                 ' the axes' z is 0, the third otherwise. If that character matches none of the
                 ' tested values, kousakuline_y keeps the value the caller passed in.
+                kousakuline_y2 = -myg / 2
+
                 If myver Then
                     If myupdown = "左" Then
                         kousakuline_y = -holex / 2
@@ -1042,8 +1047,6 @@ Partial Public NotInheritable Class FrmNorvaNex
                     End If
                 End If
 
-                kousakuline_y2 = -myg / 2
-
                 Select Case (mode And JointMode.NoAngleUp)
                     Case JointMode.None
                         MyProcessType = ProcessType.T17
@@ -1057,6 +1060,9 @@ Partial Public NotInheritable Class FrmNorvaNex
             End If
         Else
             MyProcessType = ProcessType.None
+            Dravarel.MGDS.Cad.CurLayLink(curLayLink)
+            Dravarel.MGDS.Cad.CurObjLink(curVLink)
+            Dravarel.MGDS.Cad.CurPriLink(curPLink)
             Exit Function
         End If
         ' The status note goes onto the member's RDWL attribute, not onto whatever the probes left
@@ -1104,5 +1110,9 @@ err1:
         ' leading space before a positive number, for example "FS:C:150:A 12:MyProcessType".
         MsgBox(Err.Description, MsgBoxStyle.Critical, objname & Str(myvlink) & String.Format(":{0}", "MyProcessType"))
         MyProcessType = ProcessType.None
+        Dravarel.MGDS.Cad.DeselectAll()
+        Dravarel.MGDS.Cad.CurLayLink(curLayLink)
+        Dravarel.MGDS.Cad.CurObjLink(curVLink)
+        Dravarel.MGDS.Cad.CurPriLink(curPLink)
     End Function
 End Class
