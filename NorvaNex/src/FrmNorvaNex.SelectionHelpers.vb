@@ -81,6 +81,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             ' and this key may precede them, with one comma between.
             ChangeComma(wthick)
             ChangeComma(web_length)
+            ChangeComma(viewlayname)
 
             ' Red Clear Code
             Dim currObjClear As String = ""
@@ -198,14 +199,14 @@ Partial Public NotInheritable Class FrmNorvaNex
                 If kobetuNum2 = 0 Then
                     totalkobetsu = totalkobetsu + kobetuNum
 
-                    llink = lleline / 65536
+                    llink = lleline \ 65536
                     vlink = lleline Mod 65536
                     CurLayLink(llink)
                     CurObjLink(vlink)
                     LW_old = Str(kobetuNum)
                     AttVal("RDNU", LW_old)
 
-                    llink = plink / 65536
+                    llink = plink \ 65536
                     vlink = plink Mod 65536
                     CurLayLink(llink)
                     CurObjLink(vlink)
@@ -217,7 +218,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 num_check = num_check + 1
                 totalkobetsu = totalkobetsu + kobetuNum
 
-                llink = lleline / 65536
+                llink = lleline \ 65536
                 vlink = lleline Mod 65536
                 CurLayLink(llink)
                 CurObjLink(vlink)
@@ -227,7 +228,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 kobetuNum = 1
 
                 lleline = plink
-                llink = plink / 65536
+                llink = plink \ 65536
                 vlink = plink Mod 65536
                 CurLayLink(llink)
                 CurObjLink(vlink)
@@ -284,7 +285,6 @@ Partial Public NotInheritable Class FrmNorvaNex
                     CurObjName(newObjName)
 
                     jj = jj + 1
-                    num_check = num_check - 1
                 ElseIf matiaiban > num_check Then
                     ' k keeps the smallest existing number above the current one, starting at
                     ' 1000. Numbers of 1000 or more never lower it and are never warned about.
@@ -323,7 +323,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         lblselno.Text = Str(SelList.Items.Count)
         RegenText()
 
-        If num_check - 1 >= k Then
+        If num_check >= k Then
             MsgBox("すでに割り当てられていた合番より現在の最終の合番の方が大きくなり、番号が２重になっています。" & vbLf & vbCr & _
                        "合番：" & Str(k) & "以上のすでに割り当てられていた合番を確認して下さい。")
         End If
@@ -611,11 +611,11 @@ ErrHandler:
 
         ' 属性パラメータをチェック
         Select Case attVal
-            ' 右, 上, L and U select the first colouring; 左, 下, R and D select the reverse. Anything
+            ' 右, 上, R and U select the first colouring; 左, 下, L and D select the reverse. Anything
             ' else stops before any change.
-            Case "右", "上", "L", "U"
+            Case "右", "上", "R", "U"
                 isRightOriented = True
-            Case "左", "下", "R", "D"
+            Case "左", "下", "L", "D"
                 isRightOriented = False
             Case Else
                 MsgBox("右、左、上、下、R,L,U,D,のどれかで指定してください")
