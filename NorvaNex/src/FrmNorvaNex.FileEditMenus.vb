@@ -293,7 +293,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
     Private Sub MnuFence_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFence.Click
         ' Index 0 is never used; vertices are stored from point(1).
-        Dim point(19) As Cad.Vector
+        Dim point(20) As Cad.Vector
         Dim objlc, laylink, objlink, error_Renamed As Integer
         Dim Npoint As Cad.Vector
         Dim Wkey As String = ""
@@ -482,6 +482,8 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim FivePos1 As Integer
         Dim laylink, objlink, primlink As Integer
         Dim Wstr As String
+        Dim WRdai, WRsn As String
+        WRdai = "" : WRsn = ""
 
         ' Only an empty list is checked; with no row selected the loops do nothing.
         If ObjList.Items.Count <= 0 Then
@@ -518,6 +520,12 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                         Dim Wlay As String = HECad.GetCurLayName()
                         Dim Wobj As String = HECad.GetCurObjName()
+                        WRdai = "" : WRsn = ""
+                        Cad.GetAttVal("RDAI", WRdai)
+                        If Not String.IsNullOrEmpty(WRdai) Then
+                            Cad.GetAttVal("RDSN", WRsn)
+                            Wobj = Wobj & "(" & WRsn & "-" & WRdai & ")"
+                        End If
                         SelList.Items.Add(Wlay & "," & Wobj & "," & Str$(laylink) & "," & Str$(objlink))
                     Next List0
                 Else '   //  プリミティブモードなら

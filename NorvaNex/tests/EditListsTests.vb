@@ -187,6 +187,16 @@ Public Class EditListsTests
     End Sub
 
     <Fact>
+    Public Sub FenceTakesNineteenVerticesBeforeTheClosingDoubleClick()
+        SetPicks(Enumerable.Range(0, 12).Select(Function(i) $"{2900 + 200 * i} 3400").
+                 Concat(Enumerable.Range(0, 7).Select(Function(i) $"{5100 - 366 * i} 3700")).Append("DoubleClick").ToArray())
+        Using s As New ProgramSession("lists.man")
+            s.Click(s.Form.mnuFence)
+            Assert.Equal({"FS-A,FS:C:50:02000mm(B- 2), 1, 2"}, Rows(s.Form.SelList))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FenceInLineModeListsTheLinesCrossingTheOutlineClosedByBackspace()
         SetPicks("3900 3400", "4100 3400", "4100 3600", "3900 3600", "Backspace")
         Using s As New ProgramSession("lists.man")
@@ -203,7 +213,7 @@ Public Class EditListsTests
             Search(s, "**")
             Highlight(s.Form.ObjList, Obj1, Obj5)
             s.Click(s.Form.mnuSelin)
-            Assert.Equal({Obj1, Obj5}, Rows(s.Form.SelList))
+            Assert.Equal({"FS-A,FS:C:50:01000mm(A- 1), 1, 1", Obj5}, Rows(s.Form.SelList))
             Assert.Equal({"1,1", "2,5"}, Selection())
 
             s.Click(s.Form.mnuSelectPrim)
