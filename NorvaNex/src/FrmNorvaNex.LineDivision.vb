@@ -515,11 +515,11 @@ LoopNext:
                     Call SetAxesAngle(yaxis)
                     Ywax = HECad.GetCurObjHook()
                     Dravarel.MGDS.Cad.GetAttVal("RDWD", ct)
-                    ' 右, 上, L and U set RevMode True. 左, 下, R and D set it False.
+                    ' 右, 上, R and U set RevMode True. 左, 下, L and D set it False.
                     Select Case ct
-                        Case "右", "上", "L", "U"
+                        Case "右", "上", "R", "U"
                             RevMode = True
-                        Case "左", "下", "R", "D"
+                        Case "左", "下", "L", "D"
                             RevMode = False
                         Case Else
                             ' An unrecognised direction writes a prompt into RDWL. Colouring still

@@ -220,7 +220,7 @@ Public Class LineDivisionTests
 
             Assert.Equal({"LINE 1 4 ""DEFAULT"" 10000,500,0 12800,500,0", "LINE 2 7 ""DEFAULT"" 10000,550,0 12800,550,0",
                           "LINE 3 6 ""DEFAULT"" 10000,560,0 10050,560,0"}, Lines(d("FS:C:50:02800mm")))
-            Assert.Equal({"LINE 1 4 ""DEFAULT"" 10000,1200,0 11800,1200,0", "LINE 2 7 ""DEFAULT"" 10000,1245,0 11800,1245,0"}, Lines(d("FS:L:45:01800mm")))
+            Assert.Equal({"LINE 1 7 ""DEFAULT"" 10000,1200,0 11800,1200,0", "LINE 2 4 ""DEFAULT"" 10000,1245,0 11800,1245,0"}, Lines(d("FS:L:45:01800mm")))
             Assert.Contains("ATT ""RDWD"" ""L""", d("FS:L:45:01800mm"))
             Assert.Equal({"LINE 1 4 ""DEFAULT"" 10000,3000,0 11500,3000,0", "LINE 2 7 ""DEFAULT"" 10000,3050,0 11500,3050,0"}, Lines(d("FS:C:50:01500mm")))
             Assert.Contains("ATT ""RDWL"" ""右、左、上、下、R,L,U,D,のどれかで指定してください""", d("FS:C:50:01500mm"))
