@@ -143,7 +143,10 @@ Partial Public NotInheritable Class FrmNorvaNex
         p1 = InStr(att, "-")
         p2 = InStr(att, "x")
         ' RDMN must hold "-" and later "x"; the text between becomes the width, e.g. "A-150x30"
-        ' gives 150. If "x" is not after "-", Mid gets a negative length and throws.
+        ' gives 150. Otherwise, or if that text is not a number, no pieces are counted.
+        If p1 = 0 OrElse p2 <= p1 OrElse Not Microsoft.VisualBasic.IsNumeric(Mid(att, p1 + 1, p2 - p1 - 1)) Then
+            Return accumedPieces
+        End If
         midati = Mid(att, p1 + 1, p2 - p1 - 1)
 
         Dim rip As Boolean
