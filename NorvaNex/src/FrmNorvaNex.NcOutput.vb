@@ -60,6 +60,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim fileTitle As String = ""
         Dim ROBJ出図 As String = ""
         Dim ROBJ累積 As String = ""
+        Dim ROBJ子累積 As String = ""
         Dim rpos As Integer, rpos1 As Integer, rpos2 As Integer, rLay As Integer, rObj As Integer
         Dim subSize As String = ""
         Dim 型鋼VB6対応 As Boolean = False
@@ -200,6 +201,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         ' All CAD calls, including the restore loop after the dialog, run inside this
         ' conversation.
         Using env1 As New Dravarel.MGDS.Conversation() : env1.Start() 'VB2005上では必要！！
+            Try
             S9 = -1
             defName = If(String.IsNullOrEmpty(processStreetName), "NCData", processStreetName)
 
@@ -334,7 +336,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                     ' it as welded. The restore loop after the dialog subtracts
                                     ' one for each occurrence of the same pair, so RDWN returns to
                                     ' its old value only when both loops read the same pairs.
-                                    Mizo = CStr(CInt(Mizo) + 1)
+                                    Mizo = CStr(CInt(Val(Mizo)) + 1)
                                     Dravarel.MGDS.Cad.AttVal("RDWN", Mizo)
                                     Dravarel.MGDS.Cad.GetAttVal("RDNU", htusyu)
 
@@ -393,7 +395,11 @@ Partial Public NotInheritable Class FrmNorvaNex
                             ' pass and out of the output pass. Setting " 1" here lets the output
                             ' pass write their records. The restore loop after the dialog sets "C"
                             ' back.
-                            Dravarel.MGDS.Cad.AttVal("RDNU", " 1")
+                            Dravarel.MGDS.Cad.GetAttVal("RDNU", htusyu)
+                            If htusyu = "C" Then
+                                Dravarel.MGDS.Cad.AttVal("RDNU", " 1")
+                                ROBJ子累積 = ROBJ子累積 & "," & rLay & "," & rObj & ","
+                            End If
 
                         Loop
                     End If
@@ -649,7 +655,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 ' Keeps only a final lower-case ASCII letter (a to z) of RDPA, and
                                 ' only when buhanh is shorter than 4 characters. Otherwise the
                                 ' suffix is empty. Example: "P3b" gives "b".
-                                buzufu1 = If(Asc(Microsoft.VisualBasic.Right(buzufu1, 1)) >= 97 And Asc(Microsoft.VisualBasic.Right(buzufu1, 1)) <= 122 And Len(buhanh) < 4, Microsoft.VisualBasic.Right(buzufu1, 1), "")
+                                buzufu1 = If(Len(buzufu1) > 0 AndAlso Asc(Microsoft.VisualBasic.Right(buzufu1, 1)) >= 97 AndAlso Asc(Microsoft.VisualBasic.Right(buzufu1, 1)) <= 122 And Len(buhanh) < 4, Microsoft.VisualBasic.Right(buzufu1, 1), "")
 
                                 If Microsoft.VisualBasic.Left(Busize, 2) = "C-" Then
                                     ' A welded C member gets "=" after buhanh. A member with a
@@ -1340,10 +1346,16 @@ Partial Public NotInheritable Class FrmNorvaNex
                     Loop While k <= 32
                 End If
             End Using
-            ' Undoes the temporary marks on every linked member. RDNU goes back to "C", and RDWN
-            ' drops by one for each time the pair appears in the accumulated text. The accumulated
-            ' text is only filled after a confirmed save, so nothing happens here when the dialog
-            ' was cancelled.
+            Catch
+                For k = 0 To 32
+                    If 型鋼ファイル番号1(k) > -1 Then FileClose(型鋼ファイル番号1(k))
+                Next
+                Throw
+            Finally
+            ' Undoes the temporary marks on every linked member. RDNU goes back to "C" where it was
+            ' "C", and RDWN drops by one for each time the pair appears in the accumulated text.
+            ' The accumulated text is only filled after a confirmed save, so nothing happens here
+            ' when the dialog was cancelled.
             If Len(ROBJ累積) > 1 Then
                 rpos = 0
                 Do
@@ -1355,12 +1367,13 @@ Partial Public NotInheritable Class FrmNorvaNex
                     rpos = rpos2
                     Dravarel.MGDS.Cad.CurLayLink(rLay)
                     Dravarel.MGDS.Cad.CurObjLink(rObj)
-                    Dravarel.MGDS.Cad.AttVal("RDNU", "C")
+                    If InStr(ROBJ子累積, "," & rLay & "," & rObj & ",") > 0 Then Dravarel.MGDS.Cad.AttVal("RDNU", "C")
                     Dravarel.MGDS.Cad.GetAttVal("RDWN", Mizo)
                     Mizo = CStr(CInt(Mizo) - 1)
                     Dravarel.MGDS.Cad.AttVal("RDWN", Mizo)
                 Loop
             End If
+            End Try
         End Using
 
         ' Restores the window title that was changed at the start.

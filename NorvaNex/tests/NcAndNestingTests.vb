@@ -71,6 +71,20 @@ Public Class NcAndNestingTests
     End Sub
 
     <Fact>
+    Public Sub NcDataTakesAMemberWithoutPackingAndKeepsALinkedMembersOwnCount()
+        Using s = Numbered()
+            Dim dir = Path.GetDirectoryName(s.DrawingPath)
+            ' A1, linked to B, counted on its own; B with no packing.
+            SetAtt(1, 1, "RDNU", " 2")
+            SetAtt(1, 4, "RDPA", "")
+            s.Dialogs.Files.Enqueue(Path.Combine(dir, "SITE.bzd"))
+            s.Click(s.Form.mnuNCout)
+            Assert.Equal({" 2", "0"}, {Att(1, 1, "RDNU"), Att(1, 1, "RDWN")})
+            Assert.Contains("B,1800.000000,1,左<  A,5=,0,", File.ReadAllLines(Path.Combine(dir, "03SITE.bzd")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NcDataWarnsOfMoreThanTwelvePackingKinds()
         Using s As New ProgramSession("packs.man")
             s.SelectObjects("FS:**")
