@@ -172,6 +172,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 err_:
         MsgBox(Err.Description, MsgBoxStyle.OkOnly, "通知")
         FileClose(fp)
+        Me.Text = editFilename
     End Sub
 
 
