@@ -229,7 +229,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             Dim wndposxmin, wndposxmax, wndposymin, wndposymax, zoomafter, neweansz As Integer
             Dim wndxcen, wndycen, mgxh, mgyh, CmpWndAngl, WebLen, newx, newy As Double
 
-            If e.Shift And e.Alt Then
+            If e.Alt And (e.Shift Or Not e.Control) Then
                 Dim wndxmin, wndxmax, wndymin, wndymax As Double
                 Select Case e.KeyCode
                     Case Keys.Right ' →
