@@ -385,6 +385,13 @@ Partial Public Class FrmNorvaNex
 
             retForm.ShowDialog(Me)
             If retForm.DialogResult = DialogResult.OK Then
+                If retForm.ChkColor0.Checked AndAlso retForm.ChkColor1.Checked AndAlso
+                   retForm.ChkColor2.Checked AndAlso retForm.ChkColor3.Checked AndAlso
+                   retForm.ChkColor4.Checked AndAlso retForm.ChkColor5.Checked AndAlso
+                   retForm.ChkColor6.Checked Then
+                    MsgBox("すべての色を非検出にすることはできません")
+                    Exit Sub
+                End If
                 processYoungDirection = retForm.TxtYoungName.Text
                 processProject = retForm.TxtPrgName.Text
                 processStreetName = retForm.TxtStreetName.Text
@@ -462,13 +469,6 @@ Partial Public Class FrmNorvaNex
                     End If
                     idx = idx * 2
                 Next
-                ' All seven colours checked gives &H7F = 127. Exit Sub keeps the settings already
-                ' assigned above and skips the ones below, but undetColor and autoCheck have
-                ' already been overwritten.
-                If undetColor = &H7F Then
-                    MsgBox("すべての色を非検出にすることはできません")
-                    Exit Sub
-                End If
                 processIsWindowSingleHole = retForm.ChkWnd1hole.Checked
                 processEnableThroughHole = retForm.Chktoosiana.Checked
                 processSlantAngle = CInt(retForm.Txtslantangle.Text)

@@ -461,6 +461,8 @@ Public Class StartFileSettingsTests
             session.Click(session.Form.mnuDivideFsSU)
             Assert.Equal({DialogResult.None, DialogResult.None, DialogResult.OK}, results.ToArray())
             Assert.Equal({"工事名をいれてください。", "1孔クリアランスの数値を正しく入れてください。", "すべての色を非検出にすることはできません"}, session.Dialogs.Messages)
+            ' The refused colours are not stored.
+            Assert.NotEqual(&H7F, undetColor)
         End Using
     End Sub
 
