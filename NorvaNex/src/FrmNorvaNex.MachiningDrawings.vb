@@ -265,7 +265,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                     ' Stopping at 101 keeps writes within indices 1 to 100, so lines after the
                     ' hundredth are ignored. The Finally block still closes the file on this early
                     ' exit.
-                    If maxplate = 101 Then Exit Sub ' check
+                    If maxplate = 101 Then maxplate = 100 : Exit Sub ' check
 
                     platetype(maxplate) = tmpd
                     platecount(maxplate) = 0

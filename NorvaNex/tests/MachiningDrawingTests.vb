@@ -164,6 +164,16 @@ Public Class MachiningDrawingTests
     End Sub
 
     <Fact>
+    Public Sub ADefaultPlateFileIsReadUpToItsHundredthLine()
+        File.WriteAllLines(DefaultPieceRecordFile, Enumerable.Range(1, 101).Select(Function(i) "PL 9/W " & i & "/H 30/P 0"))
+        Using s As New ProgramSession("machining.man")
+            s.SelectObjects("FS:**")
+            s.Click(s.Form.mnuoutputSketch)
+            Assert.Equal(100, File.ReadAllLines(Path.ChangeExtension(s.DrawingPath, ".pcs")).Length)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UpToFourPagesGetNoPlateListAndNoPieceRecords()
         File.Delete(DefaultPieceRecordFile)
         Using s As New ProgramSession("machining.man")
