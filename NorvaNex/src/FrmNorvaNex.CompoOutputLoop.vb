@@ -876,7 +876,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                                     pt.y += 28.3
                                     LineTo(pt)
 
-                                    pt.x = basex + (len1 + smp + 10) * 5.67
+                                    pt.x = basex + (len1 + smp + 10) * 5.67 + smpshut - 94.5
+                                    pt.y = yshi - 850 - smp * 5.67
                                     MoveTo(pt)
                                     pt.x += 189
                                     LineTo(pt)
@@ -905,7 +906,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                     LineTo(pt)
 
                                     pt.x = basex + smpshut + smp * 5.67 * Math.Sin(rad)
-                                    pt.y = yshi + smp * 5.67 * Math.Cos(rad) - 1700
+                                    pt.y = yshi + smp * 5.67 * Math.Cos(rad) - 850
                                     MoveTo(pt)
                                     pt.x += 113.4 * Math.Cos(rad)
                                     pt.y -= 113.4 * Math.Sin(rad)
@@ -1538,7 +1539,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 pt.y += 56.7 * Math.Sin(rad)
                                 LineTo(pt)
 
-                                pt.x = basex - smpshut + smp * 5.67 * Math.Sin(rad)
+                                pt.x = basex - smpshut - smp * 5.67 * Math.Sin(rad)
                                 pt.y = yshi + smp * 5.67 * Math.Cos(rad) - 850
                                 MoveTo(pt)
                                 pt.x -= 113.4 * Math.Cos(rad)
@@ -1703,7 +1704,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                     DeselectAll()
 
                                     CreateCircle(basex - 453.6, yshi - 850, 50)
-                                    prt.CurrentY = prt.CurrentY
+                                    prt.CurrentY = yshi - 850
                                     prt.CurrentX = basex - 1000
                                     pt.y = prt.CurrentY
                                     pt.x = prt.CurrentX
