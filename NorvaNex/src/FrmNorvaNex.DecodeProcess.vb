@@ -211,8 +211,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                             FlageER = True
                         End If
 
-                    ElseIf Command = OldCommand And CInt(NowLocation) = CInt(OldLocation) And CInt(NowSide) = CInt(OldSide) Then
-                        '同じ位置なので何もしない
+                    ElseIf Index < SelList.Items.Count - 1 Or (Command = OldCommand And CInt(NowLocation) = CInt(OldLocation) And CInt(NowSide) = CInt(OldSide)) Then
+                        '最後でない、または同じ位置なので何もしない
                     Else
                         '加工の種別によって変化させる
                         OldCommand = Command
@@ -352,7 +352,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                                     If OldLocation - NearFlage < FlageAreaM And OldFlageNa <> OldCommand Then
                                         FlageAreaM = OldLocation - NearFlage
                                         NearMessage = "!Near!"
-                                    ElseIf OldLocation - NearFlage < FlageAreaM And OldWebNa = OldCommand And OldSide = PrevSide Then
+                                    ElseIf OldLocation - NearFlage < FlageAreaM And OldFlageNa = OldCommand And OldSide = PrevSide Then
                                         FlageAreaM = OldLocation - NearFlage
                                         NearMessage = "!Near!"
                                     Else
@@ -390,8 +390,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                                 Cutp7 = InStr(Detail, "/P")
                                 If Cutp7 > 0 Then
                                     Cutp8 = Len(Detail) + 1
-                                    If Cutp8 > Cutp7 + 5 And InStr(Cutp7, Detail, "/") > 0 Then
-                                        Cutp8 = InStr(Cutp7, Detail, "/")
+                                    If Cutp8 > Cutp7 + 5 And InStr(Cutp7 + 1, Detail, "/") > 0 Then
+                                        Cutp8 = InStr(Cutp7 + 1, Detail, "/")
                                     End If
                                 Else
                                     Cutp7 = 1 : Cutp8 = 3
@@ -806,7 +806,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         ElseIf EndTwice Then
                             ObjectName = ObjectName & ":Advices"
                             WebData = "#終了の切り線が２本以上ある#" & WebData
-                        ElseIf WebMaxL > 3500 And Trim(FlageData) = "" Or FlageMaxL > 3500 And Trim(FlageData) = "" Then
+                        ElseIf WebMaxL > 3500 And Trim(FlageData) = "" Or FlageMaxL > 3500 And Trim(WebData) = "" Then
                             ObjectName = ObjectName & ":Advices"
                             WebData = "#孔やピースの間隔が３．５ｍを越えて無い#" & WebData
                         ElseIf InStr(WebData, ",0,") = 0 And InStr(FlageData, ",0,") = 0 And InStr(WebData, ",1,") = 0 And InStr(FlageData, ",1,") = 0 And InStr(WebData, ",4(") = 0 And InStr(FlageData, ",4(") = 0 And RdPt = "通常" Then
@@ -1088,7 +1088,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                             If OldLocation - NearFlage < FlageAreaM And OldFlageNa <> OldCommand Then
                                 FlageAreaM = OldLocation - NearFlage
                                 NearMessage = "!Near!"
-                            ElseIf OldLocation - NearFlage < FlageAreaM And OldWebNa = OldCommand And OldSide = PrevSide Then
+                            ElseIf OldLocation - NearFlage < FlageAreaM And OldFlageNa = OldCommand And OldSide = PrevSide Then
                                 FlageAreaM = OldLocation - NearFlage
                                 NearMessage = "!Near!"
                             Else
@@ -1129,8 +1129,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                         Cutp7 = InStr(Detail, "/P")
                         If Cutp7 > 0 Then
                             Cutp8 = Len(Detail) + 1
-                            If Cutp8 > Cutp7 + 5 And InStr(Cutp7, Detail, "/") > 0 Then
-                                Cutp8 = InStr(Cutp7, Detail, "/")
+                            If Cutp8 > Cutp7 + 5 And InStr(Cutp7 + 1, Detail, "/") > 0 Then
+                                Cutp8 = InStr(Cutp7 + 1, Detail, "/")
                             End If
                         Else
                             Cutp7 = 1 : Cutp8 = 3
