@@ -20,7 +20,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         ' moves the link fields.
         Dim secondComma As Integer = InStr(InStr(s, ",") + 1, s, ",")
         Dim thirdComma As Integer = InStr(secondComma + 1, s, ",")
-        Dim layLink As Integer = CInt(Mid(s, secondComma + 1, thirdComma - secondComma))
+        Dim layLink As Integer = CInt(Mid(s, secondComma + 1, thirdComma - secondComma - 1))
         Dim objLink As Integer = CInt(Mid(s, thirdComma + 1))
         Return New Cad.ObjPair(layLink, objLink)
     End Function
@@ -82,7 +82,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim text1 As String = ""
         Cad.GetMnemDefLV(mnem, attrType, num1, num2, num3, text1, text2)
         If mnem = "RDMN" Then
-            pos = 1
+            pos = 0
             Do
                 pos = InStr(pos + 1, newAttVal, "*")
                 If pos <= 0 Then
