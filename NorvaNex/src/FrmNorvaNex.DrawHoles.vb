@@ -68,14 +68,14 @@ Partial Public Class FrmNorvaNex
 
         Call GetAttVal("RDHH", sval)
         If IsNumeric(sval) = True Then
-            startdist = Val(Trim(sval)) / scale
+            startdist = Val(Trim(sval))
         Else
             startdist = 25
         End If
         Call GetAttVal("RDH2", sval)
         Call GetAttVal("RDHP", sval)
         If IsNumeric(sval) = True Then
-            enddist = Val(Trim(sval)) / scale
+            enddist = Val(Trim(sval))
         Else
             enddist = 0
         End If

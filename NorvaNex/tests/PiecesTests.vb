@@ -247,6 +247,19 @@ Public Class PiecesTests
     End Sub
 
     <Fact>
+    Public Sub BraceCentreHolesAreSetInByRdhhOverTheMembersScale()
+        Using s As New ProgramSession("pieces.man")
+            SetAtt(1, 1, "RDSL", "2")
+            s.Dialogs.Answer = DrawDialog("600")
+            SelectEveryRow(s, Member)
+            s.Click(s.Form.mnuDrawCenterHole)
+            ' 25 / 2 in from each end.
+            Assert.Contains("6 3712.5,1233.3 3712.5,1208.1", Lines(1, 1))
+            Assert.Contains("6 5987.5,1233.3 5987.5,1208.1", Lines(1, 1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BraceCentreHoleMarksGoOnAfterALineOnAnotherLayerCrossesTheRow()
         Using s As New ProgramSession("pieces.man")
             s.Dialogs.Answer = DrawDialog("300")
