@@ -124,7 +124,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 ' Each X is replaced by its offset from the first point, scaled by kouozure over
                 ' the segment's X run. The sign of tVect1.Z decides whether the bulge term adds to
                 ' or subtracts from kouozure.
-                kouozure = (slashhasiXt + slashsakiXt) + (bulge * (slashsakiXt - slashhasiXt) * tVect1.Z)
+                kouozure = (slashsakiXt - slashhasiXt) + (bulge * (slashsakiXt - slashhasiXt) * tVect1.Z)
                 kuria_Xt = kouozure * (kuria_Xt - slashhasiXt) / (slashsakiXt - slashhasiXt)
                 anataka_Xt = kouozure * (anataka_Xt - slashhasiXt) / (slashsakiXt - slashhasiXt)
                 heriaki_Xt = kouozure * (heriaki_Xt - slashhasiXt) / (slashsakiXt - slashhasiXt)
@@ -179,7 +179,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 End If
             End If
 
-            ptorg.X = heriaki_Xt
+            If angle < 1.47 Then ptorg.X = heriaki_Xt
         End If
         ' 　２７＿斜面に対する斜めの直線を殺すため
         If processSlantAngle = 0 Then
