@@ -183,13 +183,13 @@ Public NotInheritable Class HECad
 
     Public Shared Function GetCurPriPts() As Cad.Vector()
         Dim nPoints = Cad.GetCurPriNP()
-        Dim result(nPoints) As Cad.Vector
+        Dim result(nPoints - 1) As Cad.Vector
         Cad.GetCurPriPts(nPoints, result)
         Return result
     End Function
 
     Public Shared Function GetCurPriPts(nPoints As Integer) As Cad.Vector()
-        Dim result(nPoints) As Cad.Vector
+        Dim result(nPoints - 1) As Cad.Vector
         Cad.GetCurPriPts(nPoints, result)
         Return result
     End Function
