@@ -1096,7 +1096,7 @@ Friend Class MachiningDrawingDocument
             Cad.LineTo(mytmpVct) : mytmpVct.x -= 28.3
             Cad.LineTo(mytmpVct) : mytmpVct.y += 255.2     '567/2-28.3*1
             Cad.LineTo(mytmpVct) : mytmpVct.x -= 255.2     '567/2-28.3*1
-            Cad.LineTo(mytmpVct) : mytmpVct.y += 255.2     '567/2-28.3*1
+            Cad.LineTo(mytmpVct) : mytmpVct.y += 28.3     '28.3
             Cad.LineTo(mytmpVct)
 
             Cad.DeselectAll() : Cad.SetLineStyle("点線01")
