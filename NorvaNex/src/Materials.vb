@@ -111,7 +111,7 @@ Public Class Materials
         m.Add(New Material("2CC-100x100x3.2", 11.0))
         m.Add(New Material("2CC-120x120x2.3", 9.56))
         m.Add(New Material("2CC-120x120x3.2", 13.02))
-        m.Add(New Material("2CC-125x100x2.3", 9.026))
+        m.Add(New Material("2CC-125x100x2.3", 9.02))
         m.Add(New Material("2CC-125x100x3.2", 12.26))
         m.Add(New Material("2CC-150x130x3.2", 15.02))
         m.Add(New Material("2CC-150x150x3.2", 16.02))
@@ -178,7 +178,7 @@ Public Class Materials
         m.Add(New Material("2L-30x30x3", 2.72))
         m.Add(New Material("2L-30x30x5", 4.32))
         m.Add(New Material("2L-40x40x3", 3.66))
-        m.Add(New Material("2L-40x40x5", 4.7))
+        m.Add(New Material("2L-40x40x5", 5.9))
         m.Add(New Material("2L-50x50x4", 6.12))
         m.Add(New Material("2L-50x50x6", 8.86))
         m.Add(New Material("2L-65x65x6", 11.82))
@@ -486,7 +486,7 @@ Public Class Materials
                 ' to the built-in table.
                 _collection = file.Load()
                 dr = DialogResult.None
-            Catch ex As IO.IOException
+            Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is UnauthorizedAccessException
                 dr = MessageBox.Show( _
                     $"{ex.Message}
 
