@@ -73,7 +73,11 @@ Public Class OutputSettingsForm
     Private Shared Sub ChangeFontFamilyName(ByVal c As Control, ByVal familyName As String)
         Dim size As Single = c.Font.Size
         Dim f As New System.Drawing.Font(familyName, size)
+        Dim old As System.Drawing.Font = c.Font
         c.Font = f
+        If c.Parent IsNot Nothing AndAlso old IsNot c.Parent.Font AndAlso old IsNot f Then
+            old.Dispose()
+        End If
     End Sub
 
 End Class
