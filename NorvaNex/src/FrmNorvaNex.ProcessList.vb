@@ -225,7 +225,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 							fPgmTotalLength = fPgmTotalLength + fTotalLength
 							' Picks the unit word for the incoming material: "台" for the 2CW, 2CC,
 							' 2MC, 2KC and 2L prefixes, "本" otherwise. The per-type totals check
-							' only the first four prefixes.
+							' the same prefixes.
 							strCon = If(Microsoft.VisualBasic.Left(strPrevMatl, 3) = "2CW" Or Microsoft.VisualBasic.Left(strPrevMatl, 3) = "2CC" Or Microsoft.VisualBasic.Left(strPrevMatl, 3) = "2MC" Or Microsoft.VisualBasic.Left(strPrevMatl, 3) = "2KC" Or Microsoft.VisualBasic.Left(strPrevMatl, 2) = "2L", "台", "本")
 							fPgmSumLength(iType) = fPgmSumLength(iType) + fTotalLength
 							fPgmSumWeight(iType) = fPgmSumWeight(iType) + fTotalWeight
@@ -460,7 +460,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 				' Right-aligns each value in a fixed width, e.g. 12345.6 becomes "   12,345.6mm"
 				' in 13 characters.
 				strPrevMatl = Microsoft.VisualBasic.Right(Space(13) & Format(fPgmSumLength(ii), "#,###,##0.0mm"), 13)
-				If Microsoft.VisualBasic.Left(strPgmUnitList(ii), 3) = "2CW" Or Microsoft.VisualBasic.Left(strPgmUnitList(ii), 3) = "2CC" Or Microsoft.VisualBasic.Left(strPgmUnitList(ii), 3) = "2MC" Or Microsoft.VisualBasic.Left(strPgmUnitList(ii), 3) = "2KC" Then
+				If Microsoft.VisualBasic.Left(strPgmUnitList(ii), 3) = "2CW" Or Microsoft.VisualBasic.Left(strPgmUnitList(ii), 3) = "2CC" Or Microsoft.VisualBasic.Left(strPgmUnitList(ii), 3) = "2MC" Or Microsoft.VisualBasic.Left(strPgmUnitList(ii), 3) = "2KC" Or Microsoft.VisualBasic.Left(strPgmUnitList(ii), 2) = "2L" Then
 					strPrevDwg = Microsoft.VisualBasic.Right(Space(7) & String.Format("{0,3}", Format(iSumPieces(ii), "#,###台")), 10)
 				Else
 					strPrevDwg = Microsoft.VisualBasic.Right(Space(7) & String.Format("{0,3}", Format(iSumPieces(ii), "#,###本")), 10)
