@@ -219,13 +219,13 @@ Partial Public NotInheritable Class FrmNorvaNex
                         ' again for the RDAI step below.
                         If bAidx = 0 Then
                             selno = selno + Vno
-                            Lay = CType(bLvno / 65536, Integer)
+                            Lay = CType(bLvno \ 65536, Integer)
                             Vie = bLvno Mod 65536
                             Cad.CurLayLink(Lay)
                             Cad.CurObjLink(Vie)
                             rdnu = Str(Vno)
                             Cad.AttVal("RDNU", rdnu)
-                            Lay = CType(Lvno / 65536, Integer)
+                            Lay = CType(Lvno \ 65536, Integer)
                             Vie = Lvno Mod 65536
                             Cad.CurLayLink(Lay)
                             Cad.CurObjLink(Vie)
@@ -236,7 +236,7 @@ Partial Public NotInheritable Class FrmNorvaNex
 
                         bNidx = bNidx + 1
                         selno = selno + Vno
-                        Lay = CType(bLvno / 65536, Integer)
+                        Lay = CType(bLvno \ 65536, Integer)
                         Vie = bLvno Mod 65536
                         Cad.CurLayLink(Lay)
                         Cad.CurObjLink(Vie)
@@ -244,7 +244,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         Cad.AttVal("RDNU", rdnu)
                         Vno = 1
                         bLvno = Lvno
-                        Lay = CType(Lvno / 65536, Integer)
+                        Lay = CType(Lvno \ 65536, Integer)
                         Vie = Lvno Mod 65536
                         Cad.CurLayLink(Lay)
                         Cad.CurObjLink(Vie)
@@ -286,7 +286,6 @@ Partial Public NotInheritable Class FrmNorvaNex
                             obj1 = obj1 & ":" & Format(bNidx, "000")
                             Cad.CurObjName(obj1)
                             Bi = Bi + 1
-                            bNidx = bNidx - 1
                         Else
                             ' An existing number at or above the current one is kept. The smallest
                             ' such number above the current one is remembered so an overlap can be
@@ -339,7 +338,7 @@ lpend1:
 
                 ' The last number handed out has reached an existing number at or above Ai, so
                 ' some numbers now occur twice.
-                If ((bNidx - 1) >= Ai) Then
+                If (bNidx >= Ai) Then
                     MsgBox("すでに割り当てられていた合番より現在の最終の合番の方が大きくなり、番号が２重になっています。" & ControlChars.Lf _
                     & ControlChars.Cr & "合番：" & (Str(Ai) + "以上のすでに割り当てられていた合番を確認して下さい。"))
                 End If

@@ -95,6 +95,33 @@ Public Class PartNumberTests
             Assert.Contains("番号が２重", m)
             Assert.Contains("合番： 2以上", m)
         End Using
+        ' The last number handed out (B's 3) meets the number C keeps.
+        Using s As New ProgramSession("sorting.man")
+            s.Click(s.Form.mnuAibanAll)
+            SetAtt(2, 6, "RDAI", " 3")
+            s.Click(s.Form.mnuAiban)
+            Assert.Equal({" 3", " 3"}, {Att(2, 6, "RDAI"), Att(1, 4, "RDAI")})
+            Assert.Contains("合番： 3以上", Assert.Single(s.Dialogs.Messages))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NumberingMovesTheOlderNumberOfAGroupsFirstMemberAndGivesTheRestTheGroupsNumber()
+        ' A3, the first of A1..A3 met, holds an older 1: C keeps 1, A1 and A2 get A's number.
+        Using s As New ProgramSession("sorting.man")
+            s.Click(s.Form.mnuAibanAll)
+            SetAtt(1, 3, "RDAI", " 1")
+            s.Click(s.Form.mnuAiban)
+            Assert.Equal({" 1", " 2", " 2", " 3"}, {Att(2, 6, "RDAI"), Att(1, 1, "RDAI"), Att(1, 2, "RDAI"), Att(1, 4, "RDAI")})
+        End Using
+        Using s As New ProgramSession("sorting.man")
+            s.Dialogs.Answer = DialogAnswerer.Typing("5")
+            s.Click(s.Form.mnuAibanAll)
+            SetAtt(1, 3, "RDAI", " 1")
+            s.SelectObjects("FS:**")
+            s.Click(s.Form.mnuPutAibanSelect)
+            Assert.Equal({" 5", " 6", " 6", " 7"}, {Att(2, 6, "RDAI"), Att(1, 1, "RDAI"), Att(1, 2, "RDAI"), Att(1, 4, "RDAI")})
+        End Using
     End Sub
 
     <Fact>
