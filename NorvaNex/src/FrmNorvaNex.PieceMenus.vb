@@ -40,7 +40,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                         ' third comma of each list entry.
                         Dim midp1 As Integer = InStr(InStr(strp, ",") + 1, strp, ",")
                         Dim midp2 As Integer = InStr(midp1 + 1, strp, ",")
-                        Dravarel.MGDS.Cad.CurLayLink(CInt(Trim(Mid(strp, midp1 + 1, midp2 - midp1))))
+                        Dravarel.MGDS.Cad.CurLayLink(CInt(Trim(Mid(strp, midp1 + 1, midp2 - midp1 - 1))))
                         Dravarel.MGDS.Cad.CurObjLink(CInt(Trim(Mid(strp, midp2 + 1))))
 
                         Dim pname As String = HECad.GetCurObjName

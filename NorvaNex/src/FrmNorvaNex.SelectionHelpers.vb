@@ -128,7 +128,7 @@ Partial Public NotInheritable Class FrmNorvaNex
         kk = InStr(InStr(aibanL, ",") + 1, aibanL, ",")       ' 2番目の , 位置
         ii = InStr(kk + 1, aibanL, ",")                          ' 3番目の , 位置
 
-        indnum = CInt(Mid(aibanL, kk + 1, ii - kk))
+        indnum = CInt(Mid(aibanL, kk + 1, ii - kk - 1))
         num1 = CInt(Mid(aibanL, ii + 1))
 
         ' Packs both links into one number so the group head can be revisited. llink 3 and vlink
@@ -166,7 +166,7 @@ Partial Public NotInheritable Class FrmNorvaNex
             kk = InStr(InStr(aiban, ",") + 1, aiban, ",")       ' 2番目の , 位置
             ii = InStr(kk + 1, aiban, ",")                          ' 3番目の , 位置
 
-            indnum = CInt(Trim(Mid(aiban, kk + 1, ii - kk)))
+            indnum = CInt(Trim(Mid(aiban, kk + 1, ii - kk - 1)))
             num1 = CInt(Trim(Mid(aiban, ii + 1)))
 
             plink = indnum * 65536 + num1
@@ -344,7 +344,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 kk = InStr(InStr(aiban, ",") + 1, aiban, ",")       ' 2番目の , 位置
                 ii = InStr(kk + 1, aiban, ",")                          ' 3番目の , 位置
 
-                indnum = CInt(Trim(Mid(aiban, kk + 1, ii - kk)))
+                indnum = CInt(Trim(Mid(aiban, kk + 1, ii - kk - 1)))
                 ' jj now holds the object link; its reserve-number use ended with the main loop.
                 jj = Trim(Mid(aiban, ii + 1))
 
