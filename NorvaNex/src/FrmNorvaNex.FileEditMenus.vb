@@ -483,7 +483,6 @@ Partial Public NotInheritable Class FrmNorvaNex
         Dim laylink, objlink, primlink As Integer
         Dim Wstr As String
         Dim WRdai, WRsn As String
-        WRdai = "" : WRsn = ""
 
         ' Only an empty list is checked; with no row selected the loops do nothing.
         If ObjList.Items.Count <= 0 Then
