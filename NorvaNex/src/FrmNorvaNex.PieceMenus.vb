@@ -463,8 +463,7 @@ Partial Public NotInheritable Class FrmNorvaNex
                 MsgBox("線モードを選択してください")
             Else
                 If Dravarel.MGDS.Cad.GetNumSelPrim() > 0 Then
-                    ' The lines are cut, not copied; if the pick is not finished they stay off the
-                    ' drawing and only the clipboard holds them.
+                    ' The lines are cut, not copied; a pick that is not finished undoes the cut.
                     Dravarel.MGDS.Cad.CutSelection()
 
                     AppActivate(HECad.GetTitle)
@@ -476,6 +475,8 @@ Partial Public NotInheritable Class FrmNorvaNex
                         Dravarel.MGDS.Cad.ResetObject()
 
                         Dravarel.MGDS.Cad.Paste()
+                    Else
+                        Dravarel.MGDS.Cad.Undo()
                     End If
                     Me.Focus()
 

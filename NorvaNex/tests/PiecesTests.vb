@@ -212,6 +212,17 @@ Public Class PiecesTests
             Assert.Empty(Lines(1, 3))
             Assert.Empty(s.Dialogs.Messages)
         End Using
+
+        ' A pick ended with Return leaves the lines where they were.
+        SetPicks("Return")
+        Using s As New ProgramSession("pieces.man")
+            Dim before = Lines(1, 3)
+            s.Form.OptPrim.Checked = True
+            SelectEveryRow(s, "溶接")
+            s.Click(s.Form.mnuWelding)
+
+            Assert.Equal(before, Lines(1, 3))
+        End Using
     End Sub
 
     ''' <summary>
