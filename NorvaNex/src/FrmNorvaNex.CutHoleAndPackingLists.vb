@@ -150,12 +150,20 @@ Partial Public Class FrmNorvaNex
                 Cad.GetAttVal("RDPI", naki)
                 Cad.GetAttVal("RDWN", wariate)
                 Cad.GetAttVal("RDOD", sdhw)       '裁断後孔Hole位置（１）
-                ' When the package number changes between two non-blank values, the line count is
-                ' set one above the page limit. After this part, the subtotal check (when weight
-                ' is pending) and the page-break check below both fire, so the next part starts a
-                ' new page with a fresh header.
-                If hcomment9 <> sk And Trim(hcomment9) <> "" And Trim(sk) <> "" Then
-                    pagecnt = Printer.ScaleHeight / Printer.TextHeight("0") - 10 + 1
+                ' When the package number changes between two non-blank values, once something is
+                ' on the page, the pending subtotal closes the page and this part starts a new page
+                ' with a fresh header.
+                If hcomment9 <> sk And Trim(hcomment9) <> "" And Trim(sk) <> "" And pagecnt > 0 Then
+                    If swskg > 0 Then
+                        Printer.FontSize = printerFontSize(1)
+                        Printer.Print("  -------------------------------------------------------------------------------")
+                        Printer.Print("  小計", Format(sumlen, "######.0mm"), Str(cnt) & "本", Format(swskg, "#####.0Kg"))
+                        tsum = tsum + swskg '重量累計
+                        tsumlen = tsumlen + sumlen '長累計
+                        swskg = 0 : cnt = 0 : sjmhcnt = 0 : sumlen = 0
+                    End If
+                    pagecnt = 0
+                    Printer.NewPage()
                 End If
                 If pagecnt = 0 Then
                     Printer.FontSize = printerFontSize(0)

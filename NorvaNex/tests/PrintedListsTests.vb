@@ -101,15 +101,16 @@ Public Class PrintedListsTests
             Assert.Equal("C-75x45x15x2.3", p1(2))
             Assert.Matches("^<-右 A- 1 +2300\.0mm 2本 孔 100\.0,2200\.0, +->$", p1(3))
             Assert.Matches("^<-右 A- 3 +1500\.0mm 1本 孔 100\.0,1400\.0, +->$", p1(4))
-            ' One subtotal for the section's two rows.
+            ' One subtotal for the section's two rows; packing P2 starts a page of its own.
             Assert.Matches("^小計 +6100\.0mm +3本 +26\.1Kg$", p1(6))
-            Assert.Equal("C-100x50x20x2.3", p1(7))
-            Assert.Matches("^<-右 A- 4 +3000\.0mm 1本 孔 120\.0,1500\.0,2880\.0, +->$", p1(8))
-            Assert.Matches("^小計 +3000\.0mm +1本 +12\.2Kg$", p1(10))
-            Assert.Equal(11, p1.Length)
+            Assert.Equal(7, p1.Length)
             Dim p2 = Lines(pages(1))
-            Assert.Matches("^合計 +総延長= 9,100\.0mm +総重量= 38\.23Kg$", p2(0))
-            Assert.Matches("^全 2Page +出図：.+ +試験鉄工所$", p2(1))
+            Assert.Matches("梱包=P2 +Page\. 2$", p2(0))
+            Assert.Equal("C-100x50x20x2.3", p2(2))
+            Assert.Matches("^<-右 A- 4 +3000\.0mm 1本 孔 120\.0,1500\.0,2880\.0, +->$", p2(3))
+            Assert.Matches("^小計 +3000\.0mm +1本 +12\.2Kg$", p2(5))
+            Assert.Matches("^合計 +総延長= 9,100\.0mm +総重量= 38\.23Kg$", p2(6))
+            Assert.Matches("^全 2Page +出図：.+ +試験鉄工所$", p2(7))
 
             ' The printed group head has its cut stamped in its history; the rest keep theirs.
             Assert.Equal({"切断", "未", "未", "切断", "切断"}, Enumerable.Range(1, 5).Select(Function(v) Strings.Left(Att(1, v, "RDPR"), 2)).ToArray())
