@@ -527,13 +527,18 @@ Partial Public NotInheritable Class FrmNorvaNex
 				mojisuu = (.ScaleWidth / .TextWidth("O")) - 10
                 If SelList.Items.Count() > 0 Then
                     Dim param_setdat As String
-                    Using conv As New Dravarel.MGDS.Conversation()
-                        conv.Start()
+                    Try
+                        Using conv As New Dravarel.MGDS.Conversation()
+                            conv.Start()
 
-                        ' The conversation only supplies the header text and is closed before any
-                        ' page is printed.
-                        param_setdat = HECad.GetSetData()
-                    End Using
+                            ' The conversation only supplies the header text and is closed before
+                            ' any page is printed.
+                            param_setdat = HECad.GetSetData()
+                        End Using
+                    Catch ex As Dravarel.MGDS.ApiException
+                        ActiveMsgBox(String.Format("{0} in {1}", ex.Message, ex.ApiFunction), "神線組", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions))
+                        Return
+                    End Try
 
                     Dim Linecount As Integer = 0
                     For lp0 = 0 To SelList.Items.Count - 1

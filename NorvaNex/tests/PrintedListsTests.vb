@@ -181,8 +181,16 @@ Public Class PrintedListsTests
                 End Using
                 s.Click(item)
             Next
+            ' With rows in the selection list but the drawing closed in the CAD.
+            s.SelectObjects("FS:**")
+            Using conv As New Conversation
+                conv.Start()
+                Cad.CloseFile(Save.DoNotSave)
+            End Using
+            s.Click(s.Form.mnuWarning)
             Assert.Equal({"選択リストになにも入っていません", "選択リストに印刷したい胴縁を入れてください。", "選択リストに印刷したい胴縁を入れてください。", "選択リストに印刷したい胴縁を入れてください。",
-                          "印刷する胴縁を選択状態にしてください", "印刷する胴縁を選択状態にしてください", "印刷する胴縁を選択状態にしてください"}, s.Dialogs.Messages)
+                          "印刷する胴縁を選択状態にしてください", "印刷する胴縁を選択状態にしてください", "印刷する胴縁を選択状態にしてください"}, s.Dialogs.Messages.Take(7))
+            Assert.EndsWith(" in Cad.GetSetData", s.Dialogs.Messages.Last())
         End Using
     End Sub
 
