@@ -37,6 +37,6 @@ namespace Dravarel.MGDS
         /// <summary>
         /// Arrange the drawings vertically, full-height but slimmed to share the display area.
         /// </summary>
-        TileVert = 1,
+        TileVert = 6,
     }
 }
